@@ -3,28 +3,6 @@ Partial Module cAlbumMultiShow
     '   基本パレットに表示させるアルバムのタブ数
 '   相対チェックテーブル用マップ
 
-    ''' <summary>
-    ''' Each table is indexed (album slot)(0 or 1) and holds the objects of one kind for every page.
-    ''' Its keys are strings of (page - 1) * 1000 + position, with position counted from 1, and they
-    ''' must stay in step with the matching count array.
-    ''' </summary>
-    Public tempAlbumcolYokoTextBox()() As Collections.Hashtable
-    Public tempAlbumcolTateTextBox()() As Collections.Hashtable
-    Public tempAlbumcolArrow()() As Collections.Hashtable
-    Public tempAlbumcolEllipse()() As Collections.Hashtable
-    Public tempAlbumcolRect()() As Collections.Hashtable
-    Public tempAlbumcolLine()() As Collections.Hashtable
-    Public tempAlbumcolBrackets()() As Collections.Hashtable
-    Public tempAlbumcolCurlyBrace()() As Collections.Hashtable
-    Public tempAlbumcolLeftBracket()() As Collections.Hashtable
-    Public tempAlbumcolClipPic()() As Collections.Hashtable
-    Public tempAlbumcolLineBalloon()() As Collections.Hashtable
-    Public tempAlbumcolPolygon()() As Collections.Hashtable
-    Public tempAlbumcolPole()() As Collections.Hashtable
-    Public tempAlbumcolGroup()() As Collections.Hashtable
-    Public tempAlbumcolMeasure()() As Collections.Hashtable
-    Public tempAlbumcolLead()() As Collections.Hashtable
-    Public tempAlbumcolAddLine()() As Collections.Hashtable
 
 'アルバムモードでのグループオブジェクトのコピー
     Private Sub CopyAlbumGroupObject(ByVal SrcIndex As Integer, ByVal DestIndex As Integer, ByVal TotalKosu As Integer)

@@ -1,4 +1,4 @@
-Module cAlbumMultiShow
+Partial Module cAlbumMultiShow
     ''' <summary>
     ''' Per-album storage. Each array is indexed by album slot and stays Nothing until it is sized
     ''' for every slot, before AlbumMultiShowRestoreData stores into it.

@@ -2,16 +2,6 @@ Imports VB = Microsoft.VisualBasic
 Imports System.Windows.Forms
 Partial Module cAlbumMultiShow
 
-    Public tempAlbumPageInfo()() As PageInfo
-    Public tempAlbumPicInfo()() As AlbumPicInfo
-
-    Public tempAlbumMamezuSizeArray()() As EnumMamezuSize
-
-
-    Public tempAlbumThumbBitmap()() As AlbumThumbBitmap
-    Public tempAlbumPicSizeRates()() As EnumPicSizeRate
-    Public tempAlbumPicAlignH()() As nAlignH
-    Public tempAlbumPicAlignV()() As nAlignV
 
     ''' <summary>
     ''' Copies one album's saved state into the working fields used for display and printing. If

@@ -3,7 +3,7 @@
 ''' array is indexed [tab][set 0 or 1]. The outer tab level and the two set slots are never
 ''' allocated here, so callers must size them before a tab index is used.
 ''' </summary>
-Module cAlbumMultiShow
+Partial Module cAlbumMultiShow
 
 
 
@@ -29,27 +29,6 @@ Module cAlbumMultiShow
     Public tempAlbumLeadArray()()() As Integer
     Public tempAlbumAddLineArray()()() As Integer
 
-    ''' <summary>
-    ''' Objects of one kind for a tab and set, keyed by the same page-and-position string used by
-    ''' the live collections, so a restore can look them up with the same key.
-    ''' </summary>
-    Public tempAlbumcolYokoTextBox()() As Hashtable
-    Public tempAlbumcolTateTextBox()() As Hashtable
-    Public tempAlbumcolArrow()() As Hashtable
-    Public tempAlbumcolEllipse()() As Hashtable
-    Public tempAlbumcolRect()() As Hashtable
-    Public tempAlbumcolLine()() As Hashtable
-    Public tempAlbumcolBrackets()() As Hashtable
-    Public tempAlbumcolCurlyBrace()() As Hashtable
-    Public tempAlbumcolLeftBracket()() As Hashtable
-    Public tempAlbumcolClipPic()() As Hashtable
-    Public tempAlbumcolLineBalloon()() As Hashtable
-    Public tempAlbumcolPolygon()() As Hashtable
-    Public tempAlbumcolPole()() As Hashtable
-    Public tempAlbumcolGroup()() As Hashtable
-    Public tempAlbumcolMeasure()() As Hashtable
-    Public tempAlbumcolLead()() As Hashtable
-    Public tempAlbumcolAddLine()() As Hashtable
 
     ''' <summary>
     ''' Copies the live count arrays and object collections of sets 0 and 1 into the slots for

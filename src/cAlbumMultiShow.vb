@@ -622,4 +622,51 @@ PROC_ERR:
 		End With
 	End Function
 	
+	''' <summary>
+	''' Sizes every per-slot array of the working group to TotalKosu slots (index 0 unused) and
+	''' empties the object collections of both sets. The one caller's four flags select nothing
+	''' here: the whole reset is always done.
+	''' </summary>
+	Public Sub ResetAlbumTotalObject(ByVal TotalKosu As Integer, ByVal ParamArray Flags() As Boolean)
+		ReDim YokoTextBoxArray(1, TotalKosu)
+		ReDim TateTextBoxArray(1, TotalKosu)
+		ReDim ArrowArray(1, TotalKosu)
+		ReDim EllipseArray(1, TotalKosu)
+		ReDim RectArray(1, TotalKosu)
+		ReDim LineArray(1, TotalKosu)
+		ReDim BracketsArray(1, TotalKosu)
+		ReDim CurlyBraceArray(1, TotalKosu)
+		ReDim LeftBracketArray(1, TotalKosu)
+		ReDim ClipPicArray(1, TotalKosu)
+		ReDim LineBalloonArray(1, TotalKosu)
+		ReDim PolygonArray(1, TotalKosu)
+		ReDim PoleArray(1, TotalKosu)
+		ReDim GroupArray(1, TotalKosu)
+		ReDim MeasureArray(1, TotalKosu)
+		ReDim LeadArray(1, TotalKosu)
+		ReDim AddLineArray(1, TotalKosu)
+		Call cAlbumObject.FreeCollection()
+		
+		ReDim MamezuPicArray(TotalKosu)
+		ReDim MamezuShowArray(TotalKosu)
+		ReDim MamezuSizeArray(TotalKosu)
+		ReDim m_AlbumPicInfo(TotalKosu)
+	End Sub
+	
+	''' <summary>
+	''' Resets the count of the style lists. The converter keeps no style list, so there is nothing
+	''' to reset.
+	''' </summary>
+	Public Sub ResetStyleColCount()
+	End Sub
+	
+	''' <summary>The number of the last photo slot that holds a picture, 0 when none does.</summary>
+	Public Function GetLastPicNum() As Integer
+		Dim i As Integer
+		For i = GetUbound(PicArray, 0) To 1 Step -1
+			If PicArray(i) <> String.Empty Then Return i
+		Next
+		Return 0
+	End Function
+	
 End Module

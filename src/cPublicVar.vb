@@ -1477,6 +1477,11 @@ Module cPublicVar
         mm_ExMamezu = 5
     End Enum
 
+    ''' <summary>用紙の種類 (m_FlagPaperSize)</summary>
+    Public Enum ePaperKind
+        User_Defined = 4
+    End Enum
+
     Public Enum EnumPageMoveWhere
         MM_MoveForward = 0
         MM_MoveBackward = 1

@@ -301,5 +301,248 @@ Partial Module mFileOpen
         End With
     End Sub
 
+    '■PolygonObjectデータ読み込み
+    Public Sub ReadcPolygonObjectData(ByRef k As Integer, ByVal cObject As cPolygon, ByVal VerName As String, ByVal FlagArrayList As Boolean)
+        Dim strArrayXData() As String
+        If FlagArrayList = False Then
+            strArrayXData = strXData
+        Else
+            strArrayXData = m_strXDataArrayList.ToArray(GetType(System.String))
+        End If
+        Dim j As Integer
+        Dim max_j As Integer
+
+        With cObject
+            max_j = CInt(Val(strArrayXData(k)))
+            k = k + 1
+            For j = 0 To max_j - 1
+                .Point(j) = New Vector2f
+                .PX(j) = Val(strArrayXData(k))
+                .PY(j) = Val(strArrayXData(k + 1))
+                k = k + 2
+            Next
+            .Rect_tlX = Val(strArrayXData(k))
+            .Rect_tlY = Val(strArrayXData(k + 1))
+            .Rect_brX = Val(strArrayXData(k + 2))
+            .Rect_brY = Val(strArrayXData(k + 3))
+            .CenterX = Val(strArrayXData(k + 4))
+            .CenterY = Val(strArrayXData(k + 5))
+
+            .BackColorIndex = Val(strArrayXData(k + 6))
+            .LineColorIndex = Val(strArrayXData(k + 7))
+            .LineWeightIndex = Val(strArrayXData(k + 8))
+            .PenStyle = Val(strArrayXData(k + 9))
+            .FlagAlphaBlend = strArrayXData(k + 10)
+
+            .FreeFormType = Val(strArrayXData(k + 11))
+
+            .Zorder = Val(strArrayXData(k + 12))
+
+            .BeginArrowHeadStyle = Val(strArrayXData(k + 13))
+            .BeginArrowHeadSize = Val(strArrayXData(k + 14))
+            .EndArrowHeadStyle = Val(strArrayXData(k + 15))
+            .EndArrowHeadSize = Val(strArrayXData(k + 16))
+            .PolyLineType = Val(strArrayXData(k + 17))
+
+            .FlagGrouped = strArrayXData(k + 18)
+            max_j = CInt(Val(strArrayXData(k + 19)))
+            k = k + 20
+            For j = 0 To max_j
+                .GroupObjNum = CInt(Val(strArrayXData(k)))
+                k = k + 1
+            Next
+
+            .FlagBKBoard = strArrayXData(k)
+            k = k + 1
+            If VerName.ToLower >= DCAP_Version459.ToLower Then
+                .AlphaBlendPercent = Val(strArrayXData(k))
+                k = k + 1
+            End If
+            If VerName.ToLower >= DCAP_Version463.ToLower Then
+                .FlagClosedCurve = strArrayXData(k)
+                k = k + 1
+            End If
+            If VerName.ToLower >= DCAP_Version489.ToLower Then
+                .rotation = Val(strArrayXData(k))
+                k = k + 1
+            End If
+        End With
+    End Sub
+
+    '■GroupObjectデータ読み込み
+    Public Sub ReadcGroupObjectData(ByRef k As Integer, ByVal cObject As cGroup, ByVal VerName As String, ByVal FlagArrayList As Boolean)
+        Dim strArrayXData() As String
+        If FlagArrayList = False Then
+            strArrayXData = strXData
+        Else
+            strArrayXData = m_strXDataArrayList.ToArray(GetType(System.String))
+        End If
+        Dim j As Integer
+        Dim max_j As Integer
+
+        With cObject
+            .PX1 = Val(strArrayXData(k))
+            .PY1 = Val(strArrayXData(k + 1))
+            .PX2 = Val(strArrayXData(k + 2))
+            .PY2 = Val(strArrayXData(k + 3))
+
+            max_j = CInt(Val(strArrayXData(k + 4)))
+            k = k + 5
+            For j = 0 To max_j - 1
+                .MemberClass(j) = Val(strArrayXData(k))
+                .MemberObjNum(j) = Val(strArrayXData(k + 1))
+                k = k + 2
+            Next
+            .FlagBKBoard = strArrayXData(k)
+            k = k + 1
+        End With
+    End Sub
+
+    '■MeasureObjectデータ読み込み
+    Public Sub ReadcMeasureObjectData(ByRef k As Integer, ByVal cObject As cMeasure, ByVal VerName As String, ByVal FlagArrayList As Boolean)
+        Dim strArrayXData() As String
+        If FlagArrayList = False Then
+            strArrayXData = strXData
+        Else
+            strArrayXData = m_strXDataArrayList.ToArray(GetType(System.String))
+        End If
+        Dim j As Integer
+        Dim max_j As Integer
+        Dim line_j As Integer
+        Dim arrow_j As Integer
+
+        With cObject
+            .Type = Val(strArrayXData(k))
+            .Row = Val(strArrayXData(k + 1))
+            max_j = CInt(Val(strArrayXData(k + 2)))
+            k = k + 3
+            For j = 0 To max_j - 1
+                .Measure(j) = ChangeRichTextFormat(GetstrTextFromTwoWay(k, FlagArrayList))
+            Next
+            For j = 0 To max_j - 1
+                .FlagStaggered(j) = strArrayXData(k)
+                k = k + 1
+            Next
+
+            .LineColorIndex = Val(strArrayXData(k))
+            .LineWeightIndex = Val(strArrayXData(k + 1))
+            .PenStyle = Val(strArrayXData(k + 2))
+
+            .BeginArrowHeadStyle = Val(strArrayXData(k + 3))
+            .EndArrowHeadStyle = Val(strArrayXData(k + 4))
+            .ArrowHeadSize = Val(strArrayXData(k + 5))
+
+            .RectFontName = Val(strArrayXData(k + 6))
+            .RectFontBold = strArrayXData(k + 7)
+            .RectFontSize = Val(strArrayXData(k + 8))
+            .RectFontColorIndex = Val(strArrayXData(k + 9))
+            .BackColorIndex = Val(strArrayXData(k + 10))
+
+            .RowLength = Val(strArrayXData(k + 11))
+            .ExtendLength = Val(strArrayXData(k + 12))
+            .FlagDrawMeasure = strArrayXData(k + 13)
+            .FlagAttachPreFirstLineText = strArrayXData(k + 14)
+            .FlagAttachPostFirstLineText = strArrayXData(k + 15)
+            .FlagAttachPreSecondLineText = strArrayXData(k + 16)
+            .FlagAttachPostSecondLineText = strArrayXData(k + 17)
+
+            .PreFirstLineText = strArrayXData(k + 18)
+            .PostFirstLineText = strArrayXData(k + 19)
+            .PreSecondLineText = strArrayXData(k + 20)
+            .PostSecondLineText = strArrayXData(k + 21)
+
+            line_j = CInt(Val(strArrayXData(k + 22)))
+            arrow_j = CInt(Val(strArrayXData(k + 23)))
+            k = k + 24
+            For j = 0 To line_j - 1
+                .LineObjNum(j) = Val(strArrayXData(k))
+                k = k + 1
+            Next
+            For j = 0 To arrow_j - 1
+                .ArrowObjNum(j) = Val(strArrayXData(k))
+                k = k + 1
+            Next
+            .Angle = Val(strArrayXData(k))
+
+            .MeasureDecimal = Val(strArrayXData(k + 1))
+            k = k + 2
+            .strUpperMeasure = ChangeRichTextFormat(GetstrTextFromTwoWay(k, FlagArrayList))
+
+            .FlagMeasureInputInfoType = Val(strArrayXData(k))
+            .SubLineAngle = Val(strArrayXData(k + 1))
+            .OldSubLineAngle = Val(strArrayXData(k + 2))
+            k = k + 3
+        End With
+    End Sub
+
+    '■BKBoardObjectデータ読み込み
+    Public Sub ReadcBKBoardObjectData(ByRef k As Integer, ByVal cObject As cBKBoard, ByVal FlagArrayList As Boolean)
+        Dim strArrayXData() As String
+        If FlagArrayList = False Then
+            strArrayXData = strXData
+        Else
+            strArrayXData = m_strXDataArrayList.ToArray(GetType(System.String))
+        End If
+        Dim j As Integer
+        Dim max_j As Integer
+
+        With cObject
+            .StyleName = strArrayXData(k)
+            For j = 0 To 6
+                .ItemName(j) = strArrayXData(k + 1 + j)
+            Next
+            k = k + 8
+            .RatioIndex = Val(strArrayXData(k))
+            .BackColorIndex = Val(strArrayXData(k + 1))
+            .LineColorIndex = Val(strArrayXData(k + 2))
+            .OuterLineWeightIndex = Val(strArrayXData(k + 3))
+            .InnerLineWeightIndex = Val(strArrayXData(k + 4))
+            .AddShade = strArrayXData(k + 5)
+            .ShadeLocationIndex = Val(strArrayXData(k + 6))
+
+            .ItemFontName = Val(strArrayXData(k + 7))
+            .ItemFontBold = strArrayXData(k + 8)
+            .ItemFontSizeIndex = Val(strArrayXData(k + 9))
+            .ItemFontColorIndex = Val(strArrayXData(k + 10))
+            .BKItemAlignH = Val(strArrayXData(k + 11))
+            .Item1Adjust = Val(strArrayXData(k + 12))
+            .Item2Adjust = Val(strArrayXData(k + 13))
+
+            .ContentFontName = Val(strArrayXData(k + 14))
+            .ContentFontBold = strArrayXData(k + 15)
+            .ContentFontSizeIndex = Val(strArrayXData(k + 16))
+            .ContentFontColorIndex = Val(strArrayXData(k + 17))
+            .BKContentAlignH = Val(strArrayXData(k + 18))
+            k = k + 19
+            For j = 0 To 6
+                .RowItem1ListString(j) = ChangeRichTextFormat(GetstrTextFromTwoWay(k, FlagArrayList))
+                .RowItem2ListString(j) = ChangeRichTextFormat(GetstrTextFromTwoWay(k, FlagArrayList))
+                .RowContents1(j) = ChangeRichTextFormat(GetstrTextFromTwoWay(k, FlagArrayList))
+                .RowContents2(j) = ChangeRichTextFormat(GetstrTextFromTwoWay(k, FlagArrayList))
+            Next
+
+            .FreeSectionFontName = Val(strArrayXData(k))
+            .FreeSectionFontBold = strArrayXData(k + 1)
+            .FreeSectionFontSizeIndex = Val(strArrayXData(k + 2))
+            .FreeSectionFontColorIndex = Val(strArrayXData(k + 3))
+            .FreeSectionAlignH = Val(strArrayXData(k + 4))
+            .FreeSectionAlignV = Val(strArrayXData(k + 5))
+            .FreeSectionULine = strArrayXData(k + 6)
+            k = k + 7
+            .FreeSectionText = ChangeRichTextFormat(GetstrTextFromTwoWay(k, FlagArrayList))
+
+            .LocationIndex = Val(strArrayXData(k))
+            .LocationOffset = Val(strArrayXData(k + 1))
+            .FreeSectionIndent = Val(strArrayXData(k + 2))
+            .WidthIndex = Val(strArrayXData(k + 3))
+            max_j = CInt(Val(strArrayXData(k + 4)))
+            k = k + 5
+            For j = 0 To max_j - 1
+                .MemberClass(j) = Val(strArrayXData(k))
+                .MemberObjNum(j) = Val(strArrayXData(k + 1))
+                k = k + 2
+            Next
+        End With
+    End Sub
 
 End Module

@@ -233,12 +233,12 @@ Partial Module mFileOpen
 			Try
 				fn = FreeFile()
 				' ファイルのオープン(
-				FileOpen(fn, tmpAlbumPath, OpenMode.Input)
+				Dim sr As New StreamReader(tmpAlbumPath, System.Text.Encoding.GetEncoding("shift_jis"))
 				' フォルダ名より読み込み
-				Input(fn, CreatorName)
+				CreatorName = sr.ReadLine()
 				' バージョン情報
-				Input(fn, VerName)
-				FileClose(fn)
+				VerName = sr.ReadLine()
+				sr.Close()
 			Catch ex As Exception
 				FileClose(fn)
 				' 読み込み中フラグを戻す
@@ -1031,6 +1031,160 @@ Partial Module mFileOpen
 		' characters.
 		Return Path.GetExtension(strFilePath).ToUpper()
 		
+	End Function
+	
+	''' <summary>
+	''' The version name of an album file, its second line (e.g. "ProVer3.01.23"), or "" when the
+	''' file can't be read.
+	''' </summary>
+	Public Function GetVerName(ByVal strFilePath As String) As String
+		Try
+			Using sr As New StreamReader(strFilePath, System.Text.Encoding.GetEncoding("shift_jis"))
+				sr.ReadLine()
+				Return sr.ReadLine().Trim()
+			End Using
+		Catch
+			Return String.Empty
+		End Try
+	End Function
+	
+	''' <summary>
+	''' Finds the block marker (HeaderMarker, then the block name) from StartIndex on, moves
+	''' StartIndex to it and returns the index of the block's first data line; -1 when it is missing.
+	''' </summary>
+	Public Function GetStartIndex(ByRef StartIndex As Integer, ByVal strBlockName As String) As Integer
+		Dim LoopNum As Integer
+		
+		For LoopNum = StartIndex To m_strXDataArrayList.Count - 2
+			If GetAlbumData(LoopNum) = HeaderMarker.ToString AndAlso GetAlbumData(LoopNum + 1).ToLower = strBlockName.ToLower Then
+				StartIndex = LoopNum + 2
+				Return LoopNum + 2
+			End If
+		Next
+		Return -1
+	End Function
+	
+	''' <summary>Line i (from 0) of the group file being read.</summary>
+	Public Function GetAlbumData(ByVal i As Integer) As String
+		Return CStr(m_strXDataArrayList(i))
+	End Function
+	
+	''' <summary>
+	''' One text item from line k up to the separator "###############", its lines joined with
+	''' vbCrLf, taken from the group file's lines (FlagArrayList) or the ledger's (strXData). The
+	''' line at k is always taken; k ends past the separator.
+	''' </summary>
+	Public Function GetstrTextFromTwoWay(ByRef k As Integer, ByVal FlagArrayList As Boolean) As String
+		Dim str As String = String.Empty
+		Dim i As Integer = 0
+		Dim strLine As String
+		
+		Do
+			If FlagArrayList Then strLine = GetAlbumData(k + i) Else strLine = strXData(k + i)
+			If i >= 1 Then
+				If strLine = "###############" Then Exit Do
+				str = str & vbCrLf & strLine
+			Else
+				str = strLine
+			End If
+			i = i + 1
+		Loop
+		k = k + i + 1
+		Return str
+	End Function
+	
+	''' <summary>Empties the list of the group file's lines.</summary>
+	Public Sub ClearArrayList()
+		If m_strXDataArrayList IsNot Nothing Then m_strXDataArrayList.Clear()
+	End Sub
+	
+	''' <summary>The group's path file (NNpath.dat) in the folder, or "" when there is none.</summary>
+	Public Function GetDATFilePath(ByVal tmpFolderPath As String) As String
+		Dim Files() As String = Directory.GetFiles(tmpFolderPath, "??path.dat")
+		If Files.Length = 0 Then Return String.Empty
+		Return Files(0)
+	End Function
+	
+	''' <summary>
+	''' Tells that a block could not be read and asks whether to go on reading. True goes on.
+	''' </summary>
+	Public Function ShowDialogMessage(ByVal strBlockName As String) As Boolean
+		Return MessageBox.Show(strBlockName & "ブロック読み込みでエラーが発生しました。" & vbCrLf & "読み込みを続行しますか？", "アルバムデータ読み込み", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = DialogResult.Yes
+	End Function
+	
+	''' <summary>
+	''' Reads the shape section of set Index (0 = 主画像, 1 = 豆図): the counts of each kind on each
+	''' slot, then every object, in the writer's order, into cAlbumObjectDraw.m_col&lt;Kind&gt;(Index)
+	''' under the key (slot - 1) * 1000 + n. Set 0 first sizes every slot array to the group's
+	''' photo slots. A failure is told through emAutoShapeErrorMessage.
+	''' </summary>
+	Private Sub ReadObjectInfoByBlock(ByRef StartIndex As Integer, ByVal Index As Integer, ByVal VerName As String, ByVal FlagAlbumAdd As Boolean, ByVal FlagAlbumPreview As Boolean, ByVal FlagAlbumCheck As Boolean)
+		Dim Kinds() As String = {"矩形", "大括弧", "中括弧", "左大括弧", "直線", "矢印", "楕円", "縦テキストボックス", "横テキストボックス", "画像", "線吹き出し", "多角形", "グループ", "寸法", "ポール", "傾斜文字", "補助線"}
+		Dim Counts()(,) As Integer
+		Dim Cols() As Hashtable
+		Dim k, i, n, Lindex As Integer
+		Dim tmpObject As Object
+		
+		emAutoShapeErrorMessage = String.Empty
+		Try
+			If Index = AlbumIndex Then Call cAlbumMultiShow.ResetAlbumTotalObject(cPublicVar.GetUbound(cPublicVar.PicArray, 0))
+			Call SetEachAutoShapeKosu(StartIndex, Index)
+			Counts = {RectArray, BracketsArray, CurlyBraceArray, LeftBracketArray, LineArray, ArrowArray, EllipseArray, TateTextBoxArray, YokoTextBoxArray, ClipPicArray, LineBalloonArray, PolygonArray, GroupArray, MeasureArray, PoleArray, LeadArray, AddLineArray}
+			Cols = {m_colRect(Index), m_colBrackets(Index), m_colCurlyBrace(Index), m_colLeftBracket(Index), m_colLine(Index), m_colArrow(Index), m_colEllipse(Index), m_colTateTextBox(Index), m_colYokoTextBox(Index), m_colClipPic(Index), m_colLineBalloon(Index), m_colPolygon(Index), m_colGroup(Index), m_colMeasure(Index), m_colPole(Index), m_colLead(Index), m_colAddLine(Index)}
+			For k = 1 To cPublicVar.GetUbound(YokoTextBoxArray, 1)
+				For i = 0 To Kinds.Length - 1
+					For n = 1 To Counts(i)(Index, k)
+						Lindex = GetAutoShapeStartIndex(StartIndex, Index, Kinds(i))
+						tmpObject = ReadAutoShape(Kinds(i), Lindex, VerName)
+						Cols(i).Add(CStr((k - 1) * 1000 + n), tmpObject)
+					Next n
+				Next i
+			Next k
+		Catch
+			emAutoShapeErrorMessage = IIf(Index = AlbumIndex, "主画像", "豆図") & "オートシェイプの読み込みでエラーが発生しました。"
+		End Try
+	End Sub
+	
+	''' <summary>One object of the kind named as in its block label, read from line k on.</summary>
+	Private Function ReadAutoShape(ByVal strKind As String, ByVal k As Integer, ByVal VerName As String) As Object
+		Select Case strKind
+			Case "矩形", "大括弧", "中括弧", "左大括弧"
+				ReadAutoShape = New cRect
+				ReadcRectObjectData(k, ReadAutoShape, VerName, True)
+			Case "直線", "矢印"
+				ReadAutoShape = New cLine
+				ReadcLineObjectData(k, ReadAutoShape, VerName, True)
+			Case "楕円"
+				ReadAutoShape = New cEllipse
+				ReadcEllipseObjectData(k, ReadAutoShape, VerName, True)
+			Case "縦テキストボックス", "横テキストボックス"
+				ReadAutoShape = New cTextBox
+				ReadcTextBoxObjectData(k, ReadAutoShape, VerName, True)
+			Case "画像"
+				ReadAutoShape = New cClipPic
+				ReadcClipPicObjectData(k, ReadAutoShape, VerName, True)
+			Case "線吹き出し"
+				ReadAutoShape = New cLineBalloon
+				ReadcLineBalloonObjectData(k, ReadAutoShape, VerName, True)
+			Case "多角形"
+				ReadAutoShape = New cPolygon
+				ReadcPolygonObjectData(k, ReadAutoShape, VerName, True)
+			Case "グループ"
+				ReadAutoShape = New cGroup
+				ReadcGroupObjectData(k, ReadAutoShape, VerName, True)
+			Case "寸法"
+				ReadAutoShape = New cMeasure
+				ReadcMeasureObjectData(k, ReadAutoShape, VerName, True)
+			Case "ポール"
+				ReadAutoShape = New cPole
+				ReadcPoleObjectData(k, ReadAutoShape, VerName, True)
+			Case "傾斜文字"
+				ReadAutoShape = New cLead
+				ReadcLeadObjectData(k, ReadAutoShape, VerName, True)
+			Case Else
+				ReadAutoShape = New cLine
+				ReadcAddLineObjectData(k, ReadAutoShape, VerName, True)
+		End Select
 	End Function
 	
 End Module

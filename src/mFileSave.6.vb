@@ -288,7 +288,7 @@ Partial Module mFileSave
             ' Each member writes Item then MemberObjNum, two lines per member.
             sw.WriteLine(.MemberNum)
             For i = 0 To .MemberNum - 1
-                sw.WriteLine(.Item(i))
+                sw.WriteLine(.MemberClass(i))
                 sw.WriteLine(.MemberObjNum(i))
             Next i
             sw.WriteLine(.FlagBKBoard)
@@ -307,7 +307,7 @@ Partial Module mFileSave
             ' Col text blocks are written first, each closed by the separator, then Col flags
             ' follow.
             For i = 0 To .Col - 1
-                sw.WriteLine(CheckstrText(.Text(i)))
+                sw.WriteLine(CheckstrText(.Measure(i)))
                 sw.WriteLine(strSeparatorNew)
             Next i
             For i = 0 To .Col - 1

@@ -678,4 +678,29 @@ Partial Module mFileSave
 
 #End Region
 
+    ''' <summary>WriteObjectInfo の対象: 主画像 (0) と 豆図 (1) のオブジェクト (cAlbumObject.AlbumIndex, MamezuIndex)</summary>
+    Public Const ObjectAlbum As Integer = AlbumIndex
+    Public Const ObjectPageNum As Integer = MamezuIndex
+
+    ''' <summary>
+    ''' Copies or moves (wFunc FO_COPY or FO_MOVE) a file with VB.NET's file calls, then through
+    ''' SHFileOperation when that fails. True when the destination exists afterwards.
+    ''' </summary>
+    Public Function CopyOrMoveByVBNETAndSHFileOperation(ByVal strSrcFilePath As String, ByVal strDestFilePath As String, ByVal wFunc As Integer) As Boolean
+        Dim fileOp As New cAPIFunctions.SHFILEOPSTRUCT
+        Try
+            If wFunc = cAPIFunctions.FO_COPY Then
+                My.Computer.FileSystem.CopyFile(strSrcFilePath, strDestFilePath, True)
+            Else
+                My.Computer.FileSystem.MoveFile(strSrcFilePath, strDestFilePath, True)
+            End If
+        Catch
+            fileOp.wFunc = wFunc
+            fileOp.pFrom = strSrcFilePath & vbNullChar & vbNullChar
+            fileOp.pTo = strDestFilePath & vbNullChar & vbNullChar
+            cAPIFunctions.SHFileOperation(fileOp)
+        End Try
+        Return My.Computer.FileSystem.FileExists(strDestFilePath)
+    End Function
+
 End Module

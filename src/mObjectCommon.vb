@@ -410,7 +410,7 @@ Module mObjectCommon
         Dim PicLineWeightIndex As Integer
         Dim PicLineStyle As cPenStyle
         Dim PicFontColorIndex As Integer
-        Dim ArrowHeadStyle As cDrawPicture.ArrowHead
+        Dim ArrowHeadStyle As EnumArrowHeadStyle
     End Structure
 
     ''' <summary>

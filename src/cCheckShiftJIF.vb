@@ -1,0 +1,12 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Text
+
+Module cCheckShiftJIF
+    ''' <summary>Whether strText comes back unchanged from Shift_JIS, the encoding of the album files.</summary>
+    Public Function CheckShiftJIS(ByVal strText As String) As Boolean
+        Dim sjis As Encoding = Encoding.GetEncoding("shift_jis")
+        Return sjis.GetString(sjis.GetBytes(strText)) = strText
+    End Function
+End Module
