@@ -1083,7 +1083,7 @@ Module cPublicVar
             cAPIFunctions.DeleteObject(hBrush)
             cAPIFunctions.DeleteObject(hPen)
         End If
-        gr.ReleaseHdc(CType(hdc, IntPtr))
+        gr.ReleaseHdc()
     End Sub
 
     ''' <summary>
