@@ -1,21 +1,36 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>Gives each test its own copy of an album from data/, in a fresh folder.</summary>
+''' <summary>Gives each test the shown main window and its own copy of an album from data/.</summary>
 Public MustInherit Class AlbumTest
+    Implements IDisposable
+
     Protected ReadOnly WorkFolder As String = Path.Combine(Path.GetTempPath(), "adc" & Guid.NewGuid().ToString("N"))
+    Protected Shared ReadOnly Sjis As Text.Encoding = Text.Encoding.GetEncoding("shift_jis")
 
     Sub New()
         If Not Form.Visible Then Form.Show()
+        Form.OptLater.Checked = True
+        Application.DoEvents()
     End Sub
 
-    ''' <summary>Copies data/Name to the work folder and returns its ledger.</summary>
-    Protected Function CopyAlbum(ByVal Name As String) As String
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(WorkFolder) Then Directory.Delete(WorkFolder, True)
+    End Sub
+
+    ''' <summary>Copies data/Name to the work folder and returns its ledger, given Version if set.</summary>
+    Protected Function CopyAlbum(ByVal Name As String, Optional ByVal Version As String = Nothing) As String
         My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", Name), Path.Combine(WorkFolder, Name))
-        Return Directory.GetFiles(Path.Combine(WorkFolder, Name), "*.alm*")(0)
+        Dim alm As String = Directory.GetFiles(Path.Combine(WorkFolder, Name), "*.alm*")(0)
+        If Version IsNot Nothing Then
+            Dim lines() As String = File.ReadAllLines(alm, Sjis)
+            lines(1) = Version
+            File.WriteAllLines(alm, lines, Sjis)
+        End If
+        Return alm
     End Function
 End Class
 
-''' <summary>Drives the main window as a user would, answering its message boxes.</summary>
+''' <summary>Drives the main window as a user would, answering its dialogs.</summary>
 Public Module Window
     Public ReadOnly Property Form As frmAlbumDataConverter
         Get
@@ -25,13 +40,24 @@ Public Module Window
 
     ''' <summary>Calls the form's private event handler Name with e.</summary>
     Public Sub Raise(ByVal Name As String, ByVal e As EventArgs)
-        GetType(frmAlbumDataConverter).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, {Form, e})
+        GetType(frmAlbumDataConverter).GetMethod(Name, Flags).Invoke(Form, {Form, e})
     End Sub
+
+    Private Function FileDrag(ByVal FilePath As String) As DragEventArgs
+        Return New DragEventArgs(New DataObject(DataFormats.FileDrop, {FilePath}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+    End Function
 
     ''' <summary>Drops the file on the source group box.</summary>
     Public Sub Drop(ByVal FilePath As String)
-        Raise("GroupBox1_DragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {FilePath}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None))
+        Raise("GroupBox1_DragDrop", FileDrag(FilePath))
     End Sub
+
+    ''' <summary>Drags the file over the path label; returns the effect the window allows.</summary>
+    Public Function DragOver(ByVal FilePath As String) As DragDropEffects
+        Dim e As DragEventArgs = FileDrag(FilePath)
+        Raise("lblOrgAlbumPath_DragOver", e)
+        Return e.Effect
+    End Function
 
     ''' <summary>
     ''' Runs Action while answering each message box that opens with the next of Answers (the
@@ -39,12 +65,45 @@ Public Module Window
     ''' </summary>
     Public Function Answering(ByVal Action As Action, ByVal ParamArray Answers() As String) As List(Of String)
         Dim texts As New List(Of String)
+        WhileShown(Action, "MessageBoxForm", Sub(f)
+                                                 texts.Add(f.GetType().GetField("msgbox_text", Flags).GetValue(f))
+                                                 f.DialogResult = [Enum].Parse(GetType(DialogResult), Answers(Math.Min(texts.Count - 1, Answers.Length - 1)))
+                                             End Sub)
+        Return texts
+    End Function
+
+    ''' <summary>
+    ''' Runs Action while answering the file dialog that opens: it chooses FilePath and returns the
+    ''' files of that folder the dialog lists.
+    ''' </summary>
+    Public Function Choosing(ByVal Action As Action, ByVal FilePath As String) As List(Of String)
+        Dim listed As New List(Of String)
+        WhileShown(Action, "DialogForm", Sub(f)
+                                             Dim dialog As Object = f.GetType().GetField("owner", Flags).GetValue(f)
+                                             Dim fileName As ComboBox = GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(dialog)
+                                             Dim open As Button = GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(dialog)
+                                             fileName.Text = Path.GetDirectoryName(FilePath)
+                                             open.PerformClick()
+                                             For i As Integer = 1 To 20
+                                                 Threading.Thread.Sleep(50)
+                                                 Application.DoEvents()
+                                             Next
+                                             Dim view As ListView = GetType(FileDialog).GetField("mwfFileView", Flags).GetValue(dialog)
+                                             listed.AddRange(view.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                             fileName.Text = FilePath
+                                             open.PerformClick()
+                                         End Sub)
+        Return listed
+    End Function
+
+    ''' <summary>Runs Action; each time a window of type TypeName shows meanwhile, Answer handles it.</summary>
+    Public Sub WhileShown(ByVal Action As Action, ByVal TypeName As String, ByVal Answer As Action(Of Form))
+        Dim handled As New HashSet(Of Form)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms
-                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                                           texts.Add(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
-                                           f.DialogResult = [Enum].Parse(GetType(DialogResult), Answers(Math.Min(texts.Count - 1, Answers.Length - 1)))
+                                       If f.GetType().Name = TypeName AndAlso f.Visible AndAlso handled.Add(f) Then
+                                           Answer(f)
                                            Exit For
                                        End If
                                    Next
@@ -55,6 +114,7 @@ Public Module Window
         Finally
             timer.Stop()
         End Try
-        Return texts
-    End Function
+    End Sub
+
+    Private Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 End Module
