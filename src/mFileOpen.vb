@@ -1100,6 +1100,7 @@ Partial Module mFileOpen
 	
 	''' <summary>The group's path file (NNpath.dat) in the folder, or "" when there is none.</summary>
 	Public Function GetDATFilePath(ByVal tmpFolderPath As String) As String
+		If Not Directory.Exists(tmpFolderPath) Then Return String.Empty
 		Dim Files() As String = Directory.GetFiles(tmpFolderPath, "??path.dat")
 		If Files.Length = 0 Then Return String.Empty
 		Return Files(0)

@@ -17,10 +17,11 @@ Public MustInherit Class AlbumTest
         If Directory.Exists(WorkFolder) Then Directory.Delete(WorkFolder, True)
     End Sub
 
-    ''' <summary>Copies data/Name to the work folder and returns its ledger, given Version if set.</summary>
-    Protected Function CopyAlbum(ByVal Name As String, Optional ByVal Version As String = Nothing) As String
-        My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", Name), Path.Combine(WorkFolder, Name))
-        Dim alm As String = Directory.GetFiles(Path.Combine(WorkFolder, Name), "*.alm*")(0)
+    ''' <summary>Copies data/Name to the work folder (as Target if set) and returns its ledger, given Version if set.</summary>
+    Protected Function CopyAlbum(ByVal Name As String, Optional ByVal Version As String = Nothing, Optional ByVal Target As String = Nothing) As String
+        Target = Path.Combine(WorkFolder, If(Target, Name))
+        My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", Name), Target)
+        Dim alm As String = Directory.GetFiles(Target, "*.alm*")(0)
         If Version IsNot Nothing Then
             Dim lines() As String = File.ReadAllLines(alm, Sjis)
             lines(1) = Version
@@ -28,7 +29,31 @@ Public MustInherit Class AlbumTest
         End If
         Return alm
     End Function
+
+    ''' <summary>
+    ''' SampleAlbum as two groups, each in its own folder: 01Sample as it is, 02グループ2 with
+    ''' photo2.jpg and no shapes.
+    ''' </summary>
+    Protected Function CopyMultiGroupAlbum() As String
+        Dim alm As String = CopyAlbum("SampleAlbum")
+        Dim folder As String = Path.GetDirectoryName(alm)
+        Dim lines() As String = File.ReadAllLines(alm, Sjis)
+        lines(3) = "2"
+        File.WriteAllLines(alm, lines, Sjis)
+        Dim alb As String = File.ReadAllText(Path.Combine(folder, "01Sample.alb"), Sjis)
+        For Each group As String In {"01Sample", "02グループ2"}
+            Directory.CreateDirectory(Path.Combine(folder, group))
+            File.WriteAllText(Path.Combine(folder, group, group & ".alb"), alb, Sjis)
+            File.Copy(Path.Combine(folder, "photo1.jpg"), Path.Combine(folder, group, "photo1.jpg"))
+            alb = alb.Replace("photo1.jpg", "photo2.jpg").Replace("(直線個数)" & vbCrLf & "1", "(直線個数)" & vbCrLf & "0").Replace("(楕円個数)" & vbCrLf & "1", "(楕円個数)" & vbCrLf & "0")
+        Next
+        File.Move(Path.Combine(folder, "02グループ2", "photo1.jpg"), Path.Combine(folder, "02グループ2", "photo2.jpg"))
+        File.Delete(Path.Combine(folder, "01Sample.alb"))
+        File.Delete(Path.Combine(folder, "photo1.jpg"))
+        Return alm
+    End Function
 End Class
+
 
 ''' <summary>Drives the main window as a user would, answering its dialogs.</summary>
 Public Module Window

@@ -1,15 +1,82 @@
 Public Class ReadTests
     Inherits AlbumTest
 
+    Private Function Open(ByVal alm As String) As Integer
+        Return mFileOpen.AlbumFileOpen(alm, Path.GetDirectoryName(alm) & "/", "")
+    End Function
+
     <Fact>
     Public Sub OneGroupAlbumIsReadWhole()
-        Dim alm As String = CopyAlbum("SampleAlbum")
-        Assert.Equal(1, mFileOpen.AlbumFileOpen(alm, Path.GetDirectoryName(alm) & "/", "ProVer3.01.23"))
+        Assert.Equal(1, Open(CopyAlbum("SampleAlbum")))
         cAlbumMultiShow.AlbumMultiShowSetData(0)
         Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
         Assert.Equal(1, cAlbumObjectArray.LineArray(0, 1))
         Assert.Equal(1, cAlbumObjectArray.EllipseArray(0, 1))
-        Dim ellipse As cEllipse = cAlbumObjectDraw.m_colEllipse(0)("1")
-        Assert.Equal(80.0F, ellipse.PX2)
+        Assert.Equal(80.0F, CType(cAlbumObjectDraw.m_colEllipse(0)("1"), cEllipse).PX2)
+    End Sub
+
+    <Fact>
+    Public Sub GroupsOfAMultiGroupAlbumAreKeptApart()
+        Assert.Equal(1, Open(CopyMultiGroupAlbum()))
+        cAlbumMultiShow.AlbumMultiShowSetData(1)
+        Assert.Equal("photo2.jpg", cPublicVar.PicArray(1))
+        Assert.Equal(0, cAlbumObjectArray.EllipseArray(0, 1))
+        cAlbumMultiShow.AlbumMultiShowSetData(0)
+        Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
+        Assert.Equal(1, cAlbumObjectArray.EllipseArray(0, 1))
+    End Sub
+
+    <Fact>
+    Public Sub AGroupWhoseFileIsMissingIsSkipped()
+        Dim alm As String = CopyMultiGroupAlbum()
+        File.Delete(Path.Combine(Path.GetDirectoryName(alm), "02グループ2", "02グループ2.alb"))
+        Assert.Equal(1, Open(alm))
+        Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
+    End Sub
+
+    <Fact>
+    Public Sub ADamagedBlockAsksWhetherToGoOn()
+        Dim alm As String = CopyAlbum("SampleAlbum")
+        Dim alb As String = Path.Combine(Path.GetDirectoryName(alm), "01Sample.alb")
+        File.WriteAllText(alb, File.ReadAllText(alb, Sjis).Replace("コメント部分書式", "コメント部分様式"), Sjis)
+        Dim messages As List(Of String) = Nothing
+        Assert.Equal(0, Answer(Function() Open(alm), messages, "No"))
+        Assert.Equal({"コメント部分書式ブロック読み込みでエラーが発生しました。" & vbCrLf & "読み込みを続行しますか？"}, messages.ToArray())
+        Assert.Equal(1, Answer(Function() Open(alm), messages, "Yes"))
+        Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
+    End Sub
+
+    Private Function Answer(ByVal Action As Func(Of Integer), ByRef Messages As List(Of String), ByVal Reply As String) As Integer
+        Dim result As Integer
+        Messages = Answering(Sub() result = Action(), Reply)
+        Return result
+    End Function
+
+    ''' <summary>A group file written as the given version reads back the same at both ends of the readable range.</summary>
+    <Theory>
+    <InlineData("ProVer2.11.45")>
+    <InlineData("ProVer3.06.21")>
+    Public Sub BothEndsOfTheRangeReadWhatTheirWriterWrote(ByVal Version As String)
+        Drop(CopyAlbum("SampleAlbum"))
+        cPublicVar.m_TargetDataVersion = Version
+        Assert.Equal("変換が完了しました。", Answering(Sub() Form.btnConvert.PerformClick(), "Yes", "OK").Last())
+        Dim alm As String = Path.Combine(WorkFolder, "SampleAlbumver30123", "SampleAlbumver30123.alm")
+        Assert.Equal(Version, File.ReadAllLines(alm, Sjis)(1))
+        Assert.Equal(1, Open(alm))
+        Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
+        Assert.Equal(80.0F, CType(cAlbumObjectDraw.m_colEllipse(0)("1"), cEllipse).PX2)
+    End Sub
+
+    <Fact>
+    Public Sub ASecondAlbumLeavesNothingOfTheFirst()
+        Assert.Equal(1, Open(CopyMultiGroupAlbum()))
+        Dim alm As String = CopyAlbum("SampleAlbum", Target:="Second")
+        Dim alb As String = Path.Combine(Path.GetDirectoryName(alm), "01Sample.alb")
+        File.WriteAllText(alb, File.ReadAllText(alb, Sjis).Replace("(楕円個数)" & vbCrLf & "1", "(楕円個数)" & vbCrLf & "0"), Sjis)
+        Assert.Equal(1, Open(alm))
+        Assert.Equal(0, cAlbumObjectArray.EllipseArray(0, 1))
+        cAlbumMultiShow.AlbumMultiShowSetData(1)
+        Assert.Equal(0, cAlbumObjectArray.EllipseArray(0, 1))
+        Assert.NotEqual("photo2.jpg", cPublicVar.PicArray(1))
     End Sub
 End Class
