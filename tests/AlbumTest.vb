@@ -9,8 +9,9 @@ Public MustInherit Class AlbumTest
 
     Sub New()
         If Not Form.Visible Then Form.Show()
-        Form.OptLater.Checked = True
         Application.DoEvents()
+        Form.OptOlder.Checked = True
+        Form.OptLater.Checked = True
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -34,8 +35,8 @@ Public MustInherit Class AlbumTest
     ''' SampleAlbum as two groups, each in its own folder: 01Sample as it is, 02グループ2 with
     ''' photo2.jpg and no shapes.
     ''' </summary>
-    Protected Function CopyMultiGroupAlbum() As String
-        Dim alm As String = CopyAlbum("SampleAlbum")
+    Protected Function CopyMultiGroupAlbum(Optional ByVal Target As String = Nothing) As String
+        Dim alm As String = CopyAlbum("SampleAlbum", Target:=Target)
         Dim folder As String = Path.GetDirectoryName(alm)
         Dim lines() As String = File.ReadAllLines(alm, Sjis)
         lines(3) = "2"

@@ -1,10 +1,19 @@
 Public Class ConvertTests
     Inherits AlbumTest
 
+    ''' <summary>Drops the ledger on the window and clicks 変換, answering its message boxes.</summary>
+    Private Function Convert(ByVal alm As String, ByVal ParamArray Answers() As String) As List(Of String)
+        Drop(alm)
+        Return Answering(Sub() Form.btnConvert.PerformClick(), Answers)
+    End Function
+
+    Private Function Lines(ByVal ParamArray Parts() As String) As String()
+        Return File.ReadAllLines(Path.Combine(WorkFolder, Path.Combine(Parts)), Sjis)
+    End Function
+
     <Fact>
     Public Sub ConvertsToVer30123AndTheResultReadsBack()
-        Drop(CopyAlbum("SampleAlbum"))
-        Dim messages As List(Of String) = Answering(Sub() Form.btnConvert.PerformClick(), "Yes", "OK")
+        Dim messages As List(Of String) = Convert(CopyAlbum("SampleAlbum"), "Yes", "OK")
         Assert.StartsWith("アルバムデータをver3.01.23形式に変換します。", messages(0))
         Assert.Equal({"変換が完了しました。"}, messages.Skip(1).ToArray())
         Dim folder As String = Path.Combine(WorkFolder, "SampleAlbumver30123")
@@ -12,8 +21,93 @@ Public Class ConvertTests
         Assert.Equal("ProVer3.01.23", File.ReadAllLines(alm, Sjis)(1))
         Assert.True(File.Exists(Path.Combine(folder, "photo1.jpg")))
         Assert.Equal(1, mFileOpen.AlbumFileOpen(alm, folder & "/", ""))
-        cAlbumMultiShow.AlbumMultiShowSetData(0)
         Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
         Assert.Equal(80.0F, CType(cAlbumObjectDraw.m_colEllipse(0)("1"), cEllipse).PX2)
+    End Sub
+
+    ''' <summary>The number of lines after the block label Label up to the next block.</summary>
+    Private Function RecordLength(ByVal Lines() As String, ByVal Label As String) As Integer
+        Dim start As Integer = Array.IndexOf(Lines, Label)
+        Return Array.IndexOf(Lines, "65535", start) - start - 1
+    End Function
+
+    <Fact>
+    Public Sub ConvertsToVer21128LeavingOutWhatItLacks()
+        Dim source() As String = File.ReadAllLines(CopyAlbum("SampleAlbum").Replace("SampleAlbum.alm", "01Sample.alb"), Sjis)
+        Form.OptOlder.Checked = True
+        Assert.Equal("変換が完了しました。", Convert(Path.Combine(WorkFolder, "SampleAlbum", "SampleAlbum.alm"), "Yes", "OK").Last())
+        Dim alb() As String = Lines("SampleAlbumver21128", "01Sample.alb")
+        Assert.Equal("ProVer2.11.28", alb(1))
+        Assert.Equal("ProVer2.11.28", Lines("SampleAlbumver21128", "SampleAlbumver21128.alm")(1))
+        ' The layout's 8 x 14 board list lines and 1920 logo lines, the 撮影日 alpha line and the
+        ' ellipse's alpha fields are left out.
+        Assert.Equal(source.Length - 112 - 1920 - 1 - 3, alb.Length)
+        Assert.Equal(RecordLength(source, "主画像オートシェイプ(楕円)") - 3, RecordLength(alb, "主画像オートシェイプ(楕円)"))
+    End Sub
+
+    <Fact>
+    Public Sub MultiGroupAlbumConvertsIntoOneFolderPerGroup()
+        Assert.Equal("変換が完了しました。", Convert(CopyMultiGroupAlbum(), "Yes", "OK").Last())
+        Assert.Equal("photo1.jpg", Lines("SampleAlbumver30123", "01Sample", "01Sample.alb")(Array.IndexOf(Lines("SampleAlbumver30123", "01Sample", "01Sample.alb"), "写真名") + 1))
+        Assert.Contains("photo2.jpg", Lines("SampleAlbumver30123", "02グループ2", "02グループ2.alb"))
+        Assert.True(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "02グループ2", "photo2.jpg")))
+        Assert.Equal("2", Lines("SampleAlbumver30123", "SampleAlbumver30123.alm")(3))
+    End Sub
+
+    ''' <summary>A template keeps a group for every tab, each in its own folder, with no pictures or shapes.</summary>
+    <Fact>
+    Public Sub TemplateConvertsWithoutPicturesOrShapes()
+        Dim alm As String = CopyAlbum("SampleAlbum")
+        File.Move(alm, alm & "t")
+        File.Move(Path.Combine(WorkFolder, "SampleAlbum", "01Sample.alb"), Path.Combine(WorkFolder, "SampleAlbum", "01Sample.albt"))
+        Assert.Equal("変換が完了しました。", Convert(alm & "t", "Yes", "OK").Last())
+        Assert.Equal("10", Lines("SampleAlbumver30123", "SampleAlbumver30123.almt")(3))
+        Assert.True(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "10グループ10", "10グループ10.albt")))
+        Dim albt() As String = Lines("SampleAlbumver30123", "01Sample", "01Sample.albt")
+        Assert.Equal("", albt(Array.IndexOf(albt, "写真名") + 1))
+        Assert.Equal("0", albt(Array.IndexOf(albt, "主画像オートシェイプ(楕円個数)") + 1))
+        Assert.False(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "01Sample", "photo1.jpg")))
+    End Sub
+
+    <Fact>
+    Public Sub NoOnTheConfirmationWritesNothing()
+        Assert.Single(Convert(CopyAlbum("SampleAlbum"), "No"))
+        Assert.False(Directory.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123")))
+    End Sub
+
+    <Fact>
+    Public Sub ASourceThatCannotBeReadIsReportedAndLeavesNoFolder()
+        Dim alm As String = CopyAlbum("SampleAlbum")
+        Dim alb As String = Path.Combine(Path.GetDirectoryName(alm), "01Sample.alb")
+        File.WriteAllText(alb, File.ReadAllText(alb, Sjis).Replace("タイトル部分書式", "タイトル部分様式"), Sjis)
+        Assert.Equal("変換元のアルバムデータの読み込みに失敗しました。", Convert(alm, "Yes", "No", "OK").Last())
+        Assert.False(Directory.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123")))
+    End Sub
+
+    <Fact>
+    Public Sub AnExistingOutputFolderIsReplaced()
+        Directory.CreateDirectory(Path.Combine(WorkFolder, "SampleAlbumver30123"))
+        File.WriteAllText(Path.Combine(WorkFolder, "SampleAlbumver30123", "old.txt"), "")
+        Assert.Equal("変換が完了しました。", Convert(CopyAlbum("SampleAlbum"), "Yes", "OK").Last())
+        Assert.False(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "old.txt")))
+        Assert.True(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "01Sample.alb")))
+    End Sub
+
+    <Fact>
+    Public Sub CancelOnTheProgressWindowStopsTheCopy()
+        Drop(CopyAlbum("SampleAlbum"))
+        Dim messages As List(Of String) = Nothing
+        WhileShown(Sub() messages = Answering(Sub() Form.btnConvert.PerformClick(), "Yes", "OK"), "frmPicStatus", Sub(f) CType(f, frmPicStatus).btnCancel.PerformClick())
+        Assert.Contains("アルバムデータの変換がキャンセルされました。", messages)
+    End Sub
+
+    <Fact>
+    Public Sub ASecondAlbumConvertsAsTheFirstTimeDid()
+        Dim alm As String = CopyAlbum("SampleAlbum")
+        Convert(alm, "Yes", "OK")
+        Dim first() As String = Lines("SampleAlbumver30123", "01Sample.alb")
+        Convert(CopyMultiGroupAlbum("Multi"), "Yes", "OK")
+        Convert(alm, "Yes", "OK")
+        Assert.Equal(first, Lines("SampleAlbumver30123", "01Sample.alb"))
     End Sub
 End Class
