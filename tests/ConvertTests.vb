@@ -13,16 +13,17 @@ Public Class ConvertTests
 
     <Fact>
     Public Sub ConvertsToVer30123AndTheResultReadsBack()
-        Dim messages As List(Of String) = Convert(CopyAlbum("SampleAlbum"), "Yes", "OK")
+        Dim source() As String = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(CopyAlbum("RichAlbum")), "01Site.alb"), Sjis)
+        Dim messages As List(Of String) = Convert(Path.Combine(WorkFolder, "RichAlbum", "RichAlbum.alm"), "Yes", "OK")
         Assert.StartsWith("アルバムデータをver3.01.23形式に変換します。", messages(0))
         Assert.Equal({"変換が完了しました。"}, messages.Skip(1).ToArray())
-        Dim folder As String = Path.Combine(WorkFolder, "SampleAlbumver30123")
-        Dim alm As String = Path.Combine(folder, "SampleAlbumver30123.alm")
-        Assert.Equal("ProVer3.01.23", File.ReadAllLines(alm, Sjis)(1))
-        Assert.True(File.Exists(Path.Combine(folder, "photo1.jpg")))
-        Assert.Equal(1, mFileOpen.AlbumFileOpen(alm, folder & "/", ""))
-        Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
-        Assert.Equal(80.0F, CType(cAlbumObjectDraw.m_colEllipse(0)("1"), cEllipse).PX2)
+        Assert.Equal("ProVer3.01.23", Lines("RichAlbumver30123", "RichAlbumver30123.alm")(1))
+        Assert.Equal(source, Lines("RichAlbumver30123", "01Site.alb"))
+        For Each copied As String In {"photo1.jpg", "photo2.jpg", "clipboard/clip1.bmp", "illust/sketch1.bmp"}
+            Assert.True(File.Exists(Path.Combine(WorkFolder, "RichAlbumver30123", copied)), copied)
+        Next
+        Dim folder As String = Path.Combine(WorkFolder, "RichAlbumver30123") & "/"
+        Assert.Equal(1, mFileOpen.AlbumFileOpen(folder & "RichAlbumver30123.alm", folder, ""))
     End Sub
 
     ''' <summary>The number of lines after the block label Label up to the next block.</summary>
@@ -33,16 +34,25 @@ Public Class ConvertTests
 
     <Fact>
     Public Sub ConvertsToVer21128LeavingOutWhatItLacks()
-        Dim source() As String = File.ReadAllLines(CopyAlbum("SampleAlbum").Replace("SampleAlbum.alm", "01Sample.alb"), Sjis)
+        Dim source() As String = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(CopyAlbum("RichAlbum")), "01Site.alb"), Sjis)
         Form.OptOlder.Checked = True
-        Assert.Equal("変換が完了しました。", Convert(Path.Combine(WorkFolder, "SampleAlbum", "SampleAlbum.alm"), "Yes", "OK").Last())
-        Dim alb() As String = Lines("SampleAlbumver21128", "01Sample.alb")
-        Assert.Equal("ProVer2.11.28", alb(1))
-        Assert.Equal("ProVer2.11.28", Lines("SampleAlbumver21128", "SampleAlbumver21128.alm")(1))
-        ' The layout's 8 x 14 board list lines and 1920 logo lines, the 撮影日 alpha line and the
-        ' ellipse's alpha fields are left out.
-        Assert.Equal(source.Length - 112 - 1920 - 1 - 3, alb.Length)
+        Assert.Equal("変換が完了しました。", Convert(Path.Combine(WorkFolder, "RichAlbum", "RichAlbum.alm"), "Yes", "OK").Last())
+        Dim alb() As String = Lines("RichAlbumver21128", "01Site.alb")
+        Assert.Equal({"ProVer2.11.28", "ProVer2.11.28"}, {alb(1), Lines("RichAlbumver21128", "RichAlbumver21128.alm")(1)})
+        ' The layout loses its 8 x 14 board list lines and 1920 logo lines, 撮影日 its alpha line,
+        ' and the shapes their alpha and rotation fields.
+        Assert.Equal(RecordLength(source, "レイアウト構造体設定") - 112 - 1920, RecordLength(alb, "レイアウト構造体設定"))
+        Assert.Equal(RecordLength(source, "撮影日設定") - 1, RecordLength(alb, "撮影日設定"))
+        Assert.Equal(RecordLength(source, "主画像オートシェイプ(矩形)") - 4, RecordLength(alb, "主画像オートシェイプ(矩形)"))
         Assert.Equal(RecordLength(source, "主画像オートシェイプ(楕円)") - 3, RecordLength(alb, "主画像オートシェイプ(楕円)"))
+        Assert.Equal(RecordLength(source, "主画像オートシェイプ(横テキストボックス)") - 2, RecordLength(alb, "主画像オートシェイプ(横テキストボックス)"))
+        ' The blackboard clip on the sketch goes with the shapes that make up its board; the
+        ' photo's clip stays.
+        Assert.Equal("0", alb(Array.IndexOf(alb, "豆図オートシェイプ(画像個数)") + 1))
+        Assert.Equal("0", alb(Array.IndexOf(alb, "豆図オートシェイプ(矩形個数)") + 1))
+        Assert.DoesNotContain("豆図オートシェイプ(画像)", alb)
+        Assert.Contains("主画像オートシェイプ(画像)", alb)
+        Assert.Equal(source.Where(Function(l) l = "主画像オートシェイプ(直線)").Count, alb.Where(Function(l) l = "主画像オートシェイプ(直線)").Count)
     End Sub
 
     <Fact>

@@ -7,12 +7,21 @@ Public Class ReadTests
 
     <Fact>
     Public Sub OneGroupAlbumIsReadWhole()
-        Assert.Equal(1, Open(CopyAlbum("SampleAlbum")))
+        Assert.Equal(1, Open(CopyAlbum("RichAlbum")))
         cAlbumMultiShow.AlbumMultiShowSetData(0)
-        Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
-        Assert.Equal(1, cAlbumObjectArray.LineArray(0, 1))
-        Assert.Equal(1, cAlbumObjectArray.EllipseArray(0, 1))
-        Assert.Equal(80.0F, CType(cAlbumObjectDraw.m_colEllipse(0)("1"), cEllipse).PX2)
+        Assert.Equal({Nothing, "photo1.jpg", "photo2.jpg"}, cPublicVar.PicArray)
+        Assert.Equal({Nothing, "着工前", "完成"}, cPublicVar.TitleArray)
+        Assert.Equal("北側より撮影" & vbCrLf & "2024年4月1日", cPublicVar.CommentArray(1))
+        Assert.Equal({"現場A 工事写真", "株式会社サンプル建設"}, {cPublicVar.HeaderArray(1), cPublicVar.FooterArray(1)})
+        Assert.Equal({"sketch1.bmp", "True"}, {cPublicVar.MamezuPicArray(1), cPublicVar.MamezuShowArray(1).ToString})
+        For Each count(,) As Integer In {YokoTextBoxArray, TateTextBoxArray, ArrowArray, EllipseArray, RectArray, LineArray, BracketsArray, CurlyBraceArray, LeftBracketArray, ClipPicArray, LineBalloonArray, PolygonArray, PoleArray, GroupArray, MeasureArray, LeadArray, AddLineArray}
+            Assert.Equal(1, count(0, 1))
+        Next
+        Assert.Equal("完成箇所", CType(m_colRect(0)("1001"), cRect).strText)
+        Assert.Equal(3, CType(m_colPolygon(0)("1"), cPolygon).NumPoint)
+        Dim board As cBKBoard = CType(m_colClipPic(1)("1"), cClipPic).m_cBKBoard
+        Assert.Equal({"サンプル工事", "2"}, {board.RowContents1(0), board.MemberNum})
+        Assert.Equal("工事名 サンプル工事", CType(m_colYokoTextBox(1)("1"), cTextBox).strText)
     End Sub
 
     <Fact>
