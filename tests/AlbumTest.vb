@@ -31,6 +31,14 @@ Public MustInherit Class AlbumTest
         Return alm
     End Function
 
+    ''' <summary>SampleAlbum with the label of block BlockName misspelt in its group file.</summary>
+    Protected Function CopyDamagedAlbum(ByVal BlockName As String) As String
+        Dim alm As String = CopyAlbum("SampleAlbum")
+        Dim alb As String = Path.Combine(Path.GetDirectoryName(alm), "01Sample.alb")
+        File.WriteAllText(alb, File.ReadAllText(alb, Sjis).Replace(BlockName, BlockName.Replace("書式", "様式")), Sjis)
+        Return alm
+    End Function
+
     ''' <summary>
     ''' SampleAlbum as two groups, each in its own folder: 01Sample as it is, 02グループ2 with
     ''' photo2.jpg and no shapes.

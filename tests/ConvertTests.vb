@@ -87,9 +87,7 @@ Public Class ConvertTests
 
     <Fact>
     Public Sub ASourceThatCannotBeReadIsReportedAndLeavesNoFolder()
-        Dim alm As String = CopyAlbum("SampleAlbum")
-        Dim alb As String = Path.Combine(Path.GetDirectoryName(alm), "01Sample.alb")
-        File.WriteAllText(alb, File.ReadAllText(alb, Sjis).Replace("タイトル部分書式", "タイトル部分様式"), Sjis)
+        Dim alm As String = CopyDamagedAlbum("タイトル部分書式")
         Assert.Equal("変換元のアルバムデータの読み込みに失敗しました。", Convert(alm, "Yes", "No", "OK").Last())
         Assert.False(Directory.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123")))
     End Sub

@@ -45,9 +45,7 @@ Public Class ReadTests
 
     <Fact>
     Public Sub ADamagedBlockAsksWhetherToGoOn()
-        Dim alm As String = CopyAlbum("SampleAlbum")
-        Dim alb As String = Path.Combine(Path.GetDirectoryName(alm), "01Sample.alb")
-        File.WriteAllText(alb, File.ReadAllText(alb, Sjis).Replace("コメント部分書式", "コメント部分様式"), Sjis)
+        Dim alm As String = CopyDamagedAlbum("コメント部分書式")
         Dim messages As List(Of String) = Nothing
         Assert.Equal(0, Answer(Function() Open(alm), messages, "No"))
         Assert.Equal({"コメント部分書式ブロック読み込みでエラーが発生しました。" & vbCrLf & "読み込みを続行しますか？"}, messages.ToArray())
