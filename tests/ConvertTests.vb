@@ -106,7 +106,8 @@ Public Class ConvertTests
         Drop(CopyAlbum("SampleAlbum"))
         Dim messages As List(Of String) = Nothing
         WhileShown(Sub() messages = Answering(Sub() Form.btnConvert.PerformClick(), "Yes", "OK"), "frmPicStatus", Sub(f) CType(f, frmPicStatus).btnCancel.PerformClick())
-        Assert.Contains("アルバムデータの変換がキャンセルされました。", messages)
+        Assert.Equal("アルバムデータの変換がキャンセルされました。", messages.Last())
+        Assert.False(Directory.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123")))
     End Sub
 
     <Fact>
