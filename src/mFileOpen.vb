@@ -1082,7 +1082,7 @@ Partial Module mFileOpen
 		Do
 			If FlagArrayList Then strLine = GetAlbumData(k + i) Else strLine = strXData(k + i)
 			If i >= 1 Then
-				If strLine = "###############" Then Exit Do
+				If strLine = strSeparatorNew Then Exit Do
 				str = str & vbCrLf & strLine
 			Else
 				str = strLine
