@@ -218,8 +218,6 @@ Partial Module mFileOpen
 		'------------------------------------------------
 		
 		Dim CreatorName As String = String.Empty 'mCreatorName 共通データに作成者情報はない 03.01.21
-		Dim fn As Integer
-		
 		Dim Kaku As String
 		
 		Kaku = GetKAKUTYOSI(tmpAlbumPath)
@@ -231,16 +229,14 @@ Partial Module mFileOpen
 		' comparing.
 		If Kaku.Equals(".alm".ToUpper) Or Kaku.Equals(".alb".ToUpper) Or Kaku.Equals(".almt".ToUpper) Or Kaku.Equals(".albt".ToUpper) Then
 			Try
-				fn = FreeFile()
 				' ファイルのオープン(
-				Dim sr As New StreamReader(tmpAlbumPath, System.Text.Encoding.GetEncoding("shift_jis"))
-				' フォルダ名より読み込み
-				CreatorName = sr.ReadLine()
-				' バージョン情報
-				VerName = sr.ReadLine()
-				sr.Close()
+				Using sr As New StreamReader(tmpAlbumPath, System.Text.Encoding.GetEncoding("shift_jis"))
+					' フォルダ名より読み込み
+					CreatorName = sr.ReadLine()
+					' バージョン情報
+					VerName = sr.ReadLine()
+				End Using
 			Catch ex As Exception
-				FileClose(fn)
 				' 読み込み中フラグを戻す
 				m_FlagReadAlbumDataBusy = False
 				Return 0
@@ -987,33 +983,15 @@ Partial Module mFileOpen
 		'2001/7/11
 		'***********************************
 		
-		Dim iRecordMax As Integer
-		
-		Dim LoopNum As Integer
 		Dim AutoShapeInfoStr As String 'オートシェイプ情報格納ｴﾘｱの文字列を格納
 		
-		iRecordMax = m_strXDataArrayList.Count - 1
-		
-		LoopNum = StartIndex
 		If Index = 0 Then
 			AutoShapeInfoStr = "主画像オートシェイプ" & "(" & strData & ")"
 		Else
 			AutoShapeInfoStr = "豆図オートシェイプ" & "(" & strData & ")"
 		End If
 		
-		Try
-			Do
-				'漢字2個チェックのため小文字にして比較
-				If GetAlbumData(LoopNum) = HeaderMarker.ToString AndAlso GetAlbumData(LoopNum + 1).ToLower = AutoShapeInfoStr.ToLower Then
-					StartIndex = LoopNum + 2
-					Return LoopNum + 2
-				End If
-				LoopNum = LoopNum + 1
-			Loop While LoopNum <= iRecordMax - 1
-			Return -1
-		Catch
-			Return -1
-		End Try
+		Return GetStartIndex(StartIndex, AutoShapeInfoStr)
 	End Function
 	
 	Public Function GetKAKUTYOSI(ByVal strFilePath As String) As String
@@ -1056,6 +1034,7 @@ Partial Module mFileOpen
 		Dim LoopNum As Integer
 		
 		For LoopNum = StartIndex To m_strXDataArrayList.Count - 2
+			'漢字2個チェックのため小文字にして比較
 			If GetAlbumData(LoopNum) = HeaderMarker.ToString AndAlso GetAlbumData(LoopNum + 1).ToLower = strBlockName.ToLower Then
 				StartIndex = LoopNum + 2
 				Return LoopNum + 2
