@@ -154,8 +154,8 @@ Partial Module cAlbumMultiShow
 
         Dim tmpIndex As Integer
 
-        ' tmpIndex keeps the unmapped value because GetAlbumTotalpageNum maps its argument with
-        ' GetAlbumIndex itself.
+        ' tmpIndex keeps the unmapped value because GetAlbumTotalpageNum and GetAlbumAddKosu map
+        ' their argument with GetAlbumIndex themselves.
         tmpIndex = Index
 		
 		'アルバムページではpicの総数は取得できない。
@@ -205,7 +205,7 @@ Partial Module cAlbumMultiShow
         ' picture 15, the total is 10 and tmpPageNum is 3. If page 3 holds 6, the total becomes 16
         ' and the result is 3.
         If i > GetAlbumTotalpageNum(tmpIndex) Then
-            tmpAddKosu = GetAlbumAddKosu(Index, tmpPageNum)
+            tmpAddKosu = GetAlbumAddKosu(tmpIndex, tmpPageNum)
 
             tmpSum = tmpSum + tmpAddKosu
             ' This loop ends only if tmpAddKosu is positive.

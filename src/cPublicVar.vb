@@ -909,8 +909,12 @@ Module cPublicVar
                 restNum -= kosu
             End If
         Next
-        ' For a picture beyond every counted page, this is the count left after subtracting all of
-        ' them, with no split over further pages. Picture 13 in the example returns 3.
+        ' For a picture beyond every counted page, the count left is split over further pages sized
+        ' as GetPicPageNum sizes them. Picture 13 in the example returns 3, and picture 16 returns 2.
+        If i > m_TotalpageNum Then
+            kosu = GetAddKosu(i)
+            restNum = (restNum - 1) Mod kosu + 1
+        End If
         picPos = restNum
         Return picPos
     End Function
@@ -1017,13 +1021,15 @@ Module cPublicVar
         Dim hBrush, hFont, hOldBrush, hOldFont, hOldPen, hPen, percent, textX, textY, hdc, picHeight As Integer
         Dim picWidth As Integer = pic.Width
         picHeight = pic.Height
-        ' The fraction is scaled by m_ExcelSPratio (100) and rounded. For example, 0.456 gives
-        ' CInt(46.1) = 46.
-        percent = CInt(m_ExcelSPratio * sngPercent + 0.5)
+        ' The fraction is scaled by m_ExcelSPratio (100) and rounded by CInt. For example, 0.456
+        ' gives CInt(45.6) = 46.
+        percent = CInt(m_ExcelSPratio * sngPercent)
         ' Side effect: the rounded figure is stored on the default instance of frmPicStatus.
         My.Forms.frmPicStatus.emPercent = percent
         Dim strPercent As String = percent.ToString() & "%"
-        Dim textSize As SizeF = gr.MeasureString(strPercent, New Font("ＭＳ Ｐゴシック", 9))
+        Dim measureFont As New Font("ＭＳ Ｐゴシック", 9)
+        Dim textSize As SizeF = gr.MeasureString(strPercent, measureFont)
+        measureFont.Dispose()
         ' Centring uses the GDI+ measurement of a 9-point font, but the text is drawn below with a
         ' GDI font sized from CPointToPixelY. The text is centred only while the two sizes agree.
         textX = CInt((picWidth - textSize.Width) / 2)
@@ -1084,6 +1090,7 @@ Module cPublicVar
             cAPIFunctions.DeleteObject(hPen)
         End If
         gr.ReleaseHdc()
+        gr.Dispose()
     End Sub
 
     ''' <summary>

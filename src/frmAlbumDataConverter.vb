@@ -275,9 +275,13 @@ Public Class frmAlbumDataConverter
 
         With btn
             If CType(sender, Button).Enabled Then
-                e.Graphics.DrawImage(My.Resources.iConverticon3232a, 5, CInt((.ClientRectangle.Height - My.Resources.iConverticon3232a.Height) / 2))
+                Using icon As Bitmap = My.Resources.iConverticon3232a
+                    e.Graphics.DrawImage(icon, 5, CInt((.ClientRectangle.Height - icon.Height) / 2))
+                End Using
             Else
-                e.Graphics.DrawImage(My.Resources.iConverticon3232a退色, 5, CInt((.ClientRectangle.Height - My.Resources.iConverticon3232a退色.Height) / 2))
+                Using icon As Bitmap = My.Resources.iConverticon3232a退色
+                    e.Graphics.DrawImage(icon, 5, CInt((.ClientRectangle.Height - icon.Height) / 2))
+                End Using
             End If
         End With
 
@@ -326,6 +330,9 @@ Public Class frmAlbumDataConverter
             'ver3以降のバージョンの場合は、失われるデータの情報をセットする。
             ShowLosingData()
 
+        Else
+            lblOrgAlbumPath.Text = emstrFilePath
+            btnConvert.Enabled = False
         End If
 
     End Sub

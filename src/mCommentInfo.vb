@@ -894,7 +894,7 @@ Module mCommentInfo
 				ArrayNum = cPublicVar.GetUbound(emUnGroupObjectArray, 0)
 				If ArrayNum > 0 Then
 					For j = ArrayIndex To ArrayNum - 1
-						emUnGroupObjectArray(i) = emUnGroupObjectArray(j + 1)
+						emUnGroupObjectArray(j) = emUnGroupObjectArray(j + 1)
 					Next j
 					ReDim Preserve emUnGroupObjectArray(ArrayNum - 1)
 				Else
@@ -1575,6 +1575,7 @@ Module mCommentInfo
 		For j = 0 To cPublicVar.GetUbound(m_FlagMeasureSelected, 0)
 			If m_FlagMeasureSelected(j) = True Then
 				iCount = iCount + 1
+				MeasureIndex = j + 1
 			End If
 		Next j
 

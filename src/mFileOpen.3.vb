@@ -432,6 +432,8 @@ Partial Module mFileOpen
                 Start = Start + 1
                 strMargin = GetAlbumData(Start)
                 Start = Start + 1
+                PrinterDeviceName = strHard
+                UserPaperPrinterDeviceName = strMargin
             Else
                 UserPaperPrinterDeviceName = String.Empty
                 m_UserPaperName = String.Empty

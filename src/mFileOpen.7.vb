@@ -22,10 +22,10 @@ Partial Module mFileOpen
             TmpXData = CType(m_strXDataArrayList.ToArray(GetType(String)), String())
         End If
 
-        ' This is a plain string comparison of the lowered names, character by character, not a
-        ' numeric version compare. "prover2.10.00" sorts after "prover2.03.18" because '1' is
-        ' greater than '0'. The result picks 10 layouts (0 to 9) or 4 layouts (0 to 3).
-        If VerName.ToLower >= "ProVer2.03.18".ToLower Then
+        ' IsVersionNameOver compares the numbers of both the "Ver" and the "ProVer" names, so an
+        ' older "Ver" name stays below ProVer2.03.18. The result picks 10 layouts (0 to 9) or 4
+        ' layouts (0 to 3).
+        If IsVersionNameOver(VerName, "ProVer2.03.18", String.Empty) Then
             iCount = 9
         Else
             iCount = 3

@@ -371,9 +371,8 @@ Partial Module mFileOpen
 		End If
 		
 		Dim FileCurrentItemKosu As Integer
-		' This is a plain string comparison, so it orders versions correctly only while each part
-		' keeps the same digit count, as in "prover2.03.18" against "prover2.10.22".
-		If VerName.ToLower >= "ProVer2.03.18".ToLower Then
+		' IsVersionNameOver orders the older "Ver" names below the "ProVer" names.
+		If IsVersionNameOver(VerName, "ProVer2.03.18", String.Empty) Then
 			' ver3.3からは必ずset_Default()が実行される
 			FileCurrentItemKosu = 9
 		Else
@@ -503,7 +502,10 @@ Partial Module mFileOpen
 			
 			Try
 				' ブロックの読み込み
-				If ReadBlock(ReadKosu, False, Flag初期入力設定, Flagページ番号設定, VerName, False, FileCurrentItemKosu, True, False) = False Then Return 0
+				If ReadBlock(ReadKosu, False, Flag初期入力設定, Flagページ番号設定, VerName, False, FileCurrentItemKosu, True, False) = False Then
+					m_FlagAlbumDataGroupReading = False
+					Return 0
+				End If
 				If Flagページ番号設定 = False Then Call Defaultページ番号設定()
 				If Flag初期入力設定 = False Then Call Default初期入力設定()
 				
@@ -536,6 +538,7 @@ Partial Module mFileOpen
 				MessageBox.Show(ex.Message, "アルバムデータコンバータ", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 				cPublicVar.m_FlagDraw = False
 				frmAlbumDataConverter.Cursor = Cursors.Default
+				m_FlagAlbumDataGroupReading = False
 				Return 0
 			End Try
 			

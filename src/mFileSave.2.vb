@@ -122,7 +122,8 @@ Partial Module mFileSave
                 Return False
             End Try
         Else
-            Return True
+            ' A plain file already holds the name, so no folder can be made there.
+            Return False
         End If
 
         Return False
@@ -584,9 +585,9 @@ errExit:
 
         For i As Integer = 0 To cPublicVar.GetUbound(dirEntries, 0)
             strKakutyousi = GetKAKUTYOSI(dirEntries(i))
-            ' The cases are upper-case, so matching depends on the form GetKAKUTYOSI returns.
+            ' The cases are upper-case with a leading dot, the form GetKAKUTYOSI returns.
             Select Case strKakutyousi
-                Case ".ALM", ".ALB", ".ALMT", "ALBT", ".JPG", "JPEG", ".BMP", ".GIF", "TIF", "TIFF", ".PNG", ".PHM"
+                Case ".ALM", ".ALB", ".ALMT", ".ALBT", ".JPG", ".JPEG", ".BMP", ".GIF", ".TIF", ".TIFF", ".PNG", ".PHM"
                     Continue For
                 Case ".DAT"
                     Dim FileName As String = System.IO.Path.GetFileName(dirEntries(i))

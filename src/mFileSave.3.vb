@@ -845,11 +845,11 @@ CANCELPROCESS:
 				If My.Computer.FileSystem.DirectoryExists(cPublicVar.m_AlbumDataFolderPath) Then
 					'****copy user defined folder
 					If intAlbumCount > 1 Then
-						MoveOrCopyUserFolder(cPublicVar.m_AlbumDataFolderPath & cPublicVar.m_strPathSeparatorChar & strAlbumFoulder, tmpAlbumFolderPath, intCopyMode)
+						MoveOrCopyUserFolder(cPublicVar.m_AlbumDataParentFolderPath & strAlbumFoulder, tmpAlbumFolderPath, intCopyMode)
 					End If
 
 					'****copy user file ,player description file first
-					MoveOrCopyUserFile(cPublicVar.m_AlbumDataFolderPath & cPublicVar.m_strPathSeparatorChar & strAlbumFoulder, tmpAlbumFolderPath, Path.GetFileName(tAlbumpath), intCopyMode)
+					MoveOrCopyUserFile(cPublicVar.m_AlbumDataParentFolderPath & strAlbumFoulder, tmpAlbumFolderPath, Path.GetFileName(tAlbumpath), intCopyMode)
 				End If
 				'***** backup lastest picture infomation to the folder
 
@@ -892,6 +892,7 @@ CANCELPROCESS:
 ' This path shows no message of its own; any message was shown before the jump.
 ERRORPROCESS:
 			frmAlbumDataConverter.Cursor = Cursors.Default
+			cAlbumMultiShow.AlbumMultiShowSetData(cAlbumMultiShow.m_AlbumTabIndex)
 			If cPublicVar.IsFormShown("frmPicStatus") Then
 				frmPicStatus.Close()
 			End If
@@ -904,7 +905,7 @@ ERRORPROCESS:
 			End If
 			Return 2
 		Catch ex As Exception
-			' Unlike ERRORPROCESS, this path reloads the current tab's data and shows a message.
+			' Like ERRORPROCESS, this path reloads the current tab's data; it also shows a message.
 			' tmpAlbumPath may by now hold the failing group file's path rather than the index
 			' path.
 			frmAlbumDataConverter.Cursor = Cursors.Default

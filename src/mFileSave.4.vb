@@ -196,11 +196,11 @@ Partial Module mFileSave
     ''' Returns the first path in files that is a .JPG or .JPEG with the same name (ignoring case),
     ''' the same size and a last write time within one second. Otherwise it returns String.Empty.
     ''' </summary>
-    Private Function IsSameJPGFile(ByVal files() As String, ByVal SrcFileName As String, ByVal SrcFileSize As Single, ByVal SrcLastModifiedTime As Date) As String
+    Private Function IsSameJPGFile(ByVal files() As String, ByVal SrcFileName As String, ByVal SrcFileSize As Long, ByVal SrcLastModifiedTime As Date) As String
         Dim i As Integer
         Dim strFileExt As String
         Dim strFileName As String
-        Dim tmpFileSize As Single
+        Dim tmpFileSize As Long
         Dim tmpLastModifiedTime As Date
         
         Dim tmpFileInfo As System.IO.FileInfo
@@ -211,8 +211,7 @@ Partial Module mFileSave
                 If SrcFileName.ToLower = strFileName.ToLower Then
                     tmpFileInfo = New System.IO.FileInfo(files(i))
                     tmpFileSize = tmpFileInfo.Length
-                    ' Sizes are compared as printed Single values, which are exact only up to
-                    ' 16,777,216. Larger sizes that differ slightly can print alike.
+                    ' Sizes are compared as printed whole byte counts.
                     If SrcFileSize.ToString = tmpFileSize.ToString Then
                         tmpLastModifiedTime = System.IO.File.GetLastWriteTime(files(i))
                         If Math.Abs((SrcLastModifiedTime - tmpLastModifiedTime).TotalSeconds) < 1.0# Then

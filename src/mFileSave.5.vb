@@ -276,6 +276,7 @@ Partial Module mFileSave
             rt.Dispose()
             Return strText
         End If
+        rt.Dispose()
         Return strText
     End Function
     ''' <summary>

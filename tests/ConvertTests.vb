@@ -18,6 +18,7 @@ Public Class ConvertTests
         Assert.StartsWith("アルバムデータをver3.01.23形式に変換します。", messages(0))
         Assert.Equal({"変換が完了しました。"}, messages.Skip(1).ToArray())
         Assert.Equal("ProVer3.01.23", Lines("RichAlbumver30123", "RichAlbumver30123.alm")(1))
+        ' Its paper is user-defined, so this includes the paper's printer names.
         Assert.Equal(source, Lines("RichAlbumver30123", "01Site.alb"))
         For Each copied As String In {"photo1.jpg", "photo2.jpg", "clipboard/clip1.bmp", "illust/sketch1.bmp"}
             Assert.True(File.Exists(Path.Combine(WorkFolder, "RichAlbumver30123", copied)), copied)
@@ -57,7 +58,16 @@ Public Class ConvertTests
 
     <Fact>
     Public Sub MultiGroupAlbumConvertsIntoOneFolderPerGroup()
-        Assert.Equal("変換が完了しました。", Convert(CopyMultiGroupAlbum(), "Yes", "OK").Last())
+        Dim alm As String = CopyMultiGroupAlbum()
+        Dim group As String = Path.Combine(WorkFolder, "SampleAlbum", "01Sample")
+        Directory.CreateDirectory(Path.Combine(group, "docs"))
+        File.WriteAllText(Path.Combine(group, "memo.txt"), "")
+        File.WriteAllText(Path.Combine(group, "extra.tif"), "")
+        Assert.Equal("変換が完了しました。", Convert(alm, "Yes", "OK").Last())
+        ' A group's own files and folders go with it; picture files it does not list do not.
+        Assert.True(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "01Sample", "memo.txt")))
+        Assert.True(Directory.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "01Sample", "docs")))
+        Assert.False(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "01Sample", "extra.tif")))
         Assert.Equal("photo1.jpg", Lines("SampleAlbumver30123", "01Sample", "01Sample.alb")(Array.IndexOf(Lines("SampleAlbumver30123", "01Sample", "01Sample.alb"), "写真名") + 1))
         Assert.Contains("photo2.jpg", Lines("SampleAlbumver30123", "02グループ2", "02グループ2.alb"))
         Assert.True(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "02グループ2", "photo2.jpg")))
@@ -99,6 +109,15 @@ Public Class ConvertTests
         Assert.Equal("変換が完了しました。", Convert(CopyAlbum("SampleAlbum"), "Yes", "OK").Last())
         Assert.False(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "old.txt")))
         Assert.True(File.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123", "01Sample.alb")))
+    End Sub
+
+    <Fact>
+    Public Sub YesToAMissingPictureStopsAndReloadsTheShownGroup()
+        Dim alm As String = CopyMultiGroupAlbum()
+        File.Delete(Path.Combine(WorkFolder, "SampleAlbum", "02グループ2", "photo2.jpg"))
+        Assert.Equal("""グループ2""で1枚の写真が保存できませんでした。", Convert(alm, "Yes").Last())
+        Assert.False(Directory.Exists(Path.Combine(WorkFolder, "SampleAlbumver30123")))
+        Assert.Equal("photo1.jpg", cPublicVar.PicArray(1))
     End Sub
 
     <Fact>

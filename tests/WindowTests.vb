@@ -41,6 +41,10 @@ Public Class WindowTests
         Assert.Equal("3.01.23", Form.lblOrgAlbumVersion.Text)
         Assert.True(Form.btnConvert.Enabled)
         Assert.Equal("・オートシェイプ背景色の透明設定の拡張" & vbCrLf & "・オートシェイプの回転設定" & vbCrLf & "・ロゴマーク設定" & vbCrLf & "・電子黒板情報(豆図に表示した場合のみ)" & vbCrLf, Form.lblLosingData.Text)
+        ' Browsing again and cancelling leaves no album to convert.
+        WhileShown(Sub() Form.btnRef.PerformClick(), "DialogForm", Sub(f) f.CancelButton.PerformClick())
+        Assert.Equal("", Form.lblOrgAlbumPath.Text)
+        Assert.False(Form.btnConvert.Enabled)
     End Sub
 
     <Fact>
