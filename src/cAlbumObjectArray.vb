@@ -26,6 +26,27 @@ Module cAlbumObjectArray
     Public LeadArray(,) As Integer
     Public AddLineArray(,) As Integer
 
+    ''' <summary>Sizes every count array to sets 0 and 1 by slots 0 to TotalKosu, all counts 0.</summary>
+    Public Sub ResetObjectCountArrays(ByVal TotalKosu As Integer)
+        ReDim YokoTextBoxArray(1, TotalKosu)
+        ReDim TateTextBoxArray(1, TotalKosu)
+        ReDim ArrowArray(1, TotalKosu)
+        ReDim EllipseArray(1, TotalKosu)
+        ReDim RectArray(1, TotalKosu)
+        ReDim LineArray(1, TotalKosu)
+        ReDim BracketsArray(1, TotalKosu)
+        ReDim CurlyBraceArray(1, TotalKosu)
+        ReDim LeftBracketArray(1, TotalKosu)
+        ReDim ClipPicArray(1, TotalKosu)
+        ReDim LineBalloonArray(1, TotalKosu)
+        ReDim PolygonArray(1, TotalKosu)
+        ReDim PoleArray(1, TotalKosu)
+        ReDim GroupArray(1, TotalKosu)
+        ReDim MeasureArray(1, TotalKosu)    'V1.23.00
+        ReDim LeadArray(1, TotalKosu)
+        ReDim AddLineArray(1, TotalKosu)
+    End Sub
+
     Public Sub cTextBoxCopy(ByVal Src As cTextBox, ByVal Dest As cTextBox)
         CopyObject(Src, Dest)
     End Sub

@@ -398,23 +398,7 @@ errExit:
 
         ' ReDim without Preserve discards every shape, and each array gets 2 x (TotalKosu + 1)
         ' slots.
-        ReDim YokoTextBoxArray(1, TotalKosu)
-        ReDim TateTextBoxArray(1, TotalKosu)
-        ReDim ArrowArray(1, TotalKosu)
-        ReDim EllipseArray(1, TotalKosu)
-        ReDim RectArray(1, TotalKosu)
-        ReDim LineArray(1, TotalKosu)
-        ReDim BracketsArray(1, TotalKosu)
-        ReDim CurlyBraceArray(1, TotalKosu)
-        ReDim LeftBracketArray(1, TotalKosu)
-        ReDim ClipPicArray(1, TotalKosu)
-        ReDim LineBalloonArray(1, TotalKosu)
-        ReDim PolygonArray(1, TotalKosu)
-        ReDim PoleArray(1, TotalKosu)
-        ReDim GroupArray(1, TotalKosu)
-        ReDim MeasureArray(1, TotalKosu)    'V1.23.00
-        ReDim LeadArray(1, TotalKosu)
-        ReDim AddLineArray(1, TotalKosu)
+        ResetObjectCountArrays(TotalKosu)
 
         ReDim m_PicSizeRates(TotalKosu)
         ReDim m_AlbumPicInfo(TotalKosu)
