@@ -1,0 +1,618 @@
+Option Strict Off
+Option Explicit On
+Imports Microsoft.VisualBasic.FileIO
+
+Partial Module mFileSave
+
+    Public m_OldestReadableVersion As String = "ProVer2.11.45"
+    Public m_LatestReadableVersion As String = "ProVer3.06.21"    'V1.02.17
+    Public m_FormerVersion As String = "ProVer2.11.28"
+
+    Private emarray_length As Integer = CInt(2 ^ 19)
+
+    Public Function IsVersionNameOver(ByVal VerName As String, ByVal OldVerName As String _
+                , ByVal YoungVerName As String) As Boolean
+        ' Strings shorter than the prefix being cut make Substring throw; the Catch turns that
+        ' into False.
+        Try
+            If Not YoungVerName = String.Empty Then
+                If YoungVerName.Substring(0, 3).ToLower.Equals("pro") Then
+                    ' Names starting with "pro" in any case become "100" plus the text after the
+                    ' sixth character, so "ProVer3.06.21" becomes "1003.06.21". Other names only
+                    ' lose their first three characters.
+                    YoungVerName = "100" & YoungVerName.Substring(6)
+                Else
+                    YoungVerName = YoungVerName.Substring(3)
+                End If
+            Else
+                ' An empty or Nothing upper bound defaults to m_LatestReadableVersion, except for
+                ' DCAP_Version195, whose upper bound is itself.
+                If Not VerName = DCAP_Version195 Then
+                    YoungVerName = "100" & m_LatestReadableVersion.Substring(6)
+                Else
+                    YoungVerName = "100" & DCAP_Version195.Substring(6)
+                End If
+            End If
+
+            If OldVerName.Substring(0, 3).ToLower.Equals("pro") Then
+                OldVerName = "100" & OldVerName.Substring(6)
+            Else
+                OldVerName = OldVerName.Substring(3)
+            End If
+
+            If VerName.Substring(0, 3).ToLower.Equals("pro") Then
+                'V1.06.40 Bug_BaseVnum
+                VerName = "100" & VerName.Substring(6)
+            Else
+                VerName = VerName.Substring(3)
+            End If
+
+            ' True only when OldVerName <= VerName <= YoungVerName after both sides are rewritten
+            ' the same way.
+            If IsVersionBigger(VerName, OldVerName) And IsVersionBigger(YoungVerName, VerName) Then
+                Return True
+            End If
+            Return False
+
+        Catch ex As Exception
+        End Try
+
+        Return False
+    End Function
+
+    '①"2.10.028"のように"."をピリオドが2つ含む書式のVerをSingle型に変換する時
+    '    1002以降のVerの場合は"."を削除しVer文字列に変換してから値を取り出す
+    '②バージョン（ver2.09.28bというような文字列）を、単精度実数型(Single)に変換したり
+    '   文字比較するのに使用する
+    Private Function IsVersionBigger(ByVal VerName1 As String, ByVal VerName2 As String) As Boolean
+        Try
+            Dim V1index As Integer = VerName1.IndexOf(".")
+            Dim V2index As Integer = VerName2.IndexOf(".")
+            Dim VS1 As String, VS2 As String
+
+            If V1index >= 0 Then
+                VS1 = VerName1.Substring(0, V1index)
+            Else
+                VS1 = VerName1
+            End If
+            If V2index >= 0 Then
+                VS2 = VerName2.Substring(0, V2index)
+            Else
+                VS2 = VerName2
+            End If
+
+            ' Only names rewritten with the "100" prefix reach 1002 or more before the first dot;
+            ' shorter leading parts are converted with CSng unchanged.
+            If CInt(VS1) >= 1002 Then
+                'V2.06.114
+                VerName1 = VerName1.Substring(0, 6) & Replace(VerName1, ".", "", 7, 1)
+            End If
+            If CInt(VS2) >= 1002 Then
+                'V2.06.114
+                VerName2 = VerName2.Substring(0, 6) & Replace(VerName2, ".", "", 7, 1)
+            End If
+
+            ' Equal versions count as bigger, so both range checks in IsVersionNameOver are
+            ' inclusive. Any conversion failure lands in the Catch and returns False.
+            If CSng(VerName1) >= CSng(VerName2) Then
+                Return True
+            End If
+            Return False
+        Catch
+        End Try
+
+        Return False
+    End Function
+
+    Public Function MakeSubFolder(ByVal strParentFolderPath As String, ByVal SubFolder As String) As Boolean
+        Dim tmpAlbumFolderPath As String = strParentFolderPath
+        ' The parent path must be non-empty; an empty string throws here, outside the Try.
+        If tmpAlbumFolderPath.Substring(tmpAlbumFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
+            tmpAlbumFolderPath = tmpAlbumFolderPath & cPublicVar.m_strPathSeparatorChar
+        End If
+        tmpAlbumFolderPath = tmpAlbumFolderPath & SubFolder
+
+        If Not System.IO.File.Exists(tmpAlbumFolderPath) Then
+            Try
+                ' CreateDirectory does nothing when the folder already exists, so repeat calls
+                ' return True.
+                My.Computer.FileSystem.CreateDirectory(tmpAlbumFolderPath)
+                Return True
+            Catch ex3 As Exception
+                Return False
+            End Try
+        Else
+            ' A plain file already holds the name, so no folder can be made there.
+            Return False
+        End If
+
+        Return False
+    End Function
+
+    Public Sub MakeClipBoardSubFolder(ByVal strParentFolderPath As String)
+        Dim tmpAlbumFolderPath As String = strParentFolderPath
+        If Right(tmpAlbumFolderPath, 1) <> "\" Then
+            tmpAlbumFolderPath = tmpAlbumFolderPath & "\"
+        End If
+        tmpAlbumFolderPath = tmpAlbumFolderPath & "clipboard" & cPublicVar.m_strPathSeparatorChar
+
+        ' Creation failures are ignored; callers must not assume the folder exists afterwards.
+        If Not cPublicVar.DirectoryExists(tmpAlbumFolderPath) Then
+            Try
+                My.Computer.FileSystem.CreateDirectory(tmpAlbumFolderPath)
+            Catch ex As Exception
+            End Try
+        End If
+    End Sub
+
+    Public Function GetAlbumFolderSize(ByVal strFolderPath As String) As String
+        Dim strAlbumFolderSize As String = String.Empty
+        ' A missing folder yields an empty string, so the saved message shows no size line.
+        If My.Computer.FileSystem.DirectoryExists(strFolderPath) Then
+            Dim dir As New System.IO.DirectoryInfo(strFolderPath)
+            'フォルダ配下のファイルサイズの合計を、バイト単位で求める
+            Dim size As Single
+            size = GetDirectorySize(dir)
+            'バイトをキロバイトに変換する
+            size /= 1024
+            strAlbumFolderSize = "(" & size.ToString("#####0.00") & "KB)"
+
+            ' Sizes under 1024 KB are shown in KB. Otherwise 3,145,728 bytes gives 3072 KB, shown
+            ' as "(3.00MB)".
+            If size >= 1024 Then
+                Dim sizeMB As Single = 0.0
+                sizeMB = size / 1024
+                strAlbumFolderSize = "(" & sizeMB.ToString("#####0.00") & "MB)"
+            End If
+        End If
+        Return strAlbumFolderSize
+    End Function
+    Private Function GetDirectorySize(ByVal dirInfo As System.IO.DirectoryInfo) As Single
+        'フォルダに含まれるすべてのファイルのサイズを調べる
+        Dim fileInfo As System.IO.FileInfo
+        Dim size As Single = 0
+        ' Access errors from GetFiles or GetDirectories are not caught and reach the caller.
+        For Each fileInfo In dirInfo.GetFiles()
+            size += fileInfo.Length
+        Next fileInfo
+
+        'サブフォルダのサイズも再帰的に足す
+        Dim subDirInfo As System.IO.DirectoryInfo
+        For Each subDirInfo In dirInfo.GetDirectories()
+
+            size += GetDirectorySize(subDirInfo)
+        Next subDirInfo
+        Return size
+    End Function
+    Public Sub ShowSavedMessage()
+        Dim strAlbumFolderSize As String
+        Dim strFolderPath As String = String.Empty
+        If m_AlbumDataKind = EnumAlbumDataKind.MM_AlbumData Then
+            strFolderPath = m_AlbumFolderPath
+        Else
+            strFolderPath = m_AlbumFrameFolderPath
+        End If
+
+        strAlbumFolderSize = GetAlbumFolderSize(strFolderPath)
+        MessageBox.Show("保存しました。" & vbCrLf & strAlbumFolderSize, "アルバムデータコンバータ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    Public Sub DeleteAlbumFolderFile(ByVal strFolderPath As String)
+        If Not My.Computer.FileSystem.DirectoryExists(strFolderPath) Then
+            Exit Sub
+        End If
+        ' Only top-level files are deleted; subfolders stay. A locked file is skipped so the rest
+        ' are still deleted.
+        Dim fileEntries As String() = System.IO.Directory.GetFiles(strFolderPath, "*", System.IO.SearchOption.TopDirectoryOnly)
+        If fileEntries Is Nothing Then
+            Exit Sub
+        End If
+
+        For i As Integer = 0 To fileEntries.Length - 1
+            Try
+                System.IO.File.Delete(fileEntries(i))
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+
+
+    '以下 SaveAlbumTemplateFile()関連
+    Public Function PicFileExists(ByVal files As String(), ByVal strPicFilePath As String) As Boolean
+        For ii As Integer = 0 To cPublicVar.GetUbound(files, 0)
+            ' The comparison is the whole string ignoring case, so the same file under different
+            ' path forms does not match.
+            If files(ii).ToLower = strPicFilePath.ToLower Then
+                Return True
+            End If
+        Next ii
+
+        Return False
+    End Function
+    Public Sub DeleteOverWriteTempFolder()
+        Dim strFolderPath As String = m_TempOverWriteSaveFolderPath
+        ' In Visual Basic, Nothing equals String.Empty, so an unset path also exits here.
+        If strFolderPath = String.Empty Then
+            Exit Sub
+        End If
+        If strFolderPath.Length < 1 Then
+            Exit Sub
+        End If
+
+        ' One trailing separator is dropped so the path names the folder itself.
+        If strFolderPath.Substring(strFolderPath.Length - 1, 1) = cPublicVar.m_strPathSeparatorChar Then
+            strFolderPath = strFolderPath.Substring(0, strFolderPath.Length - 1)
+        End If
+        If My.Computer.FileSystem.DirectoryExists(strFolderPath) Then
+            Try
+                ' Deletes the whole tree; failures, for example from a locked file, are ignored.
+                My.Computer.FileSystem.DeleteDirectory(strFolderPath, DeleteDirectoryOption.DeleteAllContents)
+            Catch ex As Exception
+            End Try
+        End If
+    End Sub
+
+    Private Function IsALMFileValid(ByVal tmpAlbumPath As String) As Boolean
+        Dim blnPicFilePathChanged() As Boolean = Nothing
+        Dim strPicFiles() As String = Nothing
+        Dim PicExistErrRange() As Integer = Nothing
+        Dim PicExistErrKosu As Integer = Nothing
+        Dim PicFilePathChangedKosu As Integer = 0
+        Dim flagCheckPicExist As Boolean = False
+        Try
+            ' A False result or any exception from GetGroupAlbumDataInfo both mean invalid.
+            If GetGroupAlbumDataInfo(tmpAlbumPath, PicFilePathChangedKosu, blnPicFilePathChanged _
+                        , strPicFiles, PicExistErrRange, PicExistErrKosu, Not flagCheckPicExist) = False Then
+                GoTo errExit
+            End If
+        Catch ex As Exception
+            GoTo errExit
+        End Try
+        Return True
+errExit:
+        Return False
+    End Function
+    Private Function IsALBFileValid(ByVal tmpAlbumPath As String) As Boolean
+        'V1.03.30 プロジェクトファイル選択 ALBファイルが正しくか調べる
+        Dim blnBackUp As Boolean = False
+        Dim intReadFileKind As Integer = 9
+        Dim blnPositionRead As Boolean = False
+        Dim intLastPosition As Integer
+        Dim blnAlbumDataChanged As Boolean
+        Dim blnBackupData As Boolean
+        Dim objReader As System.IO.StreamReader = Nothing
+
+        'まず、データをすべて読み込む
+        Try
+            strXData = Nothing
+            ClearArrayList()
+            m_strXDataArrayList = New ArrayList
+            ' The whole file is read as Shift_JIS lines into the shared list that ReadBlock
+            ' parses.
+            objReader = New System.IO.StreamReader(tmpAlbumPath, System.Text.Encoding.GetEncoding("shift_jis"))
+            Do While objReader.Peek() > -1
+                m_strXDataArrayList.Add(objReader.ReadLine())
+            Loop
+            objReader.Close()
+            objReader = Nothing
+        Catch ex As Exception
+            If Not objReader Is Nothing Then
+                objReader.Close()
+                objReader = Nothing
+            End If
+            ClearArrayList()
+            Return False
+        End Try
+
+        'V1.06.10 問題点修正 */*ドット以後が透水写真情報の場合エラーにならない
+        Try
+            IsALBFileValid = ReadBlock(intLastPosition, blnBackUp, blnAlbumDataChanged, blnBackupData _
+                            , m_SaveVersion, blnPositionRead, intReadFileKind, False, True)
+            ' The shared list is cleared on every path so later reads never see this file's lines.
+            ' The result is ReadBlock's return value.
+            ClearArrayList()
+        Catch ex As Exception
+            ClearArrayList()
+            Return False
+        End Try
+    End Function
+
+    Private Sub SetSaveTextForAlbumTemplate(ByVal TotalKosu As Integer, ByVal Kosu As Integer, ByVal FlagOverWrite As Boolean)
+        Dim insert_kosu As Integer
+
+        'Set save text
+        For abc As Integer = 0 To GetUbound(PicArray, 0)
+            PicArray(abc) = String.Empty
+        Next abc
+        For abc As Integer = 0 To GetUbound(MamezuPicArray, 0)
+            MamezuPicArray(abc) = String.Empty
+            ' The show and size arrays may be shorter than MamezuPicArray, so each index is
+            ' checked before writing.
+            If GetUbound(MamezuShowArray, 0) >= abc Then
+                MamezuShowArray(abc) = False
+            End If
+            If GetUbound(MamezuSizeArray, 0) >= abc Then
+                MamezuSizeArray(abc) = EnumMamezuSize.MM_Medium
+            End If
+        Next abc
+        'クリップボードのコメントを追加
+        'クリップボードの見出しを追加
+        If FlagOverWrite = False Then
+            If m_TextSaveForAlbumTemplate.blnSaveTitle = False Then
+                insert_kosu = 0
+            Else
+                insert_kosu = Kosu + 1
+            End If
+        Else
+            insert_kosu = Kosu + 1
+        End If
+        ' When overwriting or keeping titles, indices 0 to Kosu survive and only later ones are
+        ' cleared. With Kosu = 4, entries 0 to 4 are kept. Otherwise every entry is cleared.
+        For abc As Integer = insert_kosu To GetUbound(TitleArray, 0)
+            TitleArray(abc) = String.Empty
+            RTFTitleArray(abc) = String.Empty
+        Next abc
+        If FlagOverWrite = False Then
+            If m_TextSaveForAlbumTemplate.blnSaveTitle = False Then
+                insert_kosu = 0
+            Else
+                insert_kosu = Kosu + 1
+            End If
+        Else
+            insert_kosu = Kosu + 1
+        End If
+        For abc As Integer = insert_kosu To GetUbound(CommentArray, 0)
+            CommentArray(abc) = String.Empty
+            RTFCommentArray(abc) = String.Empty
+        Next abc
+
+        'クリップボードのコメントを追加
+        'クリップボードの見出しを追加
+        If FlagOverWrite = False Then
+            If m_TextSaveForAlbumTemplate.blnSaveHeader = False Then
+                insert_kosu = 0
+            Else
+                insert_kosu = 2
+            End If
+        Else
+            insert_kosu = 2
+        End If
+        ' Headers and footers keep indices 0 and 1 when kept at all; clearing starts at 2.
+        For abc As Integer = insert_kosu To GetUbound(HeaderArray, 0)
+            HeaderArray(abc) = String.Empty
+            RTFHeaderArray(abc) = String.Empty
+        Next abc
+        If FlagOverWrite = False Then
+            If m_TextSaveForAlbumTemplate.blnSaveFooter = False Then
+                insert_kosu = 0
+            Else
+                insert_kosu = 2
+            End If
+        Else
+            insert_kosu = 2
+        End If
+        For abc As Integer = insert_kosu To GetUbound(FooterArray, 0)
+            FooterArray(abc) = String.Empty
+            RTFFooterArray(abc) = String.Empty
+        Next abc
+
+        ' ReDim without Preserve discards every shape, and each array gets 2 x (TotalKosu + 1)
+        ' slots.
+        ResetObjectCountArrays(TotalKosu)
+
+        ReDim m_PicSizeRates(TotalKosu)
+        ReDim m_AlbumPicInfo(TotalKosu)
+        ReDim m_PicAlignH(TotalKosu)
+        ReDim m_PicAlignV(TotalKosu)
+
+        ' m_PicAlignH and m_PicAlignV were just given the same bound as m_PicSizeRates, so one
+        ' index covers all three.
+        For abc As Integer = 0 To GetUbound(m_PicSizeRates, 0)
+            m_PicSizeRates(abc) = EnumPicSizeRate.mm_Rate1
+            m_PicAlignH(abc) = nAlignH.mm_Center
+            m_PicAlignV(abc) = nAlignV.mm_vCenter
+        Next abc
+    End Sub
+    Private Sub SaveBackUpPicInfoFile(ByVal tmpBackUpPicInfoFilePath As String)
+        Dim objFileSize As System.IO.FileInfo
+        Dim fileSize As Single
+        ' Write file variables
+        Dim blnFileExists As Boolean
+
+        'write the new file data
+        Dim objWriter As System.IO.StreamWriter = Nothing
+        Try
+
+            ' Append is False, so any earlier backup list is replaced. On an error the writer is
+            ' closed and a partial file may remain.
+            objWriter = New System.IO.StreamWriter(tmpBackUpPicInfoFilePath, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Dim TotalKosu As Integer = GetTotalKosu(m_TotalpageNum)
+
+            With objWriter
+                .WriteLine("バックアップ写真情報")
+                .WriteLine(m_SaveVersion)
+                .WriteLine(CStr(TotalKosu))
+
+                Dim fileDateTime As String
+                Dim fullPath As String
+                ' Index 0 of PicArray is never written. Each picture is four lines: name,
+                ' separator, size and date. A missing file writes size 0 and an empty date line so
+                ' the record length stays fixed.
+                For i As Integer = 1 To TotalKosu
+                    .WriteLine(CheckstrText(PicArray(i))) '写真ファイルのファイル名
+                    .WriteLine(strSeparatorNew)
+                    'PicArray(i)のファイルが、テンプレートデータフォルダ内に存在しているか
+                    'フォルダ内に写真ファイルが存在する時は、ファイルサイズを取得
+                    fullPath = m_AlbumDataFolderPath & PicArray(i)
+                    blnFileExists = My.Computer.FileSystem.FileExists(fullPath)
+                    If blnFileExists Then
+                        objFileSize = New System.IO.FileInfo(fullPath)
+                        fileSize = objFileSize.Length
+                        ' The date line holds the last write time in the current culture's format.
+                        fileDateTime = System.IO.File.GetLastWriteTime(fullPath).ToString()
+                    Else
+                        fileSize = 0.0
+                        fileDateTime = String.Empty
+                    End If
+                    .WriteLine(fileSize.ToString)    '写真ファイルのファイルサイズ
+                    .WriteLine(fileDateTime)             '写真ファイルの作成日時
+                Next i
+            End With
+
+            objWriter.Close()
+            objWriter = Nothing
+
+        Catch ex As Exception
+            If Not objWriter Is Nothing Then
+                objWriter.Close()
+                objWriter = Nothing
+            End If
+        End Try
+    End Sub
+    ''' <summary>
+    ''' The path must be non-empty and name an existing folder; otherwise Substring or GetFiles
+    ''' throws to the caller.
+    ''' </summary>
+    Private Function IsAlbumFolder(ByVal strFolderPath As String) As Boolean
+        If strFolderPath.Substring(strFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
+            strFolderPath = strFolderPath & cPublicVar.m_strPathSeparatorChar
+        End If
+
+
+        ' On Windows a three-character extension pattern such as "*.alm" also matches longer
+        ' extensions like ".almt".
+        Dim fileEntries As String() = System.IO.Directory.GetFiles(strFolderPath, "*.alm", System.IO.SearchOption.TopDirectoryOnly)
+        If cPublicVar.GetUbound(fileEntries, 0) >= 0 Then
+            Return True
+        End If
+
+        fileEntries = System.IO.Directory.GetFiles(strFolderPath, "*.alb", System.IO.SearchOption.TopDirectoryOnly)
+        If cPublicVar.GetUbound(fileEntries, 0) >= 0 Then
+            Return True
+        End If
+
+        fileEntries = System.IO.Directory.GetFiles(strFolderPath, "*.almt", System.IO.SearchOption.TopDirectoryOnly)
+        If cPublicVar.GetUbound(fileEntries, 0) >= 0 Then
+            Return True
+        End If
+
+        fileEntries = System.IO.Directory.GetFiles(strFolderPath, "*.albt", System.IO.SearchOption.TopDirectoryOnly)
+        If cPublicVar.GetUbound(fileEntries, 0) >= 0 Then
+            Return True
+        End If
+        Return False
+    End Function
+
+    Private Sub MoveOrCopyUserFolder(ByVal strFolderPath As String, ByVal tmpAlbumFolderPath As String, ByVal wFunc As Integer)
+        If Not My.Computer.FileSystem.DirectoryExists(strFolderPath) Then
+            Exit Sub
+        End If
+        If Not My.Computer.FileSystem.DirectoryExists(tmpAlbumFolderPath) Then
+            Exit Sub
+        End If
+
+        If strFolderPath.Substring(strFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
+            strFolderPath = strFolderPath & cPublicVar.m_strPathSeparatorChar
+        End If
+        Dim dirEntries As String() = System.IO.Directory.GetDirectories(strFolderPath, "*", System.IO.SearchOption.TopDirectoryOnly)
+        If cPublicVar.GetUbound(dirEntries, 0) = -1 Then
+            Exit Sub
+        End If
+
+        Dim dir As System.IO.DirectoryInfo
+        For i As Integer = 0 To cPublicVar.GetUbound(dirEntries, 0)
+            dir = New IO.DirectoryInfo(dirEntries(i))
+            ' The folder constants are compared without their last character, their trailing
+            ' separator, because DirectoryInfo.Name has none.
+            If dir.Name.ToLower = cPublicVar.MamezuFolder.Substring(0, cPublicVar.MamezuFolder.Length - 1).ToLower Then
+                Continue For
+            ElseIf dir.Name.ToLower = cAlbumObjectDraw.ClipFolder.Substring(0, cAlbumObjectDraw.ClipFolder.Length - 1).ToLower Then
+                Continue For
+            ElseIf IsAlbumFolder(dirEntries(i)) Then
+                Continue For
+            End If
+
+            Dim FileName As String = dir.Name
+            ' wFunc = 1 moves; any other value copies. Overwrite is True, so same-named content in
+            ' the target is replaced. The target path must end with a separator.
+            If wFunc = 1 Then
+                Try
+                    My.Computer.FileSystem.MoveDirectory(dirEntries(i), tmpAlbumFolderPath & FileName, True)
+                Catch ex As Exception
+                End Try
+            Else
+                Try
+                    My.Computer.FileSystem.CopyDirectory(dirEntries(i), tmpAlbumFolderPath & FileName, True)
+                Catch ex As Exception
+                End Try
+            End If
+        Next i
+    End Sub
+
+    Private Sub MoveOrCopyUserFile(ByVal strFolderPath As String, ByVal tmpAlbumFolderPath As String _
+                                    , ByVal strDATFileName As String, ByVal wFunc As Integer)
+        Dim strKakutyousi As String
+        If Not My.Computer.FileSystem.DirectoryExists(strFolderPath) Then
+            Exit Sub
+        End If
+        If Not My.Computer.FileSystem.DirectoryExists(tmpAlbumFolderPath) Then
+            Exit Sub
+        End If
+
+        If strFolderPath.Substring(strFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
+            strFolderPath = strFolderPath & cPublicVar.m_strPathSeparatorChar
+        End If
+        Dim dirEntries As String() = System.IO.Directory.GetFiles(strFolderPath, "*", System.IO.SearchOption.TopDirectoryOnly)
+        If cPublicVar.GetUbound(dirEntries, 0) = -1 Then
+            Exit Sub
+        End If
+
+        For i As Integer = 0 To cPublicVar.GetUbound(dirEntries, 0)
+            strKakutyousi = GetKAKUTYOSI(dirEntries(i))
+            ' The cases are upper-case with a leading dot, the form GetKAKUTYOSI returns.
+            Select Case strKakutyousi
+                Case ".ALM", ".ALB", ".ALMT", ".ALBT", ".JPG", ".JPEG", ".BMP", ".GIF", ".TIF", ".TIFF", ".PNG", ".PHM"
+                    Continue For
+                Case ".DAT"
+                    Dim FileName As String = System.IO.Path.GetFileName(dirEntries(i))
+                    ' Only the .DAT file named by strDATFileName, compared case-insensitively, is
+                    ' skipped; other .DAT files are moved or copied.
+                    If FileName.ToLower = strDATFileName.ToLower Then
+                        Continue For
+                    End If
+            End Select
+
+            Dim FileName2 As String = System.IO.Path.GetFileName(dirEntries(i))
+            If wFunc = 1 Then
+                Try
+                    My.Computer.FileSystem.MoveFile(dirEntries(i), tmpAlbumFolderPath & FileName2, True)
+                Catch ex As Exception
+                End Try
+            Else
+                Try
+                    My.Computer.FileSystem.CopyFile(dirEntries(i), tmpAlbumFolderPath & FileName2, True)
+                Catch ex As Exception
+                End Try
+            End If
+        Next i
+    End Sub
+
+    Private Sub RemoveReadonlyAttribute(ByVal dirInfo As System.IO.DirectoryInfo)
+        If (dirInfo.Attributes And System.IO.FileAttributes.ReadOnly) = System.IO.FileAttributes.ReadOnly Then
+            ' Setting Normal clears every other attribute too, such as Hidden. Read-only entries
+            ' make File.Delete and DeleteDirectory fail.
+            dirInfo.Attributes = System.IO.FileAttributes.Normal
+        End If
+        Dim fileInfo As System.IO.FileInfo
+        For Each fileInfo In dirInfo.GetFiles()
+            If (fileInfo.Attributes And System.IO.FileAttributes.ReadOnly) = System.IO.FileAttributes.ReadOnly Then
+                fileInfo.Attributes = System.IO.FileAttributes.Normal
+            End If
+        Next
+
+        Dim subDirInfo As System.IO.DirectoryInfo
+        For Each subDirInfo In dirInfo.GetDirectories()
+            RemoveReadonlyAttribute(subDirInfo)
+        Next
+    End Sub
+End Module
