@@ -270,7 +270,7 @@ Partial Module mFileSave
     ''' </summary>
     Public Function CheckstrText(ByVal strText As String) As String
         Dim rt As New System.Windows.Forms.RichTextBox
-        If Not cCheckShiftJIF.CheckShiftJIS(strText) Then
+        If Not cCheckShiftJIS.CheckShiftJIS(strText) Then
             rt.Text = strText
             strText = strRichTextFormat + rt.Rtf
             rt.Dispose()
