@@ -1752,7 +1752,7 @@ Module cPublicVar
         Dim GroupTitleUnderLineIndex As Integer
         Dim GroupTitleAlignHIndex As mObjectCommon.nAlignH
         Dim GroupTitleAlignVIndex As Integer
-        Dim FlagGroupTilePrintOrientation As Integer
+        Dim FlagGroupTitlePrintOrientation As Integer
     End Structure
 
     Public Structure HeaderFooterLogoInfo

@@ -212,7 +212,7 @@ Partial Module mFileOpen
             ' CType to nAlignH does not check the range, so any stored number is accepted.
             m_GroupTitleFormatSetting.GroupTitleAlignHIndex = CType(Val(GetAlbumData(Start + 6)), nAlignH)
             m_GroupTitleFormatSetting.GroupTitleAlignVIndex = CInt(Val(GetAlbumData(Start + 7)))
-            m_GroupTitleFormatSetting.FlagGroupTilePrintOrientation = CInt(Val(GetAlbumData(Start + 8)))
+            m_GroupTitleFormatSetting.FlagGroupTitlePrintOrientation = CInt(Val(GetAlbumData(Start + 8)))
 
             Return True
         Catch

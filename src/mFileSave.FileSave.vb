@@ -507,7 +507,7 @@ Partial Module mFileSave
 						sw.WriteLine(CStr(cPublicVar.m_GroupTitleFormatSetting.GroupTitleUnderLineIndex))
 						sw.WriteLine(CStr(CInt(cPublicVar.m_GroupTitleFormatSetting.GroupTitleAlignHIndex)))
 						sw.WriteLine(CStr(cPublicVar.m_GroupTitleFormatSetting.GroupTitleAlignVIndex))
-						sw.WriteLine(CStr(cPublicVar.m_GroupTitleFormatSetting.FlagGroupTilePrintOrientation))
+						sw.WriteLine(CStr(cPublicVar.m_GroupTitleFormatSetting.FlagGroupTitlePrintOrientation))
 						.WriteLine(CInt(65535).ToString)
 						.WriteLine("表紙設定")
 						.WriteLine(CStr(cPublicVar.CoverTitleIndex))

@@ -43,7 +43,7 @@ Module mObjectCommon
     ''' <summary>
     ''' This is on a 0 to 100 percent scale, not a 0 to 1 fraction.
     ''' </summary>
-    Public Const m_AlpahBlendPercentConst As Single = 60.0F    'GDIにおける60%
+    Public Const m_AlphaBlendPercentConst As Single = 60.0F    'GDIにおける60%
 
     ''' <summary>
     ''' These are GDI ExtCreatePen style bits, combined with Or. Round cap and round join are 0, so
