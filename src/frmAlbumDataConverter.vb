@@ -344,35 +344,35 @@ Public Class frmAlbumDataConverter
     Private Function GetVerName(ByVal strFilePath As String) As String
 
 
-        Dim strVersion As String = String.Empty
-        Dim Return_Renamed As String
-        Dim Ret As Integer = Nothing
-        Dim strLine As String = String.Empty
-        Dim str As String
+        Dim strCreatorName As String = String.Empty
+        Dim strResult As String
+        Dim intFileNum As Integer = Nothing
+        Dim strVerName As String = String.Empty
+        Dim strVerText As String
         Dim num(0) As Integer
 
         Try
-            Ret = FreeFile()
+            intFileNum = FreeFile()
 
-            FileOpen(Ret, strFilePath, OpenMode.Input)
+            FileOpen(intFileNum, strFilePath, OpenMode.Input)
 
-            Input(Ret, strVersion)
-            Input(Ret, strLine)
+            Input(intFileNum, strCreatorName)
+            Input(intFileNum, strVerName)
 
-            num(0) = Ret
+            num(0) = intFileNum
             FileClose(num)
 
 
             '変換元のアルバムデータの保存バージョンの文字内の半角スペースを空文字列に変換する。
-            str = strLine.Substring(3).ToLower
-            str = Trim(str.Replace("ver", String.Empty))
+            strVerText = strVerName.Substring(3).ToLower
+            strVerText = Trim(strVerText.Replace("ver", String.Empty))
 
-            lblOrgAlbumVersion.Text = str
+            lblOrgAlbumVersion.Text = strVerText
             lblOrgAlbumVersion.Refresh()
 
             '=================================================================================
             'ファイル内のバージョンが作成元のバージョンof本ツールより古い場合、変換開始ボタンを使用禁止にする。
-            If Not IsVersionNameOver(strLine, m_OldestReadableVersion, m_LatestReadableVersion) Then
+            If Not IsVersionNameOver(strVerName, m_OldestReadableVersion, m_LatestReadableVersion) Then
                 lblNote.Text = "変換元データは、" & _
                                m_OldestReadableVersion.Substring(3).ToLower & _
                                "より古いため変換できません。"
@@ -384,15 +384,15 @@ Public Class frmAlbumDataConverter
                 btnConvert.Refresh()
             End If
             '=================================================================================
-            Return_Renamed = strLine
+            strResult = strVerName
         Catch
-            num(0) = Ret
+            num(0) = intFileNum
             FileClose(num)
-            Return_Renamed = String.Empty
+            strResult = String.Empty
         End Try
 
 
-        Return Return_Renamed
+        Return strResult
 
     End Function
 
@@ -403,7 +403,7 @@ Public Class frmAlbumDataConverter
 	''' </summary>
 	Private Sub ShowLosingData()
 
-        Dim sb As String = String.Empty
+        Dim strLosingData As String = String.Empty
 
         If emstrFilePath = String.Empty Then Exit Sub
 
@@ -427,39 +427,39 @@ Public Class frmAlbumDataConverter
         If OrgAlbumVerName.ToLower >= ("ProVer2.11.29").ToLower Then
 
             If m_TargetDataVersion = "ProVer2.11.28" Then
-                sb &= "・オートシェイプ背景色の透明設定" & vbCrLf
+                strLosingData &= "・オートシェイプ背景色の透明設定" & vbCrLf
             End If
 
         End If
 
         If OrgAlbumVerName.ToLower >= ("ProVer3.00.21").ToLower Then
-            sb &= "・オートシェイプ背景色の透明設定の拡張" & vbCrLf
+            strLosingData &= "・オートシェイプ背景色の透明設定の拡張" & vbCrLf
         End If
 
         If OrgAlbumVerName.ToLower >= ("ProVer3.01.16").ToLower Then
-            sb &= "・オートシェイプの回転設定" & vbCrLf
+            strLosingData &= "・オートシェイプの回転設定" & vbCrLf
         End If
 
         If OrgAlbumVerName.ToLower >= ("ProVer3.01.20").ToLower Then
-            sb &= "・ロゴマーク設定" & vbCrLf
+            strLosingData &= "・ロゴマーク設定" & vbCrLf
         End If
 
         If OrgAlbumVerName.ToLower >= ("ProVer3.01.21").ToLower Then
-            sb &= "・電子黒板情報(豆図に表示した場合のみ)" & vbCrLf
+            strLosingData &= "・電子黒板情報(豆図に表示した場合のみ)" & vbCrLf
         End If
 
         If OrgAlbumVerName.ToLower >= ("ProVer3.02.01").ToLower Then
-            sb &= "・登録単語数" & vbCrLf
+            strLosingData &= "・登録単語数" & vbCrLf
         End If
         '-------------------------------------------------------------------------
 
-        lblLosingData.Text = sb
+        lblLosingData.Text = strLosingData
         lblLosingData.Refresh()
 
     End Sub
 
 
-    Private Sub Optver21128_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptOlder.CheckedChanged
+    Private Sub OptOlder_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptOlder.CheckedChanged
 
         If FlagFormShown = False Then Exit Sub
 
@@ -471,7 +471,7 @@ Public Class frmAlbumDataConverter
 
     End Sub
 
-    Private Sub Optver30019_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptLater.CheckedChanged
+    Private Sub OptLater_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptLater.CheckedChanged
 
         If FlagFormShown = False Then Exit Sub
 
@@ -496,14 +496,14 @@ Public Class frmAlbumDataConverter
 	Private Sub btnConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConvert.Click
 
 		Dim strAlbumFolderPath As String
-		Dim slds As IO.DirectoryInfo
-		Dim targetFilepath As String
+		Dim diAlbumFolder As IO.DirectoryInfo
+		Dim strNewAlbumName As String
 		Dim targetFolderpath As String
-        Dim str As String
+        Dim strMessage As String
 		Dim albumDataExtension As String
 		Dim newAlbumFilePath As String
 		Dim newAlbumDataFolderPath As String
-		Dim strNewAlbumFileName As String
+		Dim strOrgAlbumName As String
 		Dim targetDataVersion As String
 		Dim verItem As String
 		Dim openResult As Integer
@@ -528,14 +528,14 @@ Public Class frmAlbumDataConverter
 
 		'変換元のアルバムフォルダパス
 		strAlbumFolderPath = cPublicVar.GetParentFolderPath(emstrFilePath)
-		slds = New System.IO.DirectoryInfo(strAlbumFolderPath)
+		diAlbumFolder = New System.IO.DirectoryInfo(strAlbumFolderPath)
 
 		targetFolderpath = cPublicVar.GetParentFolderPath(strAlbumFolderPath)
 		targetFolderpath = targetFolderpath & cPublicVar.m_strPathSeparatorChar
 
         '変換元のアルバムデータフォルダ名を取得
-        targetFilepath = slds.Name
-        strNewAlbumFileName = targetFilepath
+        strNewAlbumName = diAlbumFolder.Name
+        strOrgAlbumName = strNewAlbumName
 
         'アルバムデータを選択の場合に、変換後のアルバムデータのフォルダーを候補で返すときは、
         '末尾に、上の階層の「cPublicVar.m_TargetDataVersion」を付け足す
@@ -543,22 +543,22 @@ Public Class frmAlbumDataConverter
             ' Substring(3) drops the first three characters and the dots are removed, so
             ' "ProVer3.01.23" becomes "ver30123".
             targetDataVersion = ("ProVer2.11.28").Substring(3).Replace(".", String.Empty).ToLower
-            targetFilepath &= targetDataVersion
-            strAlbumFolderPath = targetFolderpath & targetFilepath
+            strNewAlbumName &= targetDataVersion
+            strAlbumFolderPath = targetFolderpath & strNewAlbumName
         Else
             targetDataVersion = ("ProVer3.01.23").Substring(3).Replace(".", String.Empty).ToLower
-            targetFilepath &= targetDataVersion
-            strAlbumFolderPath = targetFolderpath & targetFilepath
+            strNewAlbumName &= targetDataVersion
+            strAlbumFolderPath = targetFolderpath & strNewAlbumName
         End If
 
         '変換内容の再確認(Cancelボタンで、処理中断の機会を設ける)
-        str = "アルバムデータを" & verItem & "形式に変換します。よろしいですか？" & vbCrLf & vbCrLf
-        str = str & "・変換前データ名：" & strNewAlbumFileName & vbCrLf
-        str = str & "　　　　　　　　↓" & vbCrLf
-        str = str & "・変換後データ名：" & targetFilepath & vbCrLf & vbCrLf
-        str = str & "(元データは削除されません。変換データは、上記名称にて同一フォルダに保存されます。)"
+        strMessage = "アルバムデータを" & verItem & "形式に変換します。よろしいですか？" & vbCrLf & vbCrLf
+        strMessage = strMessage & "・変換前データ名：" & strOrgAlbumName & vbCrLf
+        strMessage = strMessage & "　　　　　　　　↓" & vbCrLf
+        strMessage = strMessage & "・変換後データ名：" & strNewAlbumName & vbCrLf & vbCrLf
+        strMessage = strMessage & "(元データは削除されません。変換データは、上記名称にて同一フォルダに保存されます。)"
 
-        If MessageBox.Show(str, "アルバムデータコンバータ", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then
+        If MessageBox.Show(strMessage, "アルバムデータコンバータ", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then
             Exit Sub
         End If
 
@@ -590,7 +590,7 @@ Public Class frmAlbumDataConverter
 
         m_AlbumDataParentFolderPath = cPublicVar.GetParentFolderPath(emstrFilePath) & cPublicVar.m_strPathSeparatorChar
         '③新アルバムフォルダ内に新アルバムデータの保存
-        newAlbumFilePath = strAlbumFolderPath & targetFilepath & albumDataExtension
+        newAlbumFilePath = strAlbumFolderPath & strNewAlbumName & albumDataExtension
         newAlbumDataFolderPath = cPublicVar.GetParentFolderPath(newAlbumFilePath)
         ' Makes sure the folder path ends in exactly one separator, whatever GetParentFolderPath
         ' returns.
