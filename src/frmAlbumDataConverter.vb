@@ -225,13 +225,13 @@ Public Class frmAlbumDataConverter
         RegFooterLogoFolder = "logo" & cPublicVar.m_strPathSeparatorChar & "regfooterlogo" & cPublicVar.m_strPathSeparatorChar
 
         'ラジオボタンに変換後のバージョン番号を配置
-        OptOlder.Text = ("ProVer2.11.28").Substring(3).ToLower
-        OptLater.Text = ("ProVer3.01.23").Substring(3).ToLower
+        OptOlder.Text = m_OlderVersion.Substring(3).ToLower
+        OptLater.Text = m_LaterVersion.Substring(3).ToLower
 
         ' The CheckedChanged handler does nothing before Shown, so the matching target is set on
         ' the next line.
         OptLater.Checked = True
-        m_TargetDataVersion = "ProVer3.01.23"
+        m_TargetDataVersion = m_LaterVersion
 
         ' Puts a new, initialised object in every slot of the style array.
         CreateBKBoardStyleInfo()
@@ -426,7 +426,7 @@ Public Class frmAlbumDataConverter
         'ver2.11.29以降で追加された情報
         If OrgAlbumVerName.ToLower >= ("ProVer2.11.29").ToLower Then
 
-            If m_TargetDataVersion = "ProVer2.11.28" Then
+            If m_TargetDataVersion = m_OlderVersion Then
                 strLosingData &= "・オートシェイプ背景色の透明設定" & vbCrLf
             End If
 
@@ -465,7 +465,7 @@ Public Class frmAlbumDataConverter
 
         'チェックが入った場合だけ処理をする
         If CType(sender, RadioButton).Checked Then
-            m_TargetDataVersion = "ProVer2.11.28"
+            m_TargetDataVersion = m_OlderVersion
             ShowLosingData()
         End If
 
@@ -477,7 +477,7 @@ Public Class frmAlbumDataConverter
 
         'チェックが入った場合だけ処理をする
         If CType(sender, RadioButton).Checked Then
-            m_TargetDataVersion = "ProVer3.01.23"
+            m_TargetDataVersion = m_LaterVersion
             ShowLosingData()
         End If
     End Sub
@@ -539,14 +539,14 @@ Public Class frmAlbumDataConverter
 
         'アルバムデータを選択の場合に、変換後のアルバムデータのフォルダーを候補で返すときは、
         '末尾に、上の階層の「cPublicVar.m_TargetDataVersion」を付け足す
-        If cPublicVar.m_TargetDataVersion = "ProVer2.11.28" Then
+        If cPublicVar.m_TargetDataVersion = m_OlderVersion Then
             ' Substring(3) drops the first three characters and the dots are removed, so
             ' "ProVer3.01.23" becomes "ver30123".
-            targetDataVersion = ("ProVer2.11.28").Substring(3).Replace(".", String.Empty).ToLower
+            targetDataVersion = m_OlderVersion.Substring(3).Replace(".", String.Empty).ToLower
             strNewAlbumName &= targetDataVersion
             strAlbumFolderPath = targetFolderpath & strNewAlbumName
         Else
-            targetDataVersion = ("ProVer3.01.23").Substring(3).Replace(".", String.Empty).ToLower
+            targetDataVersion = m_LaterVersion.Substring(3).Replace(".", String.Empty).ToLower
             strNewAlbumName &= targetDataVersion
             strAlbumFolderPath = targetFolderpath & strNewAlbumName
         End If
@@ -567,7 +567,7 @@ Public Class frmAlbumDataConverter
         '変換の実行===================================================================
         '①指定されたアルバムデータの読込
         openResult = mFileOpen.AlbumFileOpen(emstrFilePath, emstrFolderPath, OrgAlbumVerName)
-        If openResult = 0 Or openResult = 2 Then
+        If openResult = FILEOPENERROR Or openResult = FILEOPENNOOPERATION Then
             MessageBox.Show("変換元のアルバムデータの読み込みに失敗しました。", "アルバムデータコンバータ", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
@@ -603,11 +603,11 @@ Public Class frmAlbumDataConverter
         Select Case mFileSave.FileSave(newAlbumFilePath, newAlbumDataFolderPath)
             ' 1 means success. 2 removes the new folder without a message. Any other result shows
             ' a failure and removes the folder. Errors from that removal are ignored.
-            Case 1
+            Case FILESAVESUCCESS
                 MessageBox.Show("変換が完了しました。", "アルバムデータコンバータ", _
                     MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
-            Case 2
+            Case FILESAVECANCEL
                 Try
                     My.Computer.FileSystem.DeleteDirectory(strAlbumFolderPath, FileIO.DeleteDirectoryOption.DeleteAllContents)
                 Catch
