@@ -146,7 +146,6 @@ Public Class frmAlbumDataConverter
         Dim Top As Integer
         Dim pw As Integer
         Dim ph As Integer
-        Dim verItem As String
         Dim rkey As Microsoft.Win32.RegistryKey
 
 
@@ -205,8 +204,7 @@ Public Class frmAlbumDataConverter
         MetricSetting()
 
         ' Turns a stored name like "ProVer3.01.23" into "3.01.23" for display.
-        verItem = m_OldestReadableVersion.Substring(3).ToLower.Replace("ver", String.Empty)
-        Label3.Text = verItem
+        Label3.Text = m_OldestReadableVersion.Substring(3).ToLower.Replace("ver", String.Empty)
 
         TabControl1.SelectedIndex = 0
         ' Centres the picture horizontally in its tab page.
@@ -270,11 +268,8 @@ Public Class frmAlbumDataConverter
     ''' disabled.
     ''' </summary>
     Private Sub btnConvert_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles btnConvert.Paint
-        Dim btn As Button
-        btn = CType(sender, Button)
-
-        With btn
-            If CType(sender, Button).Enabled Then
+        With CType(sender, Button)
+            If .Enabled Then
                 Using icon As Bitmap = My.Resources.iConverticon3232a
                     e.Graphics.DrawImage(icon, 5, CInt((.ClientRectangle.Height - icon.Height) / 2))
                 End Using
@@ -349,7 +344,6 @@ Public Class frmAlbumDataConverter
         Dim intFileNum As Integer = Nothing
         Dim strVerName As String = String.Empty
         Dim strVerText As String
-        Dim num(0) As Integer
 
         Try
             intFileNum = FreeFile()
@@ -359,8 +353,7 @@ Public Class frmAlbumDataConverter
             Input(intFileNum, strCreatorName)
             Input(intFileNum, strVerName)
 
-            num(0) = intFileNum
-            FileClose(num)
+            FileClose(intFileNum)
 
 
             '変換元のアルバムデータの保存バージョンの文字内の半角スペースを空文字列に変換する。
@@ -386,8 +379,7 @@ Public Class frmAlbumDataConverter
             '=================================================================================
             strResult = strVerName
         Catch
-            num(0) = intFileNum
-            FileClose(num)
+            FileClose(intFileNum)
             strResult = String.Empty
         End Try
 
@@ -504,7 +496,6 @@ Public Class frmAlbumDataConverter
 		Dim newAlbumFilePath As String
 		Dim newAlbumDataFolderPath As String
 		Dim strOrgAlbumName As String
-		Dim targetDataVersion As String
 		Dim verItem As String
 		Dim openResult As Integer
 
@@ -542,12 +533,10 @@ Public Class frmAlbumDataConverter
         If cPublicVar.m_TargetDataVersion = m_OlderVersion Then
             ' Substring(3) drops the first three characters and the dots are removed, so
             ' "ProVer3.01.23" becomes "ver30123".
-            targetDataVersion = m_OlderVersion.Substring(3).Replace(".", String.Empty).ToLower
-            strNewAlbumName &= targetDataVersion
+            strNewAlbumName &= m_OlderVersion.Substring(3).Replace(".", String.Empty).ToLower
             strAlbumFolderPath = targetFolderpath & strNewAlbumName
         Else
-            targetDataVersion = m_LaterVersion.Substring(3).Replace(".", String.Empty).ToLower
-            strNewAlbumName &= targetDataVersion
+            strNewAlbumName &= m_LaterVersion.Substring(3).Replace(".", String.Empty).ToLower
             strAlbumFolderPath = targetFolderpath & strNewAlbumName
         End If
 
