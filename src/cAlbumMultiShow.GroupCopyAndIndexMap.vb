@@ -6,12 +6,12 @@ Partial Module cAlbumMultiShow
 
 'アルバムモードでのグループオブジェクトのコピー
     Private Sub CopyAlbumGroupObject(ByVal SrcIndex As Integer, ByVal DestIndex As Integer, ByVal TotalKosu As Integer)
-        Dim tempYobj As Object = Nothing
-        Dim tempTempKosu As Integer
-        Dim tempKosu As Integer
+        Dim tmpNewObj As Object = Nothing
+        Dim tmpCount As Integer
+        Dim tmpObjNo As Integer
         Dim i As Integer, j As Integer
 
-        Dim tmpCol As Object = Nothing
+        Dim tmpSrcObj As Object = Nothing
 
         Try
             ' Each destination table is emptied rather than merged, so after the copy the
@@ -153,247 +153,247 @@ Partial Module cAlbumMultiShow
                     '========================================
                     '横テキストの処理
                     '========================================
-                    tempTempKosu = tempAlbumYokoTextBoxArray(SrcIndex)(j)(i)
+                    tmpCount = tempAlbumYokoTextBoxArray(SrcIndex)(j)(i)
                     ' The count is written before the objects are copied, so if a lookup or copy
                     ' fails part way through a page, the destination count already claims objects
                     ' that were never added.
-                    tempAlbumYokoTextBoxArray(DestIndex)(j)(i) = tempTempKosu
+                    tempAlbumYokoTextBoxArray(DestIndex)(j)(i) = tmpCount
                     ' A count of 0 or less runs no iterations, so empty pages add nothing to the
                     ' table.
-                    For tempKosu = 0 To tempTempKosu - 1
+                    For tmpObjNo = 0 To tmpCount - 1
                         'コレクションにそのページに配置されたデータがあったならコピーを行う
                         'コレクション内に前回のテキストボックス管理番号を元にオブジェクトテーブルから
                         '実態を呼び出し、そこから値をコピーし新しくオブジェクトを作成する
-                        tmpCol = tempAlbumcolYokoTextBox(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
+                        tmpSrcObj = tempAlbumcolYokoTextBox(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
                         ' A new instance is filled for each entry, so the two slots never hold the
                         ' same top-level object and later edits to one slot do not move objects in
                         ' the other.
-                        tempYobj = New cTextBox
-                        cTextBoxCopy(tmpCol, tempYobj)
+                        tmpNewObj = New cTextBox
+                        cTextBoxCopy(tmpSrcObj, tmpNewObj)
                         ' Hashtable.Add throws when the key already exists, which is why every
                         ' destination table is cleared or newly created at the top of this
                         ' routine.
-                        tempAlbumcolYokoTextBox(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                        tempAlbumcolYokoTextBox(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '========================================
                     '吹き出し
                     '========================================
-                    tempTempKosu = tempAlbumLineBalloonArray(SrcIndex)(j)(i)
-                    tempAlbumLineBalloonArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolLineBalloon(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cLineBalloon
-                        cLineBalloonCopy(tmpCol, tempYobj)
-                        tempAlbumcolLineBalloon(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumLineBalloonArray(SrcIndex)(j)(i)
+                    tempAlbumLineBalloonArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolLineBalloon(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cLineBalloon
+                        cLineBalloonCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolLineBalloon(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '========================================
                     '縦テキストの処理
                     '========================================
-                    tempTempKosu = tempAlbumTateTextBoxArray(SrcIndex)(j)(i)
-                    tempAlbumTateTextBoxArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolTateTextBox(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cTextBox
-                        cTextBoxCopy(tmpCol, tempYobj)
-                        tempAlbumcolTateTextBox(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumTateTextBoxArray(SrcIndex)(j)(i)
+                    tempAlbumTateTextBoxArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolTateTextBox(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cTextBox
+                        cTextBoxCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolTateTextBox(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '=======================================
                     '矢印の処理
                     '=======================================
-                    tempTempKosu = tempAlbumArrowArray(SrcIndex)(j)(i)
-                    tempAlbumArrowArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolArrow(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
+                    tmpCount = tempAlbumArrowArray(SrcIndex)(j)(i)
+                    tempAlbumArrowArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolArrow(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
                         ' Arrows, straight lines and added lines all use cLine and cLineCopy, so a
                         ' change to that copy routine affects all three kinds.
-                        tempYobj = New cLine
-                        cLineCopy(tmpCol, tempYobj)
-                        tempAlbumcolArrow(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                        tmpNewObj = New cLine
+                        cLineCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolArrow(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '=======================================
                     '円の処理
                     '=======================================
-                    tempTempKosu = tempAlbumEllipseArray(SrcIndex)(j)(i)
-                    tempAlbumEllipseArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolEllipse(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cEllipse
-                        cEllipseCopy(tmpCol, tempYobj)
-                        tempAlbumcolEllipse(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumEllipseArray(SrcIndex)(j)(i)
+                    tempAlbumEllipseArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolEllipse(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cEllipse
+                        cEllipseCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolEllipse(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '=======================================
                     '四角の処理
                     '=======================================
-                    tempTempKosu = tempAlbumRectArray(SrcIndex)(j)(i)
-                    tempAlbumRectArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolRect(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cRect
-                        cRectCopy(tmpCol, tempYobj)
-                        tempAlbumcolRect(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumRectArray(SrcIndex)(j)(i)
+                    tempAlbumRectArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolRect(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cRect
+                        cRectCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolRect(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '=======================================
                     '直線の処理
                     '=======================================
-                    tempTempKosu = tempAlbumLineArray(SrcIndex)(j)(i)
-                    tempAlbumLineArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolLine(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cLine
-                        cLineCopy(tmpCol, tempYobj)
-                        tempAlbumcolLine(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
+                    tmpCount = tempAlbumLineArray(SrcIndex)(j)(i)
+                    tempAlbumLineArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolLine(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cLine
+                        cLineCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolLine(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
                     Next
                     '=======================================
                     '角カッコの処理
                     '=======================================
-                    tempTempKosu = tempAlbumBracketsArray(SrcIndex)(j)(i)
-                    tempAlbumBracketsArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolBrackets(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
+                    tmpCount = tempAlbumBracketsArray(SrcIndex)(j)(i)
+                    tempAlbumBracketsArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolBrackets(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
                         ' Square brackets, curly braces and left brackets all use cRect and
                         ' cRectCopy, the same class as plain rectangles.
-                        tempYobj = New cRect
-                        cRectCopy(tmpCol, tempYobj)
-                        tempAlbumcolBrackets(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                        tmpNewObj = New cRect
+                        cRectCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolBrackets(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '=======================================
                     '中カッコの処理
                     '=======================================
-                    tempTempKosu = tempAlbumCurlyBraceArray(SrcIndex)(j)(i)
-                    tempAlbumCurlyBraceArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolCurlyBrace(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cRect
-                        cRectCopy(tmpCol, tempYobj)
-                        tempAlbumcolCurlyBrace(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumCurlyBraceArray(SrcIndex)(j)(i)
+                    tempAlbumCurlyBraceArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolCurlyBrace(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cRect
+                        cRectCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolCurlyBrace(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '=======================================
                     '左カッコの処理
                     '=======================================
-                    tempTempKosu = tempAlbumLeftBracketArray(SrcIndex)(j)(i)
-                    tempAlbumLeftBracketArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolLeftBracket(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cRect
-                        cRectCopy(tmpCol, tempYobj)
-                        tempAlbumcolLeftBracket(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumLeftBracketArray(SrcIndex)(j)(i)
+                    tempAlbumLeftBracketArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolLeftBracket(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cRect
+                        cRectCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolLeftBracket(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
                     '=======================================
                     '画像の処理
                     '=======================================
-                    tempTempKosu = tempAlbumClipPicArray(SrcIndex)(j)(i)
-                    tempAlbumClipPicArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolClipPic(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cClipPic
-                        cClipPicCopy(tmpCol, tempYobj)
-                        tempAlbumcolClipPic(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumClipPicArray(SrcIndex)(j)(i)
+                    tempAlbumClipPicArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolClipPic(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cClipPic
+                        cClipPicCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolClipPic(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
 
                     '=======================================
                     '多角形の処理
                     '=======================================
-                    tempTempKosu = tempAlbumPolygonArray(SrcIndex)(j)(i)
-                    tempAlbumPolygonArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolPolygon(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cPolygon
-                        cPolygonCopy(tmpCol, tempYobj)
-                        tempAlbumcolPolygon(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumPolygonArray(SrcIndex)(j)(i)
+                    tempAlbumPolygonArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolPolygon(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cPolygon
+                        cPolygonCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolPolygon(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
 
                     '=======================================
                     '棒の処理
                     '=======================================
-                    tempTempKosu = tempAlbumPoleArray(SrcIndex)(j)(i)
-                    tempAlbumPoleArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolPole(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cPole
-                        cPoleCopy(tmpCol, tempYobj)
-                        tempAlbumcolPole(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumPoleArray(SrcIndex)(j)(i)
+                    tempAlbumPoleArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolPole(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cPole
+                        cPoleCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolPole(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
 
                     '=======================================
                     'グループの処理
                     '=======================================
-                    tempTempKosu = tempAlbumGroupArray(SrcIndex)(j)(i)
-                    tempAlbumGroupArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolGroup(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cGroup
-                        cGroupCopy(tmpCol, tempYobj)
-                        tempAlbumcolGroup(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumGroupArray(SrcIndex)(j)(i)
+                    tempAlbumGroupArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolGroup(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cGroup
+                        cGroupCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolGroup(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
 
                     '=======================================
                     '計測の処理
                     '=======================================
-                    tempTempKosu = tempAlbumMeasureArray(SrcIndex)(j)(i)
-                    tempAlbumMeasureArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolMeasure(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cMeasure
-                        cMeasureCopy(tmpCol, tempYobj)
-                        tempAlbumcolMeasure(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumMeasureArray(SrcIndex)(j)(i)
+                    tempAlbumMeasureArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolMeasure(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cMeasure
+                        cMeasureCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolMeasure(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
 
                     '=======================================
                     'リードの処理
                     '=======================================
-                    tempTempKosu = tempAlbumLeadArray(SrcIndex)(j)(i)
-                    tempAlbumLeadArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolLead(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cLead
-                        cLeadCopy(tmpCol, tempYobj)
-                        tempAlbumcolLead(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumLeadArray(SrcIndex)(j)(i)
+                    tempAlbumLeadArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolLead(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cLead
+                        cLeadCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolLead(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
 
 
                     '=======================================
                     '追加直線の処理
                     '=======================================
-                    tempTempKosu = tempAlbumAddLineArray(SrcIndex)(j)(i)
-                    tempAlbumAddLineArray(DestIndex)(j)(i) = tempTempKosu
-                    For tempKosu = 0 To tempTempKosu - 1
-                        tmpCol = tempAlbumcolAddLine(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tempKosu + 1))
-                        tempYobj = New cLine
-                        cLineCopy(tmpCol, tempYobj)
-                        tempAlbumcolAddLine(DestIndex)(j).Add(CStr((i - 1) * 1000 + tempKosu + 1), tempYobj)
-                        tempYobj = Nothing
-                        tmpCol = Nothing
+                    tmpCount = tempAlbumAddLineArray(SrcIndex)(j)(i)
+                    tempAlbumAddLineArray(DestIndex)(j)(i) = tmpCount
+                    For tmpObjNo = 0 To tmpCount - 1
+                        tmpSrcObj = tempAlbumcolAddLine(SrcIndex)(j).Item(CStr((i - 1) * 1000 + tmpObjNo + 1))
+                        tmpNewObj = New cLine
+                        cLineCopy(tmpSrcObj, tmpNewObj)
+                        tempAlbumcolAddLine(DestIndex)(j).Add(CStr((i - 1) * 1000 + tmpObjNo + 1), tmpNewObj)
+                        tmpNewObj = Nothing
+                        tmpSrcObj = Nothing
                     Next
 
                 Next

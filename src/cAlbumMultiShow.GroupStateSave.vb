@@ -126,10 +126,10 @@ Partial Module cAlbumMultiShow
         Dim a As Integer
         Dim b As Integer
         Dim c As Integer
-        Dim dTmp() As String
-        Dim eTmp() As cPublicVar.PageInfo
-        Dim fTmp() As Boolean
-        Dim gTmp() As cPublicVar.EnumMamezuSize
+        Dim strTmp() As String
+        Dim pageInfoTmp() As cPublicVar.PageInfo
+        Dim blnTmp() As Boolean
+        Dim mamezuSizeTmp() As cPublicVar.EnumMamezuSize
 
         ' While thumbnail printing is busy, the whole save is skipped, including RestoreObject.
         ' This check runs before GetAlbumIndex.
@@ -150,77 +150,77 @@ Partial Module cAlbumMultiShow
         ' earlier instead of getting an empty one. The same applies to every GetUbound check
         ' below.
         If GetUbound(PicArray, 0) >= 0 Then                                                   'Thumb 貼付ファイル名
-            ' ReDim without Preserve makes a new array each time. Reusing dTmp for the next list
+            ' ReDim without Preserve makes a new array each time. Reusing strTmp for the next list
             ' therefore does not share storage with the slot assigned here. Later edits to
             ' PicArray do not change the saved list.
-            ReDim dTmp(GetUbound(PicArray, 0))
-            tempAlbumPicArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(PicArray, 0))
+            tempAlbumPicArray(tmpTabIndex) = strTmp
             ' The copy length is PicArray.Length, so the array made above must hold at least that
             ' many elements, or Array.Copy throws. For example, 12 pictures need an upper bound of
             ' 11.
             Array.Copy(PicArray, tempAlbumPicArray(tmpTabIndex), PicArray.Length)
         End If
         If GetUbound(TitleArray, 0) >= 0 Then                                                 'Thumb タイトル文字列
-            ReDim dTmp(GetUbound(TitleArray, 0))
-            tempAlbumTitleArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(TitleArray, 0))
+            tempAlbumTitleArray(tmpTabIndex) = strTmp
             Array.Copy(TitleArray, tempAlbumTitleArray(tmpTabIndex), TitleArray.Length)
         End If
         If GetUbound(CommentArray, 0) >= 0 Then                                               'コメント文字列
-            ReDim dTmp(GetUbound(CommentArray, 0))
-            tempAlbumCommentArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(CommentArray, 0))
+            tempAlbumCommentArray(tmpTabIndex) = strTmp
             Array.Copy(CommentArray, tempAlbumCommentArray(tmpTabIndex), CommentArray.Length)
         End If
         If GetUbound(HeaderArray, 0) >= 0 Then                                               'ヘッダ文字列
-            ReDim dTmp(GetUbound(HeaderArray, 0))
-            tempAlbumHeaderArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(HeaderArray, 0))
+            tempAlbumHeaderArray(tmpTabIndex) = strTmp
             Array.Copy(HeaderArray, tempAlbumHeaderArray(tmpTabIndex), HeaderArray.Length)
         End If
         If GetUbound(FooterArray, 0) >= 0 Then                                               'フッタ文字列
-            ReDim dTmp(GetUbound(FooterArray, 0))
-            tempAlbumFooterArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(FooterArray, 0))
+            tempAlbumFooterArray(tmpTabIndex) = strTmp
             Array.Copy(FooterArray, tempAlbumFooterArray(tmpTabIndex), FooterArray.Length)
         End If
         If GetUbound(RTFCommentArray, 0) >= 0 Then                                            'Thumb RTFコメント文字列
-            ReDim dTmp(GetUbound(RTFCommentArray, 0))
-            tempAlbumRTFCommentArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(RTFCommentArray, 0))
+            tempAlbumRTFCommentArray(tmpTabIndex) = strTmp
             Array.Copy(RTFCommentArray, tempAlbumRTFCommentArray(tmpTabIndex), RTFCommentArray.Length)
         End If
         If GetUbound(RTFTitleArray, 0) >= 0 Then                                              'Thumb RTFタイトル文字列
-            ReDim dTmp(GetUbound(RTFTitleArray, 0))
-            tempAlbumRTFTitleArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(RTFTitleArray, 0))
+            tempAlbumRTFTitleArray(tmpTabIndex) = strTmp
             Array.Copy(RTFTitleArray, tempAlbumRTFTitleArray(tmpTabIndex), RTFTitleArray.Length)
         End If
         If GetUbound(RTFHeaderArray, 0) >= 0 Then                                               'RTFヘッダ文字列
-            ReDim dTmp(GetUbound(RTFHeaderArray, 0))
-            tempAlbumRTFHeaderArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(RTFHeaderArray, 0))
+            tempAlbumRTFHeaderArray(tmpTabIndex) = strTmp
             Array.Copy(RTFHeaderArray, tempAlbumRTFHeaderArray(tmpTabIndex), RTFHeaderArray.Length)
         End If
         If GetUbound(RTFFooterArray, 0) >= 0 Then                                               'RTFフッタ文字列
-            ReDim dTmp(GetUbound(RTFFooterArray, 0))
-            tempAlbumRTFFooterArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(RTFFooterArray, 0))
+            tempAlbumRTFFooterArray(tmpTabIndex) = strTmp
             Array.Copy(RTFFooterArray, tempAlbumRTFFooterArray(tmpTabIndex), RTFFooterArray.Length)
         End If
         ' The PageInfo elements are copied one by one into a new array sized like tmPageInfo.
         If GetUbound(tmPageInfo, 0) >= 0 Then                                                 'ページ情報
-            ReDim eTmp(GetUbound(tmPageInfo, 0))
-            tempAlbumPageInfo(tmpTabIndex) = eTmp
+            ReDim pageInfoTmp(GetUbound(tmPageInfo, 0))
+            tempAlbumPageInfo(tmpTabIndex) = pageInfoTmp
             Array.Copy(tmPageInfo, tempAlbumPageInfo(tmpTabIndex), tmPageInfo.Length)
         End If
         If GetUbound(MamezuPicArray, 0) >= 0 Then                                            'Thumb まめちしきファイル名
-            ReDim dTmp(GetUbound(MamezuPicArray, 0))
-            tempAlbumMamezuPicArray(tmpTabIndex) = dTmp
+            ReDim strTmp(GetUbound(MamezuPicArray, 0))
+            tempAlbumMamezuPicArray(tmpTabIndex) = strTmp
             Array.Copy(MamezuPicArray, tempAlbumMamezuPicArray(tmpTabIndex), MamezuPicArray.Length)
         End If
         ' The Mamezu lists get separate arrays of their own element types, so each needs its own
         ' temp variable of matching type.
         If GetUbound(MamezuShowArray, 0) >= 0 Then                                            'Thumb まめちしきを表示するか、否か
-            ReDim fTmp(GetUbound(MamezuShowArray, 0))
-            tempAlbumMamezuShowArray(tmpTabIndex) = fTmp
+            ReDim blnTmp(GetUbound(MamezuShowArray, 0))
+            tempAlbumMamezuShowArray(tmpTabIndex) = blnTmp
             Array.Copy(MamezuShowArray, tempAlbumMamezuShowArray(tmpTabIndex), MamezuShowArray.Length)
         End If
         If GetUbound(MamezuSizeArray, 0) >= 0 Then                                            'Thumb まめちしきの大きさ
-            ReDim gTmp(GetUbound(MamezuSizeArray, 0))
-            tempAlbumMamezuSizeArray(tmpTabIndex) = gTmp
+            ReDim mamezuSizeTmp(GetUbound(MamezuSizeArray, 0))
+            tempAlbumMamezuSizeArray(tmpTabIndex) = mamezuSizeTmp
             Array.Copy(MamezuSizeArray, tempAlbumMamezuSizeArray(tmpTabIndex), MamezuSizeArray.Length)
         End If
 

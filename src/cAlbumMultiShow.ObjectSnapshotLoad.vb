@@ -245,16 +245,16 @@ Partial Module cAlbumMultiShow
 		Dim i As Integer
 		
 		Dim tmpAlbumIndex As Integer
-		Dim tmpAlbumm_AlbumIndex As Integer
+		Dim tmpCurrentAlbumIndex As Integer
 		Dim tmpAlbumTotalPage As Integer
 		
 		tmpAlbumIndex = GetAlbumIndex(tmpTabIndex)
-		tmpAlbumm_AlbumIndex = GetAlbumIndex(m_AlbumTabIndex)
+		tmpCurrentAlbumIndex = GetAlbumIndex(m_AlbumTabIndex)
 		
 		tmpAlbumTotalPage = GetAlbumTotalpageNum(tmpTabIndex)
 		' For the album open in m_AlbumTabIndex, the live page count is used instead of the stored
 		' one. A count of zero or less makes the group blank.
-		If tmpAlbumIndex <> tmpAlbumm_AlbumIndex Then
+		If tmpAlbumIndex <> tmpCurrentAlbumIndex Then
 			tmpAlbumTotalPage = GetAlbumTotalpageNum(tmpTabIndex)
 		Else
 			tmpAlbumTotalPage = cPublicVar.m_TotalpageNum
@@ -329,7 +329,7 @@ Partial Module cAlbumMultiShow
 	Public Function tempAlbumGetTotalKosu(ByVal Index As Integer, ByVal PageNum As Integer) As Integer
 		Dim i As Integer
 		Dim Kosu As Integer
-		Dim GruopKosu As Integer
+		Dim LastStoredPage As Integer
 		
 		'ページ数が0ページ以下の時
 		If PageNum <= 0 Then
@@ -337,13 +337,13 @@ Partial Module cAlbumMultiShow
 			Exit Function
 		End If
 		
-		GruopKosu = GetUbound(tempAlbumPageInfo(Index), 0)
+		LastStoredPage = GetUbound(tempAlbumPageInfo(Index), 0)
 		
 		Kosu = 0
 		For i = 1 To PageNum
 			' Stored pages use their own layout. Later pages take their count from
 			' cPublicVar.GetAddKosu.
-			If i <= GruopKosu Then
+			If i <= LastStoredPage Then
 				With tempAlbumStyles(tempAlbumPageInfo(Index)(i).tmLayoutStyle, tempAlbumPageInfo(Index)(i).tmSelectedPicSheetNum, tempAlbumPageInfo(Index)(i).tmFlagSelectedPaper, Index)
 					Kosu = .tmTatenum * .tmYokonum
 				End With
@@ -360,8 +360,8 @@ Partial Module cAlbumMultiShow
 	Public Function tempAlbumGetPicPageNum(ByVal Index As Integer, ByVal tmpPicNum As Integer) As Integer
 		Dim i As Integer
 		Dim Kosu As Integer
-		Dim Kosu2 As Integer
-		Dim K As Integer
+		Dim PageKosu As Integer
+		Dim tmpPageNum As Integer
 		
 		' Picture 0 belongs to page 1. A negative number also lands on page 1, because the first
 		' page's total already reaches it.
@@ -371,34 +371,34 @@ Partial Module cAlbumMultiShow
 		End If
 		
 		Kosu = 0
-		K = 1
-		' K moves with i, so on early exit it is the first page whose running total reaches
+		tmpPageNum = 1
+		' tmpPageNum moves with i, so on early exit it is the first page whose running total reaches
 		' tmpPicNum. With pages holding 4 and 6, picture 7 gives page 2, since 4 < 7 and 10 >= 7.
 		For i = 1 To tempAlbumTotalpageNum(Index)
 			With tempAlbumStyles(tempAlbumPageInfo(Index)(i).tmLayoutStyle, tempAlbumPageInfo(Index)(i).tmSelectedPicSheetNum, tempAlbumPageInfo(Index)(i).tmFlagSelectedPaper, Index)
-				Kosu2 = .tmTatenum * .tmYokonum
-				Kosu = Kosu + Kosu2
+				PageKosu = .tmTatenum * .tmYokonum
+				Kosu = Kosu + PageKosu
 			End With
 			If Kosu >= tmpPicNum Then
 				Exit For
 			Else
-				K = K + 1
+				tmpPageNum = tmpPageNum + 1
 			End If
 		Next 
-		' Past the stored pages, each further page is counted with page K's size. Beyond the last
+		' Past the stored pages, each further page is counted with page tmpPageNum's size. Beyond the last
 		' stored page that is the last page's size. The loop ends only if that size is above zero.
 		If i > tempAlbumTotalpageNum(Index) Then
-			Kosu2 = tempAlbumGetAddKosu(Index, K)
+			PageKosu = tempAlbumGetAddKosu(Index, tmpPageNum)
 			Do 
-				Kosu = Kosu + Kosu2
+				Kosu = Kosu + PageKosu
 				If Kosu >= tmpPicNum Then
 					Exit Do
 				Else
-					K = K + 1
+					tmpPageNum = tmpPageNum + 1
 				End If
 			Loop 
 		End If
-		tempAlbumGetPicPageNum = K
+		tempAlbumGetPicPageNum = tmpPageNum
 	End Function
 	
 	Public Function tempAlbumGetDefaultFlagTY(ByVal Index As Integer) As Integer

@@ -24,7 +24,7 @@ Partial Module cAlbumMultiShow
         Dim i As Integer
         Dim tmpKosu As Integer                                          'ページ固有のアイテム数の取得
         Dim tmpStartKosu As Integer                                     'スタートKosu
-        Dim tmpAlbumTabIndex As Integer                                 '選択中のタブのアルバムIndex
+        Dim tmpCurrentAlbumIndex As Integer                             '選択中のタブのアルバムIndex
 
         Dim tmpIndex As Integer
 
@@ -32,7 +32,7 @@ Partial Module cAlbumMultiShow
         ' while the tables take the converted index.
         tmpIndex = Index
         Index = GetAlbumIndex(Index)
-        tmpAlbumTabIndex = GetAlbumIndex(m_AlbumTabIndex)
+        tmpCurrentAlbumIndex = GetAlbumIndex(m_AlbumTabIndex)
 
         ' When the page has no items, the slot loops do not run and only the header and footer
         ' checks decide.
@@ -40,7 +40,7 @@ Partial Module cAlbumMultiShow
 
         ' A page on a tab other than the selected one is read from the temporary tables. The
         ' selected tab is read from the live arrays in the Else branch.
-        If Index <> tmpAlbumTabIndex Then
+        If Index <> tmpCurrentAlbumIndex Then
 
             'マルチタブを使用しているため、前ページまでの総数を各オブジェクトの開始位置としています。
             tmpStartKosu = tempAlbumGetTotalKosu(Index, tmpPageNum - 1)  'スタートKosu

@@ -292,7 +292,7 @@ Partial Module cAlbumMultiShow
 		Path = GetSettingFileFolderPath & m_strPathSeparatorChar
 		strFilePath = Path & "RayoutSettings.ini"
 		
-		Dim tmpComboNomberTabIndex As Integer
+		Dim tmpComboNumberTabIndex As Integer
 		Dim tmpStyleNum As Integer
 		Dim tmpArrangementNum As Integer
 		Dim tmpPics As Integer
@@ -315,7 +315,7 @@ Partial Module cAlbumMultiShow
                 Input(fp, tmpFlagRotate) '回転対象
                 Input(fp, tmpPics)
                 Input(fp, tmpPics) '全ページを表示に合わせる！
-                Input(fp, tmpComboNomberTabIndex)
+                Input(fp, tmpComboNumberTabIndex)
                 Input(fp, tmpArrangementNum)
                 Input(fp, tmpStyleNum)
                 FileClose(fp)
@@ -323,27 +323,27 @@ Partial Module cAlbumMultiShow
 
                 '一括設定モード時の設定として保管しておく
                 
-                m_FlagShowNumber = tmNumberInfomation(tmpComboNomberTabIndex).tmFlagShowNumber
+                m_FlagShowNumber = tmNumberInfomation(tmpComboNumberTabIndex).tmFlagShowNumber
                 ' The three values read from the file index tmNumberInfomation and tmStyle. An
                 ' out-of-range value throws inside the Try, and any settings after that point stay
                 ' unchanged.
-                m_FlagTBSelect = tmNumberInfomation(tmpComboNomberTabIndex).tmFlagTBSelect
-                m_FlagPosition = tmNumberInfomation(tmpComboNomberTabIndex).tmFlagPosition
-                m_TBSpace = tmNumberInfomation(tmpComboNomberTabIndex).tmTBSpace
-                m_NumFontName = tmNumberInfomation(tmpComboNomberTabIndex).tmNumFontName
-                m_NumFontSize = tmNumberInfomation(tmpComboNomberTabIndex).tmNumFontSize
-                m_FlagKeisenShow = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmKeisenShow
-                m_FlagYohakuShow = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmYohakuShow
-                m_TitleShowOneSelect = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmTitleShowSelect
-                m_CommentShowMultiSelect = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmCommentShowSelect
-                m_FileExtention = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmFileExtention
-                m_PictureDateFormat = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmPictureDateFormat
-                m_FlagDatePrefix = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmFlagDatePrefix
-                m_strDatePrefix = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmstrDatePrefix
-                m_strPicNumFormatLeft = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmstrPicNumFormatLeft
-                m_strPicNumFormatRight = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmstrPicNumFormatRight
-                m_PicStartNum = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmPicStartNum
-                m_PicNumFormat = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNomberTabIndex).tmPicNumFormat
+                m_FlagTBSelect = tmNumberInfomation(tmpComboNumberTabIndex).tmFlagTBSelect
+                m_FlagPosition = tmNumberInfomation(tmpComboNumberTabIndex).tmFlagPosition
+                m_TBSpace = tmNumberInfomation(tmpComboNumberTabIndex).tmTBSpace
+                m_NumFontName = tmNumberInfomation(tmpComboNumberTabIndex).tmNumFontName
+                m_NumFontSize = tmNumberInfomation(tmpComboNumberTabIndex).tmNumFontSize
+                m_FlagKeisenShow = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmKeisenShow
+                m_FlagYohakuShow = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmYohakuShow
+                m_TitleShowOneSelect = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmTitleShowSelect
+                m_CommentShowMultiSelect = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmCommentShowSelect
+                m_FileExtention = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmFileExtention
+                m_PictureDateFormat = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmPictureDateFormat
+                m_FlagDatePrefix = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmFlagDatePrefix
+                m_strDatePrefix = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmstrDatePrefix
+                m_strPicNumFormatLeft = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmstrPicNumFormatLeft
+                m_strPicNumFormatRight = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmstrPicNumFormatRight
+                m_PicStartNum = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmPicStartNum
+                m_PicNumFormat = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmPicNumFormat
 
                 'UPGRADE_WARNING: オブジェクト m_FlagCommentKeisenDraw の既定プロパティを解決できませんでした。 6BA9B8D2-2A6C-48AD-BE11-94C97AB23300 をクリックしてください。
                 m_FlagCommentKeisenDraw = m_FlagKeisenShow
