@@ -270,13 +270,9 @@ Partial Module cAlbumMultiShow
 	'----2005.02.08
 	'選択された用紙の枚数を差し引いた値を返す
 	Private Function tempAlbumGetOnCaseOfInvalidPageNum(ByVal Index As Integer, ByVal PageNum As Integer) As Integer
-		Dim imax2 As Integer
-		
 		' Always returns the last stored page index and ignores PageNum, so callers clamp
 		' out-of-range pages to the last page.
-		imax2 = GetUbound(tempAlbumPageInfo(Index), 0)
-		
-		tempAlbumGetOnCaseOfInvalidPageNum = imax2
+		tempAlbumGetOnCaseOfInvalidPageNum = GetUbound(tempAlbumPageInfo(Index), 0)
 		
 	End Function
 	'【タブ】「レイアウト」

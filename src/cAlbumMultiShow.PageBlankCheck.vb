@@ -216,8 +216,7 @@ Partial Module cAlbumMultiShow
     ''' <remarks>2013.07.10</remarks>
     Private Function HeaderFooterLogoFileExists(tmpPHFTCSelect As cPublicVar.EnumPHFTC) As Boolean
         ' A configured logo whose file is missing on disk does not count as page content.
-        Dim FileName As String = cDrawPicture.GetHeaderFooterLogoFilePath(tmpPHFTCSelect)
-        Return My.Computer.FileSystem.FileExists(FileName)
+        Return My.Computer.FileSystem.FileExists(cDrawPicture.GetHeaderFooterLogoFilePath(tmpPHFTCSelect))
     End Function
 
     ''' <summary>
@@ -229,8 +228,7 @@ Partial Module cAlbumMultiShow
         ' Clamp first so that an out-of-range page number reads the nearest page's style.
         PageNum = GetOnCaseOfInvalidPageNum(PageNum)
         ' The style is chosen per page by its layout style, picture sheet number and paper flag.
-        Dim RetFlag As Boolean = tmStyle(tmPageInfo(PageNum).tmLayoutStyle, tmPageInfo(PageNum).tmSelectedPicSheetNum, tmPageInfo(PageNum).tmFlagSelectedPaper).tmHeaderLogoinfo.FlagShow
-        Return RetFlag
+        Return tmStyle(tmPageInfo(PageNum).tmLayoutStyle, tmPageInfo(PageNum).tmSelectedPicSheetNum, tmPageInfo(PageNum).tmFlagSelectedPaper).tmHeaderLogoinfo.FlagShow
     End Function
 
     ''' <summary>
@@ -240,8 +238,7 @@ Partial Module cAlbumMultiShow
     ''' <returns>Boolean</returns>
     Private Function GetFooterLogoFlagShow(PageNum As Integer) As Boolean
         PageNum = GetOnCaseOfInvalidPageNum(PageNum)
-        Dim RetFlag As Boolean = tmStyle(tmPageInfo(PageNum).tmLayoutStyle, tmPageInfo(PageNum).tmSelectedPicSheetNum, tmPageInfo(PageNum).tmFlagSelectedPaper).tmFooterLogoinfo.FlagShow
-        Return RetFlag
+        Return tmStyle(tmPageInfo(PageNum).tmLayoutStyle, tmPageInfo(PageNum).tmSelectedPicSheetNum, tmPageInfo(PageNum).tmFlagSelectedPaper).tmFooterLogoinfo.FlagShow
     End Function
 
     ''' <summary>
@@ -267,8 +264,7 @@ Partial Module cAlbumMultiShow
     ''' <returns>Boolean</returns>
     Private Function GetFlagFooter(PageNum As Integer) As Boolean
         PageNum = GetOnCaseOfInvalidPageNum(PageNum)
-        Dim RetFlag As Boolean = tmStyle(tmPageInfo(PageNum).tmLayoutStyle, tmPageInfo(PageNum).tmSelectedPicSheetNum, tmPageInfo(PageNum).tmFlagSelectedPaper).tmFlagFooter
-        Return RetFlag
+        Return tmStyle(tmPageInfo(PageNum).tmLayoutStyle, tmPageInfo(PageNum).tmSelectedPicSheetNum, tmPageInfo(PageNum).tmFlagSelectedPaper).tmFlagFooter
     End Function
 
     ''' <summary>

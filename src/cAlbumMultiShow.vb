@@ -123,7 +123,6 @@ Partial Module cAlbumMultiShow
 		' failing statement is skipped and its target keeps the value it had before, while the
 		' later steps still run.
 		Dim i, j, k As Integer
-		Dim tmpXXXpp As Integer
 		m_MaxPicNum = 0 'アルバム編集画面で使用するグループの最大表示可能写真枚数
 		m_MaxMamezuNum = 0 'アルバム編集画面で使用するグループの最大表示可能写真枚数
 		LastPicNum = 0
@@ -152,10 +151,9 @@ Partial Module cAlbumMultiShow
             m_TotalpageNum = 2
         Else                                                    ' Else 2P、1P
             ReDim tmPageInfo(2)
-            tmpXXXpp = 1
-            tmPageInfo(tmpXXXpp).tmLayoutStyle = m_SelectedTabNum
-            tmPageInfo(tmpXXXpp).tmSelectedPicSheetNum = m_SelectedPicSheetNum
-            tmPageInfo(tmpXXXpp).tmFlagSelectedPaper = m_FlagSelectedPaper
+            tmPageInfo(1).tmLayoutStyle = m_SelectedTabNum
+            tmPageInfo(1).tmSelectedPicSheetNum = m_SelectedPicSheetNum
+            tmPageInfo(1).tmFlagSelectedPaper = m_FlagSelectedPaper
             tmPageInfo(2) = tmPageInfo(1)
             m_PageNumL = 0
             m_TotalpageNum = 2
