@@ -286,7 +286,7 @@ Partial Module cAlbumMultiShow
 		' Under Option Strict Off the Boolean test and the bit test are combined bitwise, and any
 		' nonzero result counts as True. So 3, 16, 17 and 19 all return True, while 1, 2, 4 and 8
 		' return False.
-		If (tmpCommentShowSelect = 3) Or (tmpCommentShowSelect And 16) Then
+		If (tmpCommentShowSelect = mObjectCommon.EnumShowSelect.mm_OnlyPicNum) Or (tmpCommentShowSelect And mObjectCommon.EnumShowSelect.mm_PicNum) Then
 			CommentIncludePicNum = True
 		End If
 	End Function
