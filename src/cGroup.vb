@@ -119,25 +119,25 @@ Class cGroup
     ''' </summary>
     Function RemoveMember(ObjType As EnumObjectSelect, ObjNum As Integer) As Integer
         Dim i, j, k As Integer
-        Dim gLastIndex As Integer
+        Dim FoundIndex As Integer
 
-        gLastIndex = -1
+        FoundIndex = -1
         For i = 0 To cPublicVar.GetUbound(m_MemberClass, 0)
             ' And evaluates both sides, so MemberObjNum is indexed even when the kind differs. It
             ' must be at least as long as MemberClass.
             If ((m_MemberClass(i) = ObjType) And (m_MemberObjNum(i) = ObjNum)) Then
-                gLastIndex = i
+                FoundIndex = i
                 Exit For
             End If
         Next
 
-        If (gLastIndex = -1) Then
+        If (FoundIndex = -1) Then
             Return (0)
         End If
 
         k = cPublicVar.GetUbound(m_MemberClass, 0)
 
-        For j = gLastIndex To k - 1
+        For j = FoundIndex To k - 1
             m_MemberClass(j) = m_MemberClass(j + 1)
             m_MemberObjNum(j) = m_MemberObjNum(j + 1)
         Next

@@ -13,7 +13,7 @@ Friend Class cPolygon
     ''' Stays Nothing until the first Point assignment. After growth it holds indexes 0 to NumPoint
     ''' - 1.
     ''' </summary>
-    Private m_p() As mObjectCommon.Vector2f ' 位置( X, Y )
+    Private m_Points() As mObjectCommon.Vector2f ' 位置( X, Y )
 
     Private m_center As mObjectCommon.Vector2f ' 中心位置
 
@@ -145,7 +145,7 @@ Friend Class cPolygon
         '   機能：位置
         '-----------------------------------------------------------
         Get
-            Point = m_p(Index)
+            Point = m_Points(Index)
         End Get
         Set(ByVal Value As mObjectCommon.Vector2f)
         '-----------------------------------------------------------
@@ -160,16 +160,16 @@ Friend Class cPolygon
         '       その際、配列要素数を必要なだけ拡張（Redim）する為、
         '       大量のデータを処理する場合、処理速度の低下を招きます。
         '-----------------------------------------------------------
-        If (cPublicVar.GetUbound(m_p, 0) < Index) Then
+        If (cPublicVar.GetUbound(m_Points, 0) < Index) Then
             ' The array grows only when Index passes the current upper bound. Jumping ahead leaves
             ' gaps: writing index 5 into a 3-point array leaves indexes 3 and 4 at the default
             ' Vector2f value, and NumPoint becomes 6.
-            ReDim Preserve m_p(Index)
+            ReDim Preserve m_Points(Index)
             ' NumPoint changes only when the array grows. Overwriting an existing point leaves it
             ' as it is.
             NumPoint = Index + 1
         End If
-            m_p(Index) = Value
+            m_Points(Index) = Value
         End Set
     End Property
     ''' <summary>
@@ -246,10 +246,10 @@ Friend Class cPolygon
         Get
             ' Unlike Point, PX and PY never grow the array. The element at Index must already
             ' exist, added through Point.
-            PX = m_p(Index).x
+            PX = m_Points(Index).x
         End Get
         Set(ByVal Value As Single)
-            m_p(Index).x = Value
+            m_Points(Index).x = Value
 
         End Set
     End Property
@@ -262,10 +262,10 @@ Friend Class cPolygon
     '-----------------------------------------------------------
     Public Property PY(ByVal Index As Integer) As Single
         Get
-            PY = m_p(Index).y
+            PY = m_Points(Index).y
         End Get
         Set(ByVal Value As Single)
-            m_p(Index).y = Value
+            m_Points(Index).y = Value
 
         End Set
     End Property

@@ -548,7 +548,7 @@ Module cPublicVar
     Public m_TextSaveForAlbumTemplate As TextSaveForAlbumTemplate
     Public m_PicSizeUnit As EnumPicSizeUnit
     Public m_SeparatorColor As Color
-    Public m_FillBoderOption As FillBorderOption
+    Public m_FillBorderOption As FillBorderOption
     Public m_frmFillBorderOptionLeft As Integer
     Public m_frmFillBorderOptionTop As Integer
     Public m_LayoutChangeKind As EnumLayoutChangeKind
@@ -627,7 +627,7 @@ Module cPublicVar
     ''' <summary>
     ''' UpdateStatus multiplies its fraction from 0 to 1 by this to get a percentage.
     ''' </summary>
-    Public Const m_ExcelSPratio As Single = 100
+    Public Const m_StatusPercentRatio As Single = 100
 
     Public Const m_FolderTreeErrorLogFileName As String = "FolderTreeErrorLog.txt"
     Public Const m_frmSplashErrorLogFileName As String = "frmSplashErrorLog.txt"
@@ -642,8 +642,8 @@ Module cPublicVar
     Public Const m_InitialSplitter7Distance As Integer = 170
     Public Const m_RecentFolderFileName As String = "RecentFolder.ini"
     Public Const m_PhotomasterInfoTitleHeader As String = "1.タイトル"
-    Public Const m_PhotomasterInfoSeviceStartHeader As String = "2.提供日(開始)"
-    Public Const m_PhotomasterInfoSeviceEndHeader As String = "3.提供日(終了)"
+    Public Const m_PhotomasterInfoServiceStartHeader As String = "2.提供日(開始)"
+    Public Const m_PhotomasterInfoServiceEndHeader As String = "3.提供日(終了)"
     Public Const m_PhotomasterInfoPriorityHeader As String = "4.重要度"
     Public Const m_PhotomasterInfoContentsHeader As String = "5.内容"
     Public Const m_PhotomasterInfoFileDownLoadURL As String = "http://www.vendor.example/software/photomaster2/downloadfiles/photomastinfo.txt"
@@ -771,13 +771,13 @@ Module cPublicVar
     Public m_FlagReDoUnDoSetted As Boolean = False
 
     ''' <summary>
-    ''' Paints an etched frame around GroupBox1 on g and leaves a gap for the caption. No caption
+    ''' Paints an etched frame around tmpGroupBox on g and leaves a gap for the caption. No caption
     ''' text is drawn here.
     ''' </summary>
-    Public Sub GroupBoxDraw3DStyle(ByVal GroupBox1 As GroupBox, ByVal g As Graphics)
-        Dim textSize As SizeF = g.MeasureString(GroupBox1.Text, GroupBox1.Font)
+    Public Sub GroupBoxDraw3DStyle(ByVal tmpGroupBox As GroupBox, ByVal g As Graphics)
+        Dim textSize As SizeF = g.MeasureString(tmpGroupBox.Text, tmpGroupBox.Font)
         Dim borderTop As Integer
-        If GroupBox1.Text <> String.Empty Then
+        If tmpGroupBox.Text <> String.Empty Then
             ' The frame's top edge runs through the middle of the caption line. For example, a
             ' 16-pixel-high caption puts it at y = 8.
             borderTop = CInt(textSize.Height / 2)
@@ -792,7 +792,7 @@ Module cPublicVar
             .ExcludeClip(New Rectangle(5, 0, CInt(textSize.Width), CInt(textSize.Height)))
         End With
         ' Height is reduced by borderTop so the bottom edge stays inside the control.
-        ControlPaint.DrawBorder3D(g, 0, borderTop, GroupBox1.Width, GroupBox1.Height - borderTop, Border3DStyle.Etched)
+        ControlPaint.DrawBorder3D(g, 0, borderTop, tmpGroupBox.Width, tmpGroupBox.Height - borderTop, Border3DStyle.Etched)
     End Sub
 
     ''' <summary>
@@ -1021,9 +1021,9 @@ Module cPublicVar
         Dim hBrush, hFont, hOldBrush, hOldFont, hOldPen, hPen, percent, textX, textY, hdc, picHeight As Integer
         Dim picWidth As Integer = pic.Width
         picHeight = pic.Height
-        ' The fraction is scaled by m_ExcelSPratio (100) and rounded by CInt. For example, 0.456
+        ' The fraction is scaled by m_StatusPercentRatio (100) and rounded by CInt. For example, 0.456
         ' gives CInt(45.6) = 46.
-        percent = CInt(m_ExcelSPratio * sngPercent)
+        percent = CInt(m_StatusPercentRatio * sngPercent)
         ' Side effect: the rounded figure is stored on the default instance of frmPicStatus.
         My.Forms.frmPicStatus.emPercent = percent
         Dim strPercent As String = percent.ToString() & "%"
@@ -1692,7 +1692,7 @@ Module cPublicVar
 
     Public Structure FillBorderOption
         Dim FlagDrawBorder As Boolean
-        Dim BorederLineColor As Integer
+        Dim BorderLineColor As Integer
         Dim BorderLineWeightIndex As Integer
         Dim FlagFill As Boolean
         Dim FillColor As Integer
