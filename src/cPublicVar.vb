@@ -893,7 +893,7 @@ Module cPublicVar
     ''' 4 give picture 8 slot 2. Picture 0 gives 0.
     ''' </summary>
     Public Function GetPicPos(ByVal tmpPicNum As Integer) As Integer
-        Dim picPos As Integer, i As Integer
+        Dim i As Integer
         Dim restNum As Integer = tmpPicNum
         Dim kosu As Integer
         For i = 1 To m_TotalpageNum
@@ -915,8 +915,7 @@ Module cPublicVar
             kosu = GetAddKosu(i)
             restNum = (restNum - 1) Mod kosu + 1
         End If
-        picPos = restNum
-        Return picPos
+        Return restNum
     End Function
 
     ''' <summary>
@@ -1054,8 +1053,7 @@ Module cPublicVar
         byteCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(strPercent)
         ' CPointToPixelY must be set before the first call, because it turns the 9-point size into
         ' the pixel height passed to CreateFont.
-        Dim fontHeight As Single = 9 * CPointToPixelY
-        hFont = cAPIFunctions.CreateFont(CInt(fontHeight), 0, 0, 0, 0, 0, 0, 0, 1, 0, 0, 0, 0, "ＭＳ Ｐゴシック")
+        hFont = cAPIFunctions.CreateFont(CInt(9 * CPointToPixelY), 0, 0, 0, 0, 0, 0, 0, 1, 0, 0, 0, 0, "ＭＳ Ｐゴシック")
         hOldFont = cAPIFunctions.SelectObject(hdc, hFont)
         cAPIFunctions.TextOut(hdc, textX, textY, strPercent, byteCount)
         cAPIFunctions.SelectObject(hdc, hOldFont)
@@ -1101,8 +1099,7 @@ Module cPublicVar
         Dim i As Integer
         Try
             For i = Application.OpenForms.Count - 1 To 0 Step -1
-                Dim openFormName As String = Application.OpenForms(i).Name
-                If FormName.ToLower().Equals(openFormName.ToLower()) Then
+                If FormName.ToLower().Equals(Application.OpenForms(i).Name.ToLower()) Then
                     Return True
                 End If
             Next
