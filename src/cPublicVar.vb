@@ -713,13 +713,13 @@ Module cPublicVar
     Public PicSheetNum(4) As Integer
     Public tmNumberInfomation(9) As NumberInformation
     Public m_UserPaperName As String = ""
-    Public FlagCoverShowCheck(9) As Boolean
-    Public CoverItemIndex(9) As Integer
-    Public CoverContents(9) As String
+    Public FlagCoverShowCheck(m_CoverItemUB) As Boolean
+    Public CoverItemIndex(m_CoverItemUB) As Integer
+    Public CoverContents(m_CoverItemUB) As String
     ''' <summary>
     ''' Upper bounds 20 and 5 give RegWordNum + 1 rows and RegWordKind columns.
     ''' </summary>
-    Public RegWordArray(20, 5) As String
+    Public RegWordArray(RegWordNum, 5) As String
     Public m_RegWordGroupName(5) As String
     Public m_FlagGroupListShow(5) As Boolean
     Public m_FlagThumbNailPicDragDrop As Boolean = False
