@@ -1061,7 +1061,7 @@ Module cPublicVar
         ' The mix mode changes only after the text is drawn, so the bar pass combines with the
         ' background and the text already there. Drawing the text after the bar would change what
         ' shows.
-        cAPIFunctions.SetROP2(hdc, FICC_CYAN)
+        cAPIFunctions.SetROP2(hdc, 10) ' R2_NOTXORPEN
         ' Zero or a negative value blanks the whole box with the background colour and leaves no
         ' bar. In the other branch, 0.25 on a 200-pixel box gives a 50-pixel bar.
         If sngPercent > 0 Then
