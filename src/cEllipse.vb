@@ -9,20 +9,20 @@ Class cEllipse
     Dim m_pX1, m_pY1, m_pX2, m_tX2, m_pY2 As Single
     Dim m_pL, m_pT, m_pW, m_pH As Single
 
-    Dim m_LineColorIndex As Integer = 16
-    Dim m_LineWeightIndex As Integer = 3
+    Dim m_LineColorIndex As Integer = InitLineColorIndex
+    Dim m_LineWeightIndex As Integer = InitLineWeightIndex
 
-    Dim m_BackColorIndex As Integer = 39
+    Dim m_BackColorIndex As Integer = InitBackColorIndex
     Dim m_PenStyle As cPenStyle = InitPenStyle
 
     Dim m_FlagTextBoxShow As Boolean = False
 
 
     Dim m_strText As String = "" ' Rectangleの文字
-    Dim m_FontName As Integer = 2 ' Rectangleの文字のフォント名設定
+    Dim m_FontName As Integer = InitFontName ' Rectangleの文字のフォント名設定
     Dim m_FontBold As Boolean = False ' Rectangleの文字のフォントスタイルBold設定
-    Dim m_FontSize As Integer = 11 ' Rectangleの文字のフォントサイズ設定
-    Dim m_FontColorIndex As Integer = 16 ' Rectangleの文字のカラー設定
+    Dim m_FontSize As Integer = InitFontSize ' Rectangleの文字のフォントサイズ設定
+    Dim m_FontColorIndex As Integer = InitFontColorIndex ' Rectangleの文字のカラー設定
     Dim m_AlignH As nAlignH = nAlignH.mm_Center ' Rectangleの文字の水平配置設定
     Dim m_AlignV As nAlignV = nAlignV.mm_vCenter ' Rectangleの文字の垂直配置設定
     Dim m_ULine As Boolean = False ' Rectangleの文字のフォントスタイルUnderLine設定
@@ -49,7 +49,7 @@ Class cEllipse
 
     Dim m_FlagAlphaBlend As Boolean = False
     Dim m_FlagSameWidthAndHeight As Boolean = False
-    Dim m_AlphaBlendPercent As Single = 60.0F
+    Dim m_AlphaBlendPercent As Single = m_AlphaBlendPercentConst
 
     ReadOnly Property ClassName() As String
         Get

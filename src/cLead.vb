@@ -22,12 +22,12 @@ Class cLead
     Dim m_strText As String
 
     Dim m_BackColorIndex As Integer = -1
-    Dim m_FontName As Integer = 2
+    Dim m_FontName As Integer = InitFontName
     Dim m_FontBold As Boolean = False
     Dim m_FontSize As Integer = 10
     Dim m_AlignH As nAlignH = nAlignH.mm_hLeft
     Dim m_AlignV As nAlignV = nAlignV.mm_vCenter
-    Dim m_FontColorIndex As Integer = 16
+    Dim m_FontColorIndex As Integer = InitFontColorIndex
 
     Dim m_AutoSize As Boolean = False
     Dim m_Orientation As EnumOrientation = EnumOrientation.mm_Horizontal
@@ -39,8 +39,8 @@ Class cLead
     Dim m_W2 As Single = 2.0F
     Dim m_T As Single = 0.0F
 
-    Dim m_LineColorIndex As Integer = 16
-    Dim m_LineWeightIndex As Integer = 3
+    Dim m_LineColorIndex As Integer = InitLineColorIndex
+    Dim m_LineWeightIndex As Integer = InitLineWeightIndex
 
     Dim m_PenStyle As cPenStyle = cPenStyle.mm_PS_SOLID
 
@@ -68,7 +68,7 @@ Class cLead
     Dim m_Zorder As Integer
 
     Dim m_FlagAlphaBlend As Boolean = False
-    Dim m_AlphaBlendPercent As Single = 60.0F
+    Dim m_AlphaBlendPercent As Single = m_AlphaBlendPercentConst
 
     ReadOnly Property ClassName() As String
         Get

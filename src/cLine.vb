@@ -10,8 +10,8 @@ Class cLine
     Dim m_pX2 As Single
     Dim m_pY2 As Single
 
-    Dim m_LineColorIndex As Integer = 16
-    Dim m_LineWeightIndex As Integer = 3
+    Dim m_LineColorIndex As Integer = InitLineColorIndex
+    Dim m_LineWeightIndex As Integer = InitLineWeightIndex
 
     Dim m_PenStyle As cPenStyle = InitPenStyle
 
@@ -36,14 +36,14 @@ Class cLine
     Dim m_FlagMeasured As Boolean = False
     Dim m_MeasureObjNum As Integer
 
-    Dim m_FontName As Integer = 2
+    Dim m_FontName As Integer = InitFontName
     Dim m_FontBold As Boolean = False
     ''' <summary>
     ''' Font size is a Single here, whereas cEllipse and cLead hold it as an Integer, so copying a
     ''' size between them converts the value.
     ''' </summary>
     Dim m_FontSize As Single = 10
-    Dim m_FontColorIndex As Integer = 16
+    Dim m_FontColorIndex As Integer = InitFontColorIndex
     Dim m_BackColorIndex As Integer = -1 ' Line測長時に使用
     Dim m_FlagBKBoard As Boolean = False ' Line選択時に使用
 

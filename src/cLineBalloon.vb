@@ -20,19 +20,19 @@ Friend Class cLineBalloon
     Private m_EndArrowHeadStyle As EnumArrowHeadStyle = EnumArrowHeadStyle.mm_None
     Private m_EndArrowHeadSize As EnumArrowHeadSize = EnumArrowHeadSize.mm_Medium
 
-    Private m_BackColorIndex As Integer = 39
+    Private m_BackColorIndex As Integer = InitBackColorIndex
     Private m_strText As String
     '矩形のテキスト関係
-    Private m_FontName As Integer = 2  'ｺﾝﾎﾞ等に使用　ユーザーフォーム名に一致
+    Private m_FontName As Integer = InitFontName  'ｺﾝﾎﾞ等に使用　ユーザーフォーム名に一致
     Private m_FontBold As Boolean = False 'フォントの太字
-    Private m_FontSize As Integer = 11   'フォントサイズ
-    Private m_FontColorIndex As Integer = 16
+    Private m_FontSize As Integer = InitFontSize   'フォントサイズ
+    Private m_FontColorIndex As Integer = InitFontColorIndex
     Private m_AlignH As nAlignH = nAlignH.mm_Center   'テキスト　横の配置
     Private m_AlignV As nAlignV = nAlignV.mm_vCenter  'テキスト　縦の配置
     Private m_ULine As Boolean = False '下線フラグ
 
-    Private m_LineColorIndex As Integer = 16
-    Private m_LineWeightIndex As Integer = 3
+    Private m_LineColorIndex As Integer = InitLineColorIndex
+    Private m_LineWeightIndex As Integer = InitLineWeightIndex
     Private m_PenStyle As cPenStyle
     Private m_AutoSize As Boolean = False
 
@@ -55,7 +55,7 @@ Friend Class cLineBalloon
     Private m_Zorder As Integer
 
     Private m_FlagAlphaBlend As Boolean = False
-    Private m_AlphaBlendPercent As Single = 60
+    Private m_AlphaBlendPercent As Single = m_AlphaBlendPercentConst
 
 #Region "属性"
     ReadOnly Property ClassName() As String

@@ -21,17 +21,17 @@ Friend Class cMeasure
     Private m_strMeasure() As String
     Private m_FlagStaggered() As Boolean
 
-    Private m_LineColorIndex As Integer = 16
-    Private m_LineWeightIndex As Integer = 3
+    Private m_LineColorIndex As Integer = InitLineColorIndex
+    Private m_LineWeightIndex As Integer = InitLineWeightIndex
     Private m_PenStyle As cPenStyle = InitPenStyle
     Private m_EndArrowHeadStyle As EnumArrowHeadStyle = EnumArrowHeadStyle.mm_Triangle
     Private m_ArrowHeadSize As EnumArrowHeadSize = EnumArrowHeadSize.mm_Medium
     Private m_BeginArrowHeadStyle As EnumArrowHeadStyle = EnumArrowHeadStyle.mm_Triangle
 
-    Private m_FontName As Integer = 2  'ｺﾝﾎﾞ等に使用　ユーザーフォーム名に一致
+    Private m_FontName As Integer = InitFontName  'ｺﾝﾎﾞ等に使用　ユーザーフォーム名に一致
     Private m_FontBold As Boolean = False 'フォントの太字
     Private m_FontSize As Single = 10   'フォントサイズ
-    Private m_FontColorIndex As Integer = 16
+    Private m_FontColorIndex As Integer = InitFontColorIndex
     Private m_BackColorIndex As Integer = -1
 
     ''' <summary>

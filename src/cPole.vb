@@ -13,18 +13,18 @@ Friend Class cPole
     Private m_pX2 As Single
     Private m_pY2 As Single
     Private m_LineColorIndex As Integer = 0
-    Private m_LineWeightIndex As Integer = 3
-    Private m_PoleBackColorIndex As Integer = 39
+    Private m_LineWeightIndex As Integer = InitLineWeightIndex
+    Private m_PoleBackColorIndex As Integer = InitBackColorIndex
     Private m_PoleForeColorIndex As Integer = 16
-    Private m_PoleInterval As Single = 1
-    Private m_PoleWidth As Single = 1.5 ' 太さ
+    Private m_PoleInterval As Single = initPoleInterval
+    Private m_PoleWidth As Single = InitPoleWidth ' 太さ
     Private m_PenStyle As mObjectCommon.cPenStyle = mObjectCommon.InitPenStyle
     Private m_FlagGrouped As Boolean = False
     Private m_GroupObjNum() As Integer ' Grouped Object Number
     Private m_Distance As Single = 0
     Private m_StartColorIndex As Integer = 0
     Private m_ExcludedDistance As Single = 0 ' Excluded Distance
-    Private m_StartID As Integer = -1
+    Private m_StartID As Integer = InValidID
     Private m_FlagEndRightAngle As Boolean = True
     ''' <summary>
     ''' Highest used index of m_GroupObjNum. -1 means empty, so the entry count is always m_MaxIndex
@@ -35,7 +35,7 @@ Friend Class cPole
     Private m_FlagBKBoard As Boolean = False
     Private m_Zorder As Integer
     Private m_FlagAlphaBlend As Boolean = False
-    Private m_AlphaBlendPercent As Single = 60.0F ' デフォルトは60%
+    Private m_AlphaBlendPercent As Single = m_AlphaBlendPercentConst ' デフォルトは60%
 
     Public ReadOnly Property ClassName() As String
         Get

@@ -22,9 +22,9 @@ Friend Class cPolygon
     Private m_rect_tl As mObjectCommon.Vector2f ' 矩形情報(左上隅)( X, Y ) 左上隅 Top Left
     Private m_rect_br As mObjectCommon.Vector2f ' 矩形情報(右下隅)( X, Y ) 右下隅 Bottom Right
 
-    Private m_LineColorIndex As Integer = 16 ' 境界線の色
-    Private m_LineWeightIndex As Integer = 3 ' 境界線の種類
-    Private m_BackColorIndex As Integer = 39 ' 後ろ色
+    Private m_LineColorIndex As Integer = InitLineColorIndex ' 境界線の色
+    Private m_LineWeightIndex As Integer = InitLineWeightIndex ' 境界線の種類
+    Private m_BackColorIndex As Integer = InitBackColorIndex ' 後ろ色
     Private m_PenStyle As mObjectCommon.cPenStyle = mObjectCommon.InitPenStyle
     Private m_FlagAlphaBlend As Boolean = False
     '--フリーフォームの種類(NON:0)
@@ -53,7 +53,7 @@ Friend Class cPolygon
     Private m_MaxIndex As Integer = -1
     Private m_FlagBKBoard As Boolean = False
     Private m_Zorder As Integer
-    Private m_AlphaBlendPercent As Single = 60.0F ' デフォルトは60%
+    Private m_AlphaBlendPercent As Single = m_AlphaBlendPercentConst ' デフォルトは60%
     Private m_FlagClosedCurve As Boolean = False
     Private m_rotation As Single = 0.0F
 
