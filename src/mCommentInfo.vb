@@ -117,7 +117,7 @@ Module mCommentInfo
 		Dim obj As Object
 		' --------------------------------------
 		Dim objType As EnumObjectSelect
-		Dim ClipPicKind As Integer
+		Dim hClipPic As Integer
 
 		' Columns are handled in order. After each deletion, ReArrangeSelectedObjectNum lowers
 		' later columns of the same type so they still address the same object in the shifted
@@ -369,13 +369,13 @@ Module mCommentInfo
 					' A handle of 0 means there is nothing to free. Bitmaps are released with
 					' DeleteObject and every other picture type with DeleteEnhMetaFile. Handle is
 					' then set to 0 so the same handle is not released a second time.
-					ClipPicKind = objClass.Handle
-					If ClipPicKind <> 0 Then
+					hClipPic = objClass.Handle
+					If hClipPic <> 0 Then
 						'メモリの解放
 						If objClass.PicType = EnumPicType.MM_Bitmap Then
-							cAPIFunctions.DeleteObject(ClipPicKind)
+							cAPIFunctions.DeleteObject(hClipPic)
 						Else
-							cAPIFunctions.DeleteEnhMetaFile(ClipPicKind)
+							cAPIFunctions.DeleteEnhMetaFile(hClipPic)
 						End If
 						objClass.Handle = 0
 					End If
@@ -921,9 +921,9 @@ Module mCommentInfo
 	'              選択配列オブジェクト数の繰り下げ
 	'
 	'	Inputs   : objType - オブジェクトタイプ
-	'              k  - オブジェクト番号
+	'              DeletedObjNum - オブジェクト番号
 	' -----------------------------------------------------------------------------------
-	Private Sub ReArrangeSelectedObjectNum(ByVal objType As EnumObjectSelect, ByVal k As Integer)
+	Private Sub ReArrangeSelectedObjectNum(ByVal objType As EnumObjectSelect, ByVal DeletedObjNum As Integer)
 
 		' Only columns of the deleted type with a higher number are lowered; the deleted column
 		' keeps its number. Example: a selection of Rect 2 and Rect 5 becomes Rect 2 and Rect 4
@@ -943,7 +943,7 @@ Module mCommentInfo
 
 			'対象オブジェクトの中で、削除されたオブジェクトよりNoの高いものは繰り下げる
 			If objType = SelObjType Then
-				If ObjNum(i) > k Then
+				If ObjNum(i) > DeletedObjNum Then
 					SelectedObjectClass(1, i) = SelectedObjectClass(1, i) - 1
 				End If
 			End If
@@ -1519,7 +1519,7 @@ Module mCommentInfo
 	'	Inputs   : Index - インデックス
 	' Update 2002.07.04 ----------------------------------------------------------------
 	Private Sub SetFlagMeasureSelected(ByVal Index As Integer)
-		Dim FlagMeasured() As Boolean
+		Dim FlagMeasureChecked() As Boolean
 		Dim i, j, ObjNum As Integer
 		Dim MeasureIndex As Integer
 		Dim MeasureClass As cMeasure
@@ -1530,11 +1530,11 @@ Module mCommentInfo
 			' Sized to MeasureNum + 1 so that 1-based measurement numbers index it directly; slot
 			' 0 is unused. Example: MeasureNum 3 gives slots 0 to 3. This array ensures each
 			' measurement is judged only once.
-			ReDim FlagMeasured(CInt(MeasureNum(Index)))
+			ReDim FlagMeasureChecked(CInt(MeasureNum(Index)))
 		End If
 
-		For i = 0 To cPublicVar.GetUbound(FlagMeasured, 0)
-			FlagMeasured(i) = False
+		For i = 0 To cPublicVar.GetUbound(FlagMeasureChecked, 0)
+			FlagMeasureChecked(i) = False
 		Next i
 
 		For i = 0 To cPublicVar.GetUbound(SelectedObjectClass, 1)
@@ -1553,7 +1553,7 @@ Module mCommentInfo
 							ReDim Preserve m_FlagMeasureSelected(MeasureIndex - 1)
 						End If
 
-						If FlagMeasured(MeasureIndex) = False Then
+						If FlagMeasureChecked(MeasureIndex) = False Then
 							MeasureClass = CType(colMeasure(Index).Item(CStr(MeasureIndex)), cMeasure)
 							If MeasureClass Is Nothing Then Continue For
 							'計測に含まれる線と矢印が全て選択されているのかどうか
@@ -1562,7 +1562,7 @@ Module mCommentInfo
 							Else
 								m_FlagMeasureSelected(MeasureIndex - 1) = False
 							End If
-							FlagMeasured(MeasureIndex) = True
+							FlagMeasureChecked(MeasureIndex) = True
 						End If
 					End If
 					obj = Nothing
@@ -1594,28 +1594,28 @@ Module mCommentInfo
 	'              選択されたオブジェクトのクラスを返します
 	'
 	'	Inputs   : Index  -インデックス
-	'              ObjNum - 選択クラス配列の添字
+	'              SelectedNum - 選択クラス配列の添字
 	' -----------------------------------------------------------------------------------
 	Private Function GetSelectedObjectClass(ByVal Index As Integer, _
-											 ByVal objNum As Integer) As Object
+											 ByVal SelectedNum As Integer) As Object
 
-		' objNum is a column of SelectedObjectClass, not an object number. A type without a case
+		' SelectedNum is a column of SelectedObjectClass, not an object number. A type without a case
 		' here, mm_NonObject included, yields Nothing. DeleteSelectedObject skips such columns, so
 		' a type missing here is never deleted.
 		Dim objType As EnumObjectSelect
 		Dim obj As Object
-		Dim cObjNum As Integer
+		Dim ObjNum As Integer
 
 		GetSelectedObjectClass = Nothing
 		obj = Nothing
 
-		cObjNum = SelectedObjectClass(1, objNum)
+		ObjNum = SelectedObjectClass(1, SelectedNum)
 
-		If objNum > cPublicVar.GetUbound(SelectedObjectClass, 1) Then
-			objNum = cPublicVar.GetUbound(SelectedObjectClass, 1)
+		If SelectedNum > cPublicVar.GetUbound(SelectedObjectClass, 1) Then
+			SelectedNum = cPublicVar.GetUbound(SelectedObjectClass, 1)
 		End If
 
-		objType = SelectedObjectClass(0, objNum)
+		objType = SelectedObjectClass(0, SelectedNum)
 
 		' add -------------------------------------------------------
 		' Select case の追加はオブジェクトを追加した場合以下に追加する
@@ -1625,63 +1625,63 @@ Module mCommentInfo
 
 			Case EnumObjectSelect.mm_YokoTextBox
 
-				obj = colYokoTextBox(Index).Item(CStr(cObjNum))
+				obj = colYokoTextBox(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_TateTextBox
 
-				obj = colTateTextBox(Index).Item(CStr(cObjNum))
+				obj = colTateTextBox(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_Arrow
 
-				obj = colArrow(Index).Item(CStr(cObjNum))
+				obj = colArrow(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_Ellipse
 
-				obj = colEllipse(Index).Item(CStr(cObjNum))
+				obj = colEllipse(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_Rect
 
-				obj = colRect(Index).Item(CStr(cObjNum))
+				obj = colRect(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_Line
 
-				obj = colLine(Index).Item(CStr(cObjNum))
+				obj = colLine(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_Brackets
 
-				obj = colBrackets(Index).Item(CStr(cObjNum))
+				obj = colBrackets(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_CurlyBrace
 
-				obj = colCurlyBrace(Index).Item(CStr(cObjNum))
+				obj = colCurlyBrace(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_LeftBracket    'カッコ ADD 2002.01.30
 
-				obj = colLeftBracket(Index).Item(CStr(cObjNum))
+				obj = colLeftBracket(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_ClipPic
 
-				obj = colClipPic(Index).Item(CStr(cObjNum))
+				obj = colClipPic(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_LineBalloon
 
-				obj = colLineBalloon(Index).Item(CStr(cObjNum))
+				obj = colLineBalloon(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_Polygon
 
-				obj = colPolygon(Index).Item(CStr(cObjNum))
+				obj = colPolygon(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_Pole
 
-				obj = colPole(Index).Item(CStr(cObjNum))
+				obj = colPole(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_Lead
 
-				obj = colLead(Index).Item(CStr(cObjNum))
+				obj = colLead(Index).Item(CStr(ObjNum))
 
 			Case EnumObjectSelect.mm_AddLine
 
-				obj = colAddLine(Index).Item(CStr(cObjNum))
+				obj = colAddLine(Index).Item(CStr(ObjNum))
 
 		End Select
 
@@ -1735,8 +1735,7 @@ Module mCommentInfo
 		Dim i As Integer
 		Dim obj As Object
 		Dim GrClass As cGroup
-		' Inside this routine, the local GroupNum hides the module-level GroupNum counts.
-		Dim GroupNum As Integer
+		Dim grObjNum As Integer
 
 		For i = 0 To cPublicVar.GetUbound(SelectedObjectClass, 1)
 
@@ -1745,19 +1744,19 @@ Module mCommentInfo
 				If obj.FlagGrouped Then
 
 					'グループ番号の取り出し
-					GroupNum = obj.GroupObjNum
+					grObjNum = obj.GroupObjNum
 
-					' Flag slot GroupNum - 1 stands for group GroupNum. The array grows with ReDim
+					' Flag slot grObjNum - 1 stands for group grObjNum. The array grows with ReDim
 					' Preserve, and new slots start as False.
-					If GroupNum - 1 > cPublicVar.GetUbound(m_FlagGroupSelected, 0) Then
-						ReDim Preserve m_FlagGroupSelected(GroupNum - 1)
+					If grObjNum - 1 > cPublicVar.GetUbound(m_FlagGroupSelected, 0) Then
+						ReDim Preserve m_FlagGroupSelected(grObjNum - 1)
 					End If
 
-					If m_FlagGroupSelected(GroupNum - 1) = False Then
-						m_FlagGroupSelected(GroupNum - 1) = True
+					If m_FlagGroupSelected(grObjNum - 1) = False Then
+						m_FlagGroupSelected(grObjNum - 1) = True
 
 						'クラスの取り出し
-						GrClass = CType(colGroup(Index).Item(CStr(GroupNum)), cGroup)
+						GrClass = CType(colGroup(Index).Item(CStr(grObjNum)), cGroup)
 						If GrClass Is Nothing = False Then
 							'グループの全てのオブジェクトの選択
 							SelectGroupAllMember(GrClass)
@@ -2414,110 +2413,110 @@ Module mCommentInfo
 		' does not stop the remaining kinds from being written back.
 		On Error Resume Next
 
-		Dim tempCollect As Object
+		Dim tempobjClass As Object
 		Dim objClass As Object
-		Dim TempbjectNum As Integer
+		Dim TempObjectNum As Integer
 		Dim i As Integer
 
 		'アルバムに既に同じ図面番号が登録されている場合でも、オブジェクトコレクションを更新する
-		TempbjectNum = cAlbumObjectArray.YokoTextBoxArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.YokoTextBoxArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colYokoTextBox(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colYokoTextBox(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.LineBalloonArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.LineBalloonArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colLineBalloon(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colLineBalloon(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.TateTextBoxArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.TateTextBoxArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colTateTextBox(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colTateTextBox(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.ArrowArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.ArrowArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colArrow(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colArrow(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.EllipseArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.EllipseArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colEllipse(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colEllipse(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.RectArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.RectArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colRect(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colRect(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.LineArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.LineArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colLine(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colLine(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.BracketsArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.BracketsArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colBrackets(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colBrackets(Index).Remove(CStr((PicNum - 1) * 1000 + i))      'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.CurlyBraceArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.CurlyBraceArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colCurlyBrace(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colCurlyBrace(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
 
 		' ADD START 2002.01.31 ------------------------- カッコ
-		TempbjectNum = cAlbumObjectArray.LeftBracketArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.LeftBracketArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colLeftBracket(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colLeftBracket(Index).Remove(CStr((PicNum - 1) * 1000 + i))     'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
 		' ADD 2002.01.31   --------------------------  カッコ（左）
 
-		TempbjectNum = cAlbumObjectArray.PolygonArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.PolygonArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colPolygon(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colPolygon(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.PoleArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.PoleArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colPole(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colPole(Index).Remove(CStr((PicNum - 1) * 1000 + i))     'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.GroupArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.GroupArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colGroup(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colGroup(Index).Remove(CStr((PicNum - 1) * 1000 + i))     'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.MeasureArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.MeasureArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colMeasure(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colMeasure(Index).Remove(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
-		TempbjectNum = cAlbumObjectArray.LeadArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.LeadArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colLead(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colLead(Index).Remove(CStr((PicNum - 1) * 1000 + i))     'UPDATE 2002.04.23 シンボルに対応
 			End If
 		Next i
 
 		' add 1999.09.16 --------------------------------------------------------------------
-		TempbjectNum = cAlbumObjectArray.AddLineArray(Index, PicNum)
-		For i = 1 To TempbjectNum
+		TempObjectNum = cAlbumObjectArray.AddLineArray(Index, PicNum)
+		For i = 1 To TempObjectNum
 			If cAlbumObjectDraw.m_colAddLine(Index) Is Nothing = False Then
 				cAlbumObjectDraw.m_colAddLine(Index).Remove(CStr((PicNum - 1) * 1000 + i))
 			End If
@@ -2525,12 +2524,12 @@ Module mCommentInfo
 		' add 1999.09.16 --------------------------------------------------------------------
 
 		' Pic の Clip
-		TempbjectNum = cAlbumObjectArray.ClipPicArray(Index, PicNum)
-		For i = 1 To TempbjectNum
-			tempCollect = cAlbumObjectDraw.m_colClipPic(Index).Item(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
-			If tempCollect Is Nothing = False Then
+		TempObjectNum = cAlbumObjectArray.ClipPicArray(Index, PicNum)
+		For i = 1 To TempObjectNum
+			tempobjClass = cAlbumObjectDraw.m_colClipPic(Index).Item(CStr((PicNum - 1) * 1000 + i))    'UPDATE 2002.04.23 シンボルに対応
+			If tempobjClass Is Nothing = False Then
 				cAlbumObjectDraw.m_colClipPic(Index).Remove(CStr((PicNum - 1) * 1000 + i))
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			End If
 		Next i
 
@@ -2578,74 +2577,74 @@ Module mCommentInfo
 		If cAlbumObjectDraw.m_colAddLine(Index) Is Nothing Then cAlbumObjectDraw.m_colAddLine(Index) = New Hashtable
 		'tempObjectClass オブジェクトコレクションの登録
 		For i = 1 To YokoTextBoxNum(Index)
-			tempCollect = colYokoTextBox(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colYokoTextBox(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cTextBox
-				cAlbumObjectArray.cTextBoxCopy(CType(tempCollect, cTextBox), CType(objClass, cTextBox))
+				cAlbumObjectArray.cTextBoxCopy(CType(tempobjClass, cTextBox), CType(objClass, cTextBox))
 				If cAlbumObjectDraw.m_colYokoTextBox(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colYokoTextBox(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.YokoTextBoxArray(Index, PicNum) = cAlbumObjectArray.YokoTextBoxArray(Index, PicNum) - 1
 			End If
 		Next i
 
 		For i = 1 To LineBalloonNum(Index)
-			tempCollect = colLineBalloon(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colLineBalloon(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cLineBalloon
-				cAlbumObjectArray.cLineBalloonCopy(CType(tempCollect, cLineBalloon), CType(objClass, cLineBalloon))
+				cAlbumObjectArray.cLineBalloonCopy(CType(tempobjClass, cLineBalloon), CType(objClass, cLineBalloon))
 				If cAlbumObjectDraw.m_colLineBalloon(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colLineBalloon(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.LineBalloonArray(Index, PicNum) = cAlbumObjectArray.LineBalloonArray(Index, PicNum) - 1
 			End If
 		Next i
 
 		For i = 1 To TateTextBoxNum(Index)
-			tempCollect = colTateTextBox(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colTateTextBox(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cTextBox
-				cAlbumObjectArray.cTextBoxCopy(CType(tempCollect, cTextBox), CType(objClass, cTextBox))
+				cAlbumObjectArray.cTextBoxCopy(CType(tempobjClass, cTextBox), CType(objClass, cTextBox))
 				If cAlbumObjectDraw.m_colTateTextBox(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colTateTextBox(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.TateTextBoxArray(Index, PicNum) = cAlbumObjectArray.TateTextBoxArray(Index, PicNum) - 1
 			End If
 		Next i
 
 		For i = 1 To ArrowNum(Index)
-			tempCollect = colArrow(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colArrow(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cLine
-				cAlbumObjectArray.cLineCopy(CType(tempCollect, cLine), CType(objClass, cLine))
+				cAlbumObjectArray.cLineCopy(CType(tempobjClass, cLine), CType(objClass, cLine))
 				If cAlbumObjectDraw.m_colArrow(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colArrow(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.ArrowArray(Index, PicNum) = cAlbumObjectArray.ArrowArray(Index, PicNum) - 1
 			End If
 		Next i
 
 		For i = 1 To EllipseNum(Index)
-			tempCollect = colEllipse(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colEllipse(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 				objClass = New cEllipse
-				cAlbumObjectArray.cEllipseCopy(CType(tempCollect, cEllipse), CType(objClass, cEllipse))
+				cAlbumObjectArray.cEllipseCopy(CType(tempobjClass, cEllipse), CType(objClass, cEllipse))
 				If cAlbumObjectDraw.m_colEllipse(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colEllipse(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.EllipseArray(Index, PicNum) = cAlbumObjectArray.EllipseArray(Index, PicNum) - 1
 			End If
@@ -2653,14 +2652,14 @@ Module mCommentInfo
 
 		'Pole, Rect, SquareFlame, Lead,, Seme, Ball
 		For i = 1 To RectNum(Index)
-			tempCollect = colRect(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colRect(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 				objClass = New cRect
-				cAlbumObjectArray.cRectCopy(CType(tempCollect, cRect), CType(objClass, cRect))
+				cAlbumObjectArray.cRectCopy(CType(tempobjClass, cRect), CType(objClass, cRect))
 				If cAlbumObjectDraw.m_colRect(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colRect(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.RectArray(Index, PicNum) = cAlbumObjectArray.RectArray(Index, PicNum) - 1
 			End If
@@ -2668,44 +2667,44 @@ Module mCommentInfo
 
 		'Line
 		For i = 1 To LineNum(Index)
-			tempCollect = colLine(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colLine(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cLine
-				cAlbumObjectArray.cLineCopy(CType(tempCollect, cLine), CType(objClass, cLine))
+				cAlbumObjectArray.cLineCopy(CType(tempobjClass, cLine), CType(objClass, cLine))
 				' m_colLine is never Nothing at this point because the block above creates it when
 				' missing. The same holds for m_colAddLine further down.
 				cAlbumObjectDraw.m_colLine(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.LineArray(Index, PicNum) = cAlbumObjectArray.LineArray(Index, PicNum) - 1
 			End If
 		Next i
 		For i = 1 To BracketsNum(Index)
-			tempCollect = colBrackets(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colBrackets(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cRect
-				cAlbumObjectArray.cRectCopy(CType(tempCollect, cRect), CType(objClass, cRect))
+				cAlbumObjectArray.cRectCopy(CType(tempobjClass, cRect), CType(objClass, cRect))
 				If cAlbumObjectDraw.m_colBrackets(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colBrackets(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.BracketsArray(Index, PicNum) = cAlbumObjectArray.BracketsArray(Index, PicNum) - 1
 			End If
 		Next i
 		For i = 1 To CurlyBraceNum(Index)
-			tempCollect = colCurlyBrace(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colCurlyBrace(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cRect
-				cAlbumObjectArray.cRectCopy(CType(tempCollect, cRect), CType(objClass, cRect))
+				cAlbumObjectArray.cRectCopy(CType(tempobjClass, cRect), CType(objClass, cRect))
 				If cAlbumObjectDraw.m_colCurlyBrace(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colCurlyBrace(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.CurlyBraceArray(Index, PicNum) = cAlbumObjectArray.CurlyBraceArray(Index, PicNum) - 1
 			End If
@@ -2713,15 +2712,15 @@ Module mCommentInfo
 
 		' ADD START 2002.01.30 ------------------- カッコ
 		For i = 1 To LeftBracketNum(Index)
-			tempCollect = colLeftBracket(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colLeftBracket(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cRect
-				cAlbumObjectArray.cRectCopy(CType(tempCollect, cRect), CType(objClass, cRect))
+				cAlbumObjectArray.cRectCopy(CType(tempobjClass, cRect), CType(objClass, cRect))
 				If cAlbumObjectDraw.m_colLeftBracket(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colLeftBracket(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)     'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.LeftBracketArray(Index, PicNum) = cAlbumObjectArray.LeftBracketArray(Index, PicNum) - 1
 			End If
@@ -2730,19 +2729,19 @@ Module mCommentInfo
 
 		'Clip Pic
 		For i = 1 To ClipPicNum(Index)
-			tempCollect = colClipPic(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colClipPic(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 				objClass = New cClipPic
-				If tempCollect.m_cBKBoard Is Nothing = False Then
+				If tempobjClass.m_cBKBoard Is Nothing = False Then
 					objClass.m_cBKBoard = New cBKBoard
 				End If
-				cAlbumObjectArray.cClipPicCopy(CType(tempCollect, cClipPic), CType(objClass, cClipPic))
+				cAlbumObjectArray.cClipPicCopy(CType(tempobjClass, cClipPic), CType(objClass, cClipPic))
 
 				If cAlbumObjectDraw.m_colClipPic(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colClipPic(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.ClipPicArray(Index, PicNum) = cAlbumObjectArray.ClipPicArray(Index, PicNum) - 1
 			End If
@@ -2750,15 +2749,15 @@ Module mCommentInfo
 
 		'Polygon
 		For i = 1 To PolygonNum(Index)
-			tempCollect = colPolygon(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colPolygon(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cPolygon
-				cAlbumObjectArray.cPolygonCopy(CType(tempCollect, cPolygon), CType(objClass, cPolygon))
+				cAlbumObjectArray.cPolygonCopy(CType(tempobjClass, cPolygon), CType(objClass, cPolygon))
 				If cAlbumObjectDraw.m_colPolygon(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colPolygon(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.PolygonArray(Index, PicNum) = cAlbumObjectArray.PolygonArray(Index, PicNum) - 1
 			End If
@@ -2766,15 +2765,15 @@ Module mCommentInfo
 
 		'Pole
 		For i = 1 To PoleNum(Index)
-			tempCollect = colPole(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colPole(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cPole
-				cAlbumObjectArray.cPoleCopy(CType(tempCollect, cPole), CType(objClass, cPole))
+				cAlbumObjectArray.cPoleCopy(CType(tempobjClass, cPole), CType(objClass, cPole))
 				If cAlbumObjectDraw.m_colPole(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colPole(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)      'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.PoleArray(Index, PicNum) = cAlbumObjectArray.PoleArray(Index, PicNum) - 1
 			End If
@@ -2782,14 +2781,14 @@ Module mCommentInfo
 
 		' Group 
 		For i = 1 To GroupNum(Index)
-			tempCollect = colGroup(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colGroup(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 				objClass = New cGroup
-				cAlbumObjectArray.cGroupCopy(CType(tempCollect, cGroup), CType(objClass, cGroup))
+				cAlbumObjectArray.cGroupCopy(CType(tempobjClass, cGroup), CType(objClass, cGroup))
 				If cAlbumObjectDraw.m_colGroup(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colGroup(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)     'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.GroupArray(Index, PicNum) = cAlbumObjectArray.GroupArray(Index, PicNum) - 1
 			End If
@@ -2797,14 +2796,14 @@ Module mCommentInfo
 
 		' Measure Object 
 		For i = 1 To MeasureNum(Index)
-			tempCollect = colMeasure(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colMeasure(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 				objClass = New cMeasure
-				cAlbumObjectArray.cMeasureCopy(CType(tempCollect, cMeasure), CType(objClass, cMeasure))
+				cAlbumObjectArray.cMeasureCopy(CType(tempobjClass, cMeasure), CType(objClass, cMeasure))
 				If cAlbumObjectDraw.m_colMeasure(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colMeasure(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.MeasureArray(Index, PicNum) = cAlbumObjectArray.MeasureArray(Index, PicNum) - 1
 			End If
@@ -2812,15 +2811,15 @@ Module mCommentInfo
 
 		'Lead
 		For i = 1 To LeadNum(Index)
-			tempCollect = colLead(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colLead(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cLead
-				cAlbumObjectArray.cLeadCopy(CType(tempCollect, cLead), CType(objClass, cLead))
+				cAlbumObjectArray.cLeadCopy(CType(tempobjClass, cLead), CType(objClass, cLead))
 				If cAlbumObjectDraw.m_colLead(Index) Is Nothing = False Then _
 					cAlbumObjectDraw.m_colLead(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)    'UPDATE 2002.04.23 シンボルに対応
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.LeadArray(Index, PicNum) = cAlbumObjectArray.LeadArray(Index, PicNum) - 1
 			End If
@@ -2829,14 +2828,14 @@ Module mCommentInfo
 		' add 1999.09.16 --------------------------------------------------------------------
 		'AddLine
 		For i = 1 To AddLineNum(Index)
-			tempCollect = colAddLine(Index).Item(CStr(i))
-			If tempCollect Is Nothing = False Then
+			tempobjClass = colAddLine(Index).Item(CStr(i))
+			If tempobjClass Is Nothing = False Then
 
 				objClass = New cLine
-				cAlbumObjectArray.cLineCopy(CType(tempCollect, cLine), CType(objClass, cLine))
+				cAlbumObjectArray.cLineCopy(CType(tempobjClass, cLine), CType(objClass, cLine))
 				cAlbumObjectDraw.m_colAddLine(Index).Add(CStr((PicNum - 1) * 1000 + i), objClass)
 				objClass = Nothing
-				tempCollect = Nothing
+				tempobjClass = Nothing
 			Else
 				cAlbumObjectArray.AddLineArray(Index, PicNum) = cAlbumObjectArray.AddLineArray(Index, PicNum) - 1
 			End If

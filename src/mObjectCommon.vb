@@ -613,19 +613,19 @@ Module mObjectCommon
 
             Dim lpStyle() As Integer = Nothing
             Dim dwStyleCount As Integer
-            Dim hNewPen As Integer
+            Dim dwPenStyle As Integer
 
             Select Case emPenStyle
                     ''ドットライン
                 Case cPenStyle.mm_PS_DOT
-                    hNewPen = PS_GEOMETRIC Or PS_ENDCAP_ROUND Or PS_JOIN_ROUND Or iPS_DOT
+                    dwPenStyle = PS_GEOMETRIC Or PS_ENDCAP_ROUND Or PS_JOIN_ROUND Or iPS_DOT
                     SetPenStyle = ExtCreatePenInt _
-                                     (hNewPen, CInt(emLineWeight), APenBrush, CInt(iPS_DEFAULT), CInt(iPS_DEFAULT))
+                                     (dwPenStyle, CInt(emLineWeight), APenBrush, CInt(iPS_DEFAULT), CInt(iPS_DEFAULT))
                 Case cPenStyle.mm_PS_FLATDOT
                     ' Same dot pattern as mm_PS_DOT, but with square ends and bevel joins.
-                    hNewPen = PS_GEOMETRIC Or PS_ENDCAP_SQUARE Or PS_JOIN_BEVEL Or iPS_DOT
+                    dwPenStyle = PS_GEOMETRIC Or PS_ENDCAP_SQUARE Or PS_JOIN_BEVEL Or iPS_DOT
                     SetPenStyle = ExtCreatePenInt _
-                                     (hNewPen, CInt(emLineWeight), APenBrush, CInt(iPS_DEFAULT), CInt(iPS_DEFAULT))
+                                     (dwPenStyle, CInt(emLineWeight), APenBrush, CInt(iPS_DEFAULT), CInt(iPS_DEFAULT))
                 Case cPenStyle.mm_PS_DASH
                     '破線の場合 2個のシーケンスからなるDASHをつくります
                     dwStyleCount = 2
@@ -639,10 +639,10 @@ Module mObjectCommon
                     lpStyle(0) = CInt(CSng(4) * emLineWeight)
                     lpStyle(1) = CInt(CSng(4) * emLineWeight)
 
-                    hNewPen = PS_GEOMETRIC Or PS_ENDCAP_SQUARE Or PS_JOIN_BEVEL _
+                    dwPenStyle = PS_GEOMETRIC Or PS_ENDCAP_SQUARE Or PS_JOIN_BEVEL _
                       Or PS_USERSTYLE
                     SetPenStyle = ExtCreatePenIntRef _
-                       (hNewPen, CInt(emLineWeight), APenBrush, dwStyleCount, lpStyle(0))
+                       (dwPenStyle, CInt(emLineWeight), APenBrush, dwStyleCount, lpStyle(0))
                 Case cPenStyle.mm_PS_DASHDOT
                     ' 破線ドットの場合 シーケンス(5,4,2,4)からなるDASHをつくります
                     dwStyleCount = 4
@@ -657,10 +657,10 @@ Module mObjectCommon
                     lpStyle(2) = CInt(CSng(2) * emLineWeight)
                     lpStyle(3) = CInt(CSng(4) * emLineWeight)
 
-                    hNewPen = PS_GEOMETRIC Or PS_ENDCAP_SQUARE Or PS_JOIN_BEVEL _
+                    dwPenStyle = PS_GEOMETRIC Or PS_ENDCAP_SQUARE Or PS_JOIN_BEVEL _
                       Or PS_USERSTYLE
                     SetPenStyle = ExtCreatePenIntRef _
-                       (hNewPen, CInt(emLineWeight), APenBrush, dwStyleCount, lpStyle(0))
+                       (dwPenStyle, CInt(emLineWeight), APenBrush, dwStyleCount, lpStyle(0))
             End Select
             ' Nothing compares as 0 here. This catches a failed ExtCreatePen and any style value
             ' not handled above, and falls back to CreatePen.
