@@ -606,11 +606,8 @@ Module mCommentInfo
 		' counts the deleted pole.
 		Dim PoleObj As cPole
 		Dim i As Integer
-		Dim PoleMaxNum As Integer
 
-		PoleMaxNum = PoleNum(Index)
-
-		For i = 1 To PoleMaxNum
+		For i = 1 To PoleNum(Index)
 			PoleObj = CType(colPole(Index).Item(CStr(i)), cPole)
 			If PoleObj Is Nothing = False Then
 				If PoleObj.StartID > DeletedObjNum Then
@@ -665,14 +662,12 @@ Module mCommentInfo
 		' no such member, is left unchanged.
 		Dim i As Integer
 		Dim GrClass As cGroup
-		Dim grObjNum As Integer
 
 		'グルーピングされている場合
 		If objClass.FlagGrouped Then
 
 			'グループコレクション内のオブジェクト数の繰り下げ
-			grObjNum = objClass.GroupObjNum
-			GrClass = CType(colGroup(Index).Item(CStr(grObjNum)), cGroup)
+			GrClass = CType(colGroup(Index).Item(CStr(objClass.GroupObjNum)), cGroup)
 			If GrClass Is Nothing Then Exit Sub
 
 			' オブジェクト数の繰り下げ
@@ -703,7 +698,6 @@ Module mCommentInfo
 		' lowered.
 		Dim i As Integer
 		Dim msClass As cMeasure
-		Dim msObjNum As Integer
 
 		'列挙型の型によって処理を分ける
 		If objType = EnumObjectSelect.mm_Line Then
@@ -711,8 +705,7 @@ Module mCommentInfo
 			If objClass.FlagMeasured Then
 
 				'関連する計測オブジェクトの取得
-				msObjNum = objClass.MeasureObjNum
-				msClass = CType(colMeasure(Index).Item(CStr(msObjNum)), cMeasure)
+				msClass = CType(colMeasure(Index).Item(CStr(objClass.MeasureObjNum)), cMeasure)
 				If msClass Is Nothing Then Exit Sub
 
 				' オブジェクト数の繰り下げ
@@ -728,8 +721,7 @@ Module mCommentInfo
 			If objClass.FlagMeasured Then
 
 				'関連する計測オブジェクトの取得
-				msObjNum = objClass.MeasureObjNum
-				msClass = CType(colMeasure(Index).Item(CStr(msObjNum)), cMeasure)
+				msClass = CType(colMeasure(Index).Item(CStr(objClass.MeasureObjNum)), cMeasure)
 				If msClass Is Nothing Then Exit Sub
 
 				' オブジェクト数の繰り下げ
@@ -748,13 +740,11 @@ Module mCommentInfo
 	Private Function GetBKBoardObject(ByVal Index As Integer) As cClipPic
 		' Returns the first clip carrying a board. Index -1 searches set 0 and then set 1; Index 0
 		' or 1 searches only that set; any other Index returns Nothing. Missing keys are skipped.
-		Dim TempClipNum As Integer
 		Dim i As Integer
 		Dim objClass As cClipPic
 
 		'クリップからBK枠を取り出す
-		TempClipNum = ClipPicNum(0)
-		For i = 1 To TempClipNum
+		For i = 1 To ClipPicNum(0)
 			objClass = CType(colClipPic(0).Item(CStr(i)), cClipPic)
 			If objClass Is Nothing Then
 				Continue For
@@ -770,8 +760,7 @@ Module mCommentInfo
 			objClass = Nothing
 		Next i
 
-		TempClipNum = ClipPicNum(1)
-		For i = 1 To TempClipNum
+		For i = 1 To ClipPicNum(1)
 			objClass = CType(colClipPic(1).Item(CStr(i)), cClipPic)
 			If objClass Is Nothing Then
 				Continue For
@@ -967,13 +956,11 @@ Module mCommentInfo
 		' AddLine. Objects not flagged as grouped are skipped.
 		Dim i As Integer
 		Dim obj As Object
-		Dim ObjNum As Integer
 		Dim j As Integer
 
 		'矩形オブジェクト
-		ObjNum = RectNum(Index)
 		j = -1
-		For i = 1 To ObjNum
+		For i = 1 To RectNum(Index)
 			obj = colRect(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -986,8 +973,7 @@ Module mCommentInfo
 		Next i
 
 		'カッコ
-		ObjNum = BracketsNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To BracketsNum(Index)
 			obj = colBrackets(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1000,8 +986,7 @@ Module mCommentInfo
 		Next i
 
 		'中かげ
-		ObjNum = CurlyBraceNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To CurlyBraceNum(Index)
 			obj = colCurlyBrace(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1014,8 +999,7 @@ Module mCommentInfo
 		Next i
 
 		'囲み
-		ObjNum = LeftBracketNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To LeftBracketNum(Index)
 			obj = colLeftBracket(Index).Item(CStr(i))      '  ADD 2002.01.30
 			If obj Is Nothing = False Then
 
@@ -1028,8 +1012,7 @@ Module mCommentInfo
 		Next i
 
 		'直筆書き
-		ObjNum = LineNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To LineNum(Index)
 			obj = colLine(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1042,8 +1025,7 @@ Module mCommentInfo
 		Next i
 
 		'矢印
-		ObjNum = ArrowNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To ArrowNum(Index)
 			obj = colArrow(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1056,8 +1038,7 @@ Module mCommentInfo
 		Next i
 
 		'精円
-		ObjNum = EllipseNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To EllipseNum(Index)
 			obj = colEllipse(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1070,8 +1051,7 @@ Module mCommentInfo
 		Next i
 
 		'縦書
-		ObjNum = TateTextBoxNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To TateTextBoxNum(Index)
 			obj = colTateTextBox(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1084,8 +1064,7 @@ Module mCommentInfo
 		Next i
 
 		'横書
-		ObjNum = YokoTextBoxNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To YokoTextBoxNum(Index)
 			obj = colYokoTextBox(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1098,8 +1077,7 @@ Module mCommentInfo
 		Next i
 
 		'引き出し
-		ObjNum = LineBalloonNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To LineBalloonNum(Index)
 			obj = colLineBalloon(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1112,9 +1090,8 @@ Module mCommentInfo
 		Next i
 
 		'ClipPic
-		ObjNum = ClipPicNum(Index)
 		j = -1
-		For i = 1 To ObjNum
+		For i = 1 To ClipPicNum(Index)
 			obj = colClipPic(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1127,8 +1104,7 @@ Module mCommentInfo
 		Next i
 
 		'Polygon
-		ObjNum = PolygonNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To PolygonNum(Index)
 			obj = colPolygon(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1141,8 +1117,7 @@ Module mCommentInfo
 		Next i
 
 		'Pole
-		ObjNum = PoleNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To PoleNum(Index)
 			obj = colPole(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1155,8 +1130,7 @@ Module mCommentInfo
 		Next i
 
 		'引き出し
-		ObjNum = LeadNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To LeadNum(Index)
 			obj = colLead(Index).Item(CStr(i))
 			If obj Is Nothing = False Then
 
@@ -1185,11 +1159,9 @@ Module mCommentInfo
 		' object changes only when it is flagged as measured and holds exactly the old number.
 		Dim i As Integer
 		Dim obj As cLine
-		Dim ObjNum As Integer
 
 		'直筆書き
-		ObjNum = LineNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To LineNum(Index)
 			obj = CType(colLine(Index).Item(CStr(i)), cLine)
 			If obj Is Nothing = False Then
 
@@ -1204,8 +1176,7 @@ Module mCommentInfo
 		Next i
 
 		'矢印
-		ObjNum = ArrowNum(Index)
-		For i = 1 To ObjNum
+		For i = 1 To ArrowNum(Index)
 			obj = CType(colArrow(Index).Item(CStr(i)), cLine)
 			If obj Is Nothing = False Then
 
@@ -1530,7 +1501,7 @@ Module mCommentInfo
 			' Sized to MeasureNum + 1 so that 1-based measurement numbers index it directly; slot
 			' 0 is unused. Example: MeasureNum 3 gives slots 0 to 3. This array ensures each
 			' measurement is judged only once.
-			ReDim FlagMeasureChecked(CInt(MeasureNum(Index)))
+			ReDim FlagMeasureChecked(MeasureNum(Index))
 		End If
 
 		For i = 0 To cPublicVar.GetUbound(FlagMeasureChecked, 0)

@@ -596,7 +596,7 @@ Module mObjectCommon
         ' Solid and null need no pattern, so CreatePen gets the style value as it is.
         If emPenStyle = cPenStyle.mm_PS_SOLID Or emPenStyle = cPenStyle.mm_PS_NULL Then
             ' CInt rounds to even: a weight of 2.5 gives 2, and 1.5 also gives 2.
-            SetPenStyle = cAPIFunctions.CreatePen(emPenStyle, CInt(emLineWeight), CInt(emLineColor))
+            SetPenStyle = cAPIFunctions.CreatePen(emPenStyle, CInt(emLineWeight), emLineColor)
         Else
             ' CreatePen allows only solid, null or inside-frame styles for widths above 1.
             ' Patterned lines therefore use a geometric pen from ExtCreatePen.
@@ -620,12 +620,12 @@ Module mObjectCommon
                 Case cPenStyle.mm_PS_DOT
                     dwPenStyle = PS_GEOMETRIC Or PS_ENDCAP_ROUND Or PS_JOIN_ROUND Or iPS_DOT
                     SetPenStyle = ExtCreatePenInt _
-                                     (dwPenStyle, CInt(emLineWeight), APenBrush, CInt(iPS_DEFAULT), CInt(iPS_DEFAULT))
+                                     (dwPenStyle, CInt(emLineWeight), APenBrush, iPS_DEFAULT, iPS_DEFAULT)
                 Case cPenStyle.mm_PS_FLATDOT
                     ' Same dot pattern as mm_PS_DOT, but with square ends and bevel joins.
                     dwPenStyle = PS_GEOMETRIC Or PS_ENDCAP_SQUARE Or PS_JOIN_BEVEL Or iPS_DOT
                     SetPenStyle = ExtCreatePenInt _
-                                     (dwPenStyle, CInt(emLineWeight), APenBrush, CInt(iPS_DEFAULT), CInt(iPS_DEFAULT))
+                                     (dwPenStyle, CInt(emLineWeight), APenBrush, iPS_DEFAULT, iPS_DEFAULT)
                 Case cPenStyle.mm_PS_DASH
                     '破線の場合 2個のシーケンスからなるDASHをつくります
                     dwStyleCount = 2
@@ -664,7 +664,7 @@ Module mObjectCommon
             End Select
             ' Nothing compares as 0 here. This catches a failed ExtCreatePen and any style value
             ' not handled above, and falls back to CreatePen.
-            If SetPenStyle = Nothing Then SetPenStyle = cAPIFunctions.CreatePen(emPenStyle, CInt(emLineWeight), CInt(emLineColor))
+            If SetPenStyle = Nothing Then SetPenStyle = cAPIFunctions.CreatePen(emPenStyle, CInt(emLineWeight), emLineColor)
         End If
     End Function
 
