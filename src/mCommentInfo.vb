@@ -29,7 +29,7 @@ Module mCommentInfo
 
 
 		' Only set 1 of the working collections and of the album is read or written here.
-		Index = 1
+		Index = MamezuIndex
 		'オブジェクトの数
 		Dim tempMaxClipNum As Integer
 		' This scan reads the album collection directly rather than the working copy, because the
@@ -744,15 +744,15 @@ Module mCommentInfo
 		Dim objClass As cClipPic
 
 		'クリップからBK枠を取り出す
-		For i = 1 To ClipPicNum(0)
-			objClass = CType(colClipPic(0).Item(CStr(i)), cClipPic)
+		For i = 1 To ClipPicNum(AlbumIndex)
+			objClass = CType(colClipPic(AlbumIndex).Item(CStr(i)), cClipPic)
 			If objClass Is Nothing Then
 				Continue For
 			Else
 				If objClass.m_cBKBoard Is Nothing = False Then
 					If Index = -1 Then
 						Return objClass
-					ElseIf Index = 0 Then
+					ElseIf Index = AlbumIndex Then
 						Return objClass
 					End If
 				End If
@@ -760,15 +760,15 @@ Module mCommentInfo
 			objClass = Nothing
 		Next i
 
-		For i = 1 To ClipPicNum(1)
-			objClass = CType(colClipPic(1).Item(CStr(i)), cClipPic)
+		For i = 1 To ClipPicNum(MamezuIndex)
+			objClass = CType(colClipPic(MamezuIndex).Item(CStr(i)), cClipPic)
 			If objClass Is Nothing Then
 				Continue For
 			Else
 				If objClass.m_cBKBoard Is Nothing = False Then
 					If Index = -1 Then
 						Return objClass
-					ElseIf Index = 1 Then
+					ElseIf Index = MamezuIndex Then
 						Return objClass
 					End If
 				End If
@@ -1510,7 +1510,7 @@ Module mCommentInfo
 
 		For i = 0 To cPublicVar.GetUbound(SelectedObjectClass, 1)
 			'全ての線、矢印に関してチェック
-			If SelectedObjectClass(0, i) = 6 Or SelectedObjectClass(0, i) = 3 Then
+			If SelectedObjectClass(0, i) = EnumObjectSelect.mm_Line Or SelectedObjectClass(0, i) = EnumObjectSelect.mm_Arrow Then
 				'選択クラス
 				obj = GetSelectedObjectClass(Index, i)
 				If obj Is Nothing = False Then
@@ -2180,7 +2180,7 @@ Module mCommentInfo
 				' Both branches set Handle to 0 on the working copy. The ClipPic branch of
 				' DeleteSelectedObject therefore releases no GDI handle when deleting a copy made
 				' here.
-				If Index = 1 And objClass.m_cBKboard Is Nothing = False Then
+				If Index = MamezuIndex And objClass.m_cBKboard Is Nothing = False Then
 					' BOARD の場合、クリップにある黒板枠を図面に貼付けると、黒板枠がリンク
 					' されないので、クリップにある黒板枠を流用して新規に作成
 
