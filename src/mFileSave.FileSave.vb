@@ -7,10 +7,10 @@ Partial Module mFileSave
 	''' message.
 	''' </summary>
 	Public Function FileSave(ByVal tmpAlbumPath As String, ByVal tmpAlbumFolderPath As String) As Integer
-		Dim tAlbumpath As String = String.Empty
+		Dim strPathDatFilePath As String = String.Empty
 		Dim tmpstrFilename As String = String.Empty
 		Dim TmpFileName As String = String.Empty
-		Dim flag As Boolean = True
+		Dim blnAskToStopOnUnsavedPics As Boolean = True
 		'**** write to nothing errflag
 		Dim errflag As Boolean = False
 		Dim AlbumTemplate As Boolean = False
@@ -18,17 +18,17 @@ Partial Module mFileSave
 		Dim m_strALbumGroupName As String
 		Dim m_strText As String
 		Dim MSResult As DialogResult
-		Dim WKa As FileInfo
+		Dim tmpFileInfo As FileInfo
 		Dim AlbumFolder As String
 		Dim sw As StreamWriter
 		Dim strBackupPathInfo As String
-		Dim tmpAlbumGroupName As String
+		Dim strSrcPathDatFilePath As String
 		Dim tmpALbumName As String
-		Dim strAlbumFoulder As String
+		Dim strGroupFolderName As String
 		Dim pointnum As Integer
 		strBackupPathInfo = String.Empty
 		sw = Nothing
-		strAlbumFoulder = String.Empty
+		strGroupFolderName = String.Empty
 		emMovedOverWritePicFileNum = 0
 		Dim intCopyMode As Integer = 2
 		cPublicVar.m_FlagBreak = False
@@ -72,10 +72,10 @@ Partial Module mFileSave
 			DeleteAlbumFolderFile(tmpAlbumFolderPath)
 			'***** declare the variables
 			Dim intAlbumCount As Integer
-			Dim AlbumExits() As Boolean
+			Dim blnGroupBlank() As Boolean
 			intAlbumCount = 0
 			' One entry per tab. True marks a blank group; the save loop skips it.
-			ReDim AlbumExits(cAlbumMultiShow.m_AlbumTabNum - 1)
+			ReDim blnGroupBlank(cAlbumMultiShow.m_AlbumTabNum - 1)
 			AlbumFolder = tmpAlbumFolderPath
 			'**** add one "\"
 			If AlbumFolder.Substring(AlbumFolder.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
@@ -93,17 +93,17 @@ Partial Module mFileSave
 					If Not cAlbumMultiShow.IsAlbumGroupBlank(i) Then
 						intAlbumCount = intAlbumCount + 1
 						'**** this album is NOT EMPTY
-						AlbumExits(i) = False
+						blnGroupBlank(i) = False
 					Else
 						'**** this album IS EMPTY
-						AlbumExits(i) = True
+						blnGroupBlank(i) = True
 					End If
 				Next
 			Else
 				'***** there is no need to check are there blank album group
 				For i = 0 To cAlbumMultiShow.m_AlbumTabNum - 1
 					'**** this album is NOT EMPTY
-					AlbumExits(i) = False
+					blnGroupBlank(i) = False
 					intAlbumCount = intAlbumCount + 1
 				Next
 			End If
@@ -113,7 +113,7 @@ Partial Module mFileSave
 				intAlbumCount = 1
 				' If every group is blank, group 0 is still saved. For example, 3 blank tabs give
 				' a count of 1 and one group file, so the index never records 0 groups.
-				AlbumExits(0) = False
+				blnGroupBlank(0) = False
 			End If
 			' Shift_JIS, overwriting any existing file. The reader must decode with the same
 			' encoding.
@@ -169,16 +169,16 @@ Partial Module mFileSave
 			'***** match the coming file path with existing file path
 
 			Dim m_intAlbumIndex As Integer
-			Dim i2 As Integer
+			Dim intTabIndex As Integer
 			m_intAlbumIndex = 0
 
-			' Each group's data is loaded with AlbumMultiShowSetData(i2). The current tab is
+			' Each group's data is loaded with AlbumMultiShowSetData(intTabIndex). The current tab is
 			' loaded again after the loop.
 			cAlbumMultiShow.AlbumMultiShowRestoreData(cAlbumMultiShow.m_AlbumTabIndex)
 
-			For i2 = 0 To cAlbumMultiShow.m_AlbumTabNum - 1
-				'**** if album group is exits, skip this group
-				If AlbumExits(i2) = True Then
+			For intTabIndex = 0 To cAlbumMultiShow.m_AlbumTabNum - 1
+				'**** if album group is blank, skip this group
+				If blnGroupBlank(intTabIndex) = True Then
 					'*** next group
 					Continue For
 				End If
@@ -199,7 +199,7 @@ Partial Module mFileSave
 
 					frmPicStatus.lblGroupNum.Text = m_intAlbumIndex.ToString & "/" & intAlbumCount.ToString & "グループ"
 				End If
-				m_strALbumGroupName = CInt(cAlbumMultiShow.GetAlbumIndex(i2) + 1).ToString("00") & cAlbumMultiShow.GetAlbumGroupName(i2)
+				m_strALbumGroupName = CInt(cAlbumMultiShow.GetAlbumIndex(intTabIndex) + 1).ToString("00") & cAlbumMultiShow.GetAlbumGroupName(intTabIndex)
 				' Several groups: each group gets its own subfolder named like "01Trip". One
 				' group: its files go straight into AlbumFolder.
 				If intAlbumCount > 1 Then
@@ -216,24 +216,24 @@ Partial Module mFileSave
 					tmpAlbumPath = tmpAlbumFolderPath & m_strALbumGroupName & strExtention
 					' The first two characters of the prefixed name, e.g. "01Trip", give
 					' "01path.dat".
-					tAlbumpath = tmpAlbumFolderPath & m_strALbumGroupName.Substring(0, 2) & "path.dat"
+					strPathDatFilePath = tmpAlbumFolderPath & m_strALbumGroupName.Substring(0, 2) & "path.dat"
 					strBackupPathInfo = tmpAlbumFolderPath & "backuppicinfo.dat"
-					strAlbumFoulder = m_strALbumGroupName
+					strGroupFolderName = m_strALbumGroupName
 				Else
 					cPublicVar.m_AlbumDataFolderPath = cPublicVar.m_AlbumDataParentFolderPath
 					tmpAlbumPath = AlbumFolder & m_strALbumGroupName & strExtention
-					tAlbumpath = AlbumFolder & m_strALbumGroupName.Substring(0, 2) & "path.dat"
+					strPathDatFilePath = AlbumFolder & m_strALbumGroupName.Substring(0, 2) & "path.dat"
 					strBackupPathInfo = AlbumFolder & "backuppicinfo.dat"
-					strAlbumFoulder = String.Empty
+					strGroupFolderName = String.Empty
 				End If
 				' Reset so that the Catch below closes only a writer opened for this group.
 				sw = Nothing
 				Try
 					sw = New StreamWriter(tmpAlbumPath, False, System.Text.Encoding.GetEncoding("shift_jis"))
 					With sw
-						' This loads group i2 into the shared variables. Every value written below
+						' This loads group intTabIndex into the shared variables. Every value written below
 						' comes from it.
-						cAlbumMultiShow.AlbumMultiShowSetData(i2)
+						cAlbumMultiShow.AlbumMultiShowSetData(intTabIndex)
 						'***** if the album is template
 						If AlbumTemplate Then
 							' A template holds no pictures: 1 page for single-page layout,
@@ -657,7 +657,7 @@ Partial Module mFileSave
 						.WriteLine(CStr(cPublicVar.m_FlagCommentAlign))
 						.WriteLine(cPublicVar.m_PageNumFormat)
 						.WriteLine(CStr(cPublicVar.m_PageStartNum))
-						WriteObjectInfo(ObjectPageNum, sw, m_SaveVersion)
+						WriteObjectInfo(ObjectMamezu, sw, m_SaveVersion)
 						.WriteLine(CInt(65535).ToString)
 						.WriteLine("写真縮小拡大設定")
 						' The count written here is the upper bound, not the upper bound + 1 used
@@ -737,11 +737,11 @@ Partial Module mFileSave
 					errflag = True
 					GoTo ERRORPROCESS
 				End If
-				cAlbumMultiShow.AlbumMultiShowSetData(i2)
+				cAlbumMultiShow.AlbumMultiShowSetData(intTabIndex)
 				' An empty path file counts as a failure. A missing one is accepted.
-				If My.Computer.FileSystem.FileExists(tAlbumpath) Then
-					WKa = New FileInfo(tAlbumpath)
-					If WKa.Length = 0 Then
+				If My.Computer.FileSystem.FileExists(strPathDatFilePath) Then
+					tmpFileInfo = New FileInfo(strPathDatFilePath)
+					If tmpFileInfo.Length = 0 Then
 						errflag = True
 						GoTo ERRORPROCESS
 					End If
@@ -765,37 +765,37 @@ Partial Module mFileSave
 					If tmpAlbumFolderPath.Substring(tmpAlbumFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
 						tmpAlbumFolderPath = tmpAlbumFolderPath & cPublicVar.m_strPathSeparatorChar
 					End If
-					Dim Ksu As Integer
-					Ksu = 0
-					Dim CopyPicArray() As String
-					Dim cPicArray() As String
+					Dim UnsavedPicKosu As Integer
+					UnsavedPicKosu = 0
+					Dim srcFolderFiles() As String
+					Dim destFolderFiles() As String
 
 					' Both folders are listed once, before the loop. A named picture counts as
 					' unsaved if it is missing from the source listing, missing from the
 					' destination listing, or zero bytes at the destination. Empty names are
 					' skipped.
-					CopyPicArray = IO.Directory.GetFiles(cPublicVar.m_AlbumDataFolderPath, "*", SearchOption.TopDirectoryOnly)
-					cPicArray = IO.Directory.GetFiles(tmpAlbumFolderPath, "*", SearchOption.TopDirectoryOnly)
+					srcFolderFiles = IO.Directory.GetFiles(cPublicVar.m_AlbumDataFolderPath, "*", SearchOption.TopDirectoryOnly)
+					destFolderFiles = IO.Directory.GetFiles(tmpAlbumFolderPath, "*", SearchOption.TopDirectoryOnly)
 					For i = 1 To pointnum
 						If cPublicVar.PicArray(i) <> String.Empty Then
-							If PicFileExists(CopyPicArray, cPublicVar.m_AlbumDataFolderPath & cPublicVar.PicArray(i)) Then
-								If Not PicFileExists(cPicArray, tmpAlbumFolderPath & cPublicVar.PicArray(i)) Then
-									Ksu = Ksu + 1
+							If PicFileExists(srcFolderFiles, cPublicVar.m_AlbumDataFolderPath & cPublicVar.PicArray(i)) Then
+								If Not PicFileExists(destFolderFiles, tmpAlbumFolderPath & cPublicVar.PicArray(i)) Then
+									UnsavedPicKosu = UnsavedPicKosu + 1
 								Else
 									''if file is blank
-									WKa = New FileInfo(tmpAlbumFolderPath & cPublicVar.PicArray(i))
-									If WKa.Length = 0 Then
-										Ksu = Ksu + 1
+									tmpFileInfo = New FileInfo(tmpAlbumFolderPath & cPublicVar.PicArray(i))
+									If tmpFileInfo.Length = 0 Then
+										UnsavedPicKosu = UnsavedPicKosu + 1
 									End If
 								End If
 							Else
-								Ksu = Ksu + 1
+								UnsavedPicKosu = UnsavedPicKosu + 1
 							End If
 						End If
 					Next i
-					CopyPicArray = Nothing
-					cPicArray = Nothing
-					If Ksu > 0 Then
+					srcFolderFiles = Nothing
+					destFolderFiles = Nothing
+					If UnsavedPicKosu > 0 Then
 						' The progress form is closed before each message box. It is reopened when
 						' the next group starts.
 						If cPublicVar.IsFormShown("frmPicStatus") Then
@@ -804,8 +804,8 @@ Partial Module mFileSave
 
 						' Yes goes to ERRORPROCESS, which returns 2 and skips the remaining
 						' groups. No goes to CANCELPROCESS and the save carries on.
-						If flag Then
-							m_strText = """" & cAlbumMultiShow.GetAlbumGroupName(i2) & """" & "で" & Ksu.ToString & "枚の写真が保存できませんでした。"
+						If blnAskToStopOnUnsavedPics Then
+							m_strText = """" & cAlbumMultiShow.GetAlbumGroupName(intTabIndex) & """" & "で" & UnsavedPicKosu.ToString & "枚の写真が保存できませんでした。"
 							MSResult = MessageBox.Show(m_strText, "アルバムデータコンバータ", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
 
 							If MSResult <> DialogResult.Yes Then
@@ -814,7 +814,7 @@ Partial Module mFileSave
 
 							GoTo ERRORPROCESS
 						Else
-							m_strText = """" & cAlbumMultiShow.GetAlbumGroupName(i2) & """" & "で" & Ksu.ToString & "枚の写真が保存できませんでした。" & vbNewLine & _
+							m_strText = """" & cAlbumMultiShow.GetAlbumGroupName(intTabIndex) & """" & "で" & UnsavedPicKosu.ToString & "枚の写真が保存できませんでした。" & vbNewLine & _
 										"別の保存場所にアルバムを保存することをお勧めします。" & "改善しない場合は購入元にご連絡下さい。"
 							MessageBox.Show(m_strText, "アルバムデータコンバータ", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
@@ -828,7 +828,7 @@ CANCELPROCESS:
 						If cPublicVar.IsFormShown("frmPicStatus") Then
 							frmPicStatus.Close()
 						End If
-						m_strText = """" & cAlbumMultiShow.GetAlbumGroupName(i2) & """" & "で" & m_ErrorPicTotalNum.MamezuPicTotalNum.ToString & "枚の豆図写真が保存できませんでした。"
+						m_strText = """" & cAlbumMultiShow.GetAlbumGroupName(intTabIndex) & """" & "で" & m_ErrorPicTotalNum.MamezuPicTotalNum.ToString & "枚の豆図写真が保存できませんでした。"
 						MessageBox.Show(m_strText, "アルバムデータコンバータ", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
 					End If
@@ -836,7 +836,7 @@ CANCELPROCESS:
 						If cPublicVar.IsFormShown("frmPicStatus") Then
 							frmPicStatus.Close()
 						End If
-						m_strText = """" & cAlbumMultiShow.GetAlbumGroupName(i2) & """" & "で" & m_ErrorPicTotalNum.ClipPicTotalNum.ToString & "枚のクリップボード写真が保存できませんでした。"
+						m_strText = """" & cAlbumMultiShow.GetAlbumGroupName(intTabIndex) & """" & "で" & m_ErrorPicTotalNum.ClipPicTotalNum.ToString & "枚のクリップボード写真が保存できませんでした。"
 						MessageBox.Show(m_strText, "アルバムデータコンバータ", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
 					End If
@@ -845,24 +845,24 @@ CANCELPROCESS:
 				If My.Computer.FileSystem.DirectoryExists(cPublicVar.m_AlbumDataFolderPath) Then
 					'****copy user defined folder
 					If intAlbumCount > 1 Then
-						MoveOrCopyUserFolder(cPublicVar.m_AlbumDataParentFolderPath & strAlbumFoulder, tmpAlbumFolderPath, intCopyMode)
+						MoveOrCopyUserFolder(cPublicVar.m_AlbumDataParentFolderPath & strGroupFolderName, tmpAlbumFolderPath, intCopyMode)
 					End If
 
 					'****copy user file ,player description file first
-					MoveOrCopyUserFile(cPublicVar.m_AlbumDataParentFolderPath & strAlbumFoulder, tmpAlbumFolderPath, Path.GetFileName(tAlbumpath), intCopyMode)
+					MoveOrCopyUserFile(cPublicVar.m_AlbumDataParentFolderPath & strGroupFolderName, tmpAlbumFolderPath, Path.GetFileName(strPathDatFilePath), intCopyMode)
 				End If
 				'***** backup lastest picture infomation to the folder
 
 				If Not AlbumTemplate Then
 					' The path file from the source data folder replaces the saved one. This runs
 					' after the user files are copied.
-					tmpALbumName = Path.GetFileName(tAlbumpath)
-					tmpAlbumGroupName = cPublicVar.m_AlbumDataFolderPath & tmpALbumName
-					If My.Computer.FileSystem.FileExists(tmpAlbumGroupName) Then
-						My.Computer.FileSystem.CopyFile(tmpAlbumGroupName, tAlbumpath, True)
+					tmpALbumName = Path.GetFileName(strPathDatFilePath)
+					strSrcPathDatFilePath = cPublicVar.m_AlbumDataFolderPath & tmpALbumName
+					If My.Computer.FileSystem.FileExists(strSrcPathDatFilePath) Then
+						My.Computer.FileSystem.CopyFile(strSrcPathDatFilePath, strPathDatFilePath, True)
 					End If
 				End If
-			Next i2
+			Next intTabIndex
 
 			'****************  copy logo pic
 			If Not AlbumTemplate Then

@@ -49,7 +49,7 @@ Partial Module mFileSave
 
             ' True only when OldVerName <= VerName <= YoungVerName after both sides are rewritten
             ' the same way.
-            If IsVersionBigger(VerName, OldVerName) And IsVersionBigger(YoungVerName, VerName) Then
+            If IsVersionAtLeast(VerName, OldVerName) And IsVersionAtLeast(YoungVerName, VerName) Then
                 Return True
             End If
             Return False
@@ -64,7 +64,7 @@ Partial Module mFileSave
     '    1002以降のVerの場合は"."を削除しVer文字列に変換してから値を取り出す
     '②バージョン（ver2.09.28bというような文字列）を、単精度実数型(Single)に変換したり
     '   文字比較するのに使用する
-    Private Function IsVersionBigger(ByVal VerName1 As String, ByVal VerName2 As String) As Boolean
+    Private Function IsVersionAtLeast(ByVal VerName1 As String, ByVal VerName2 As String) As Boolean
         Try
             Dim V1index As Integer = VerName1.IndexOf(".")
             Dim V2index As Integer = VerName2.IndexOf(".")
@@ -92,7 +92,7 @@ Partial Module mFileSave
                 VerName2 = VerName2.Substring(0, 6) & Replace(VerName2, ".", "", 7, 1)
             End If
 
-            ' Equal versions count as bigger, so both range checks in IsVersionNameOver are
+            ' Equal versions pass, so both range checks in IsVersionNameOver are
             ' inclusive. Any conversion failure lands in the Catch and returns False.
             If CSng(VerName1) >= CSng(VerName2) Then
                 Return True
@@ -105,20 +105,20 @@ Partial Module mFileSave
     End Function
 
     Public Function MakeSubFolder(ByVal strParentFolderPath As String, ByVal SubFolder As String) As Boolean
-        Dim tmpAlbumFolderPath As String = strParentFolderPath
+        Dim strSubFolderPath As String = strParentFolderPath
         ' The parent path must be non-empty; an empty string throws here, outside the Try.
-        If tmpAlbumFolderPath.Substring(tmpAlbumFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
-            tmpAlbumFolderPath = tmpAlbumFolderPath & cPublicVar.m_strPathSeparatorChar
+        If strSubFolderPath.Substring(strSubFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
+            strSubFolderPath = strSubFolderPath & cPublicVar.m_strPathSeparatorChar
         End If
-        tmpAlbumFolderPath = tmpAlbumFolderPath & SubFolder
+        strSubFolderPath = strSubFolderPath & SubFolder
 
-        If Not System.IO.File.Exists(tmpAlbumFolderPath) Then
+        If Not System.IO.File.Exists(strSubFolderPath) Then
             Try
                 ' CreateDirectory does nothing when the folder already exists, so repeat calls
                 ' return True.
-                My.Computer.FileSystem.CreateDirectory(tmpAlbumFolderPath)
+                My.Computer.FileSystem.CreateDirectory(strSubFolderPath)
                 Return True
-            Catch ex3 As Exception
+            Catch ex As Exception
                 Return False
             End Try
         Else
@@ -130,16 +130,16 @@ Partial Module mFileSave
     End Function
 
     Public Sub MakeClipBoardSubFolder(ByVal strParentFolderPath As String)
-        Dim tmpAlbumFolderPath As String = strParentFolderPath
-        If Right(tmpAlbumFolderPath, 1) <> "\" Then
-            tmpAlbumFolderPath = tmpAlbumFolderPath & "\"
+        Dim strClipBoardFolderPath As String = strParentFolderPath
+        If Right(strClipBoardFolderPath, 1) <> "\" Then
+            strClipBoardFolderPath = strClipBoardFolderPath & "\"
         End If
-        tmpAlbumFolderPath = tmpAlbumFolderPath & "clipboard" & cPublicVar.m_strPathSeparatorChar
+        strClipBoardFolderPath = strClipBoardFolderPath & "clipboard" & cPublicVar.m_strPathSeparatorChar
 
         ' Creation failures are ignored; callers must not assume the folder exists afterwards.
-        If Not cPublicVar.DirectoryExists(tmpAlbumFolderPath) Then
+        If Not cPublicVar.DirectoryExists(strClipBoardFolderPath) Then
             Try
-                My.Computer.FileSystem.CreateDirectory(tmpAlbumFolderPath)
+                My.Computer.FileSystem.CreateDirectory(strClipBoardFolderPath)
             Catch ex As Exception
             End Try
         End If
@@ -253,16 +253,16 @@ Partial Module mFileSave
     End Sub
 
     Private Function IsALMFileValid(ByVal tmpAlbumPath As String) As Boolean
-        Dim blnPicFilePathChanged() As Boolean = Nothing
-        Dim strPicFiles() As String = Nothing
-        Dim PicExistErrRange() As Integer = Nothing
-        Dim PicExistErrKosu As Integer = Nothing
-        Dim PicFilePathChangedKosu As Integer = 0
+        Dim blnGroupBlank() As Boolean = Nothing
+        Dim strGroupFolderName() As String = Nothing
+        Dim intGroupIndex() As Integer = Nothing
+        Dim intAlbumTabNum As Integer = Nothing
+        Dim TotalValidGroupNum As Integer = 0
         Dim flagCheckPicExist As Boolean = False
         Try
             ' A False result or any exception from GetGroupAlbumDataInfo both mean invalid.
-            If GetGroupAlbumDataInfo(tmpAlbumPath, PicFilePathChangedKosu, blnPicFilePathChanged _
-                        , strPicFiles, PicExistErrRange, PicExistErrKosu, Not flagCheckPicExist) = False Then
+            If GetGroupAlbumDataInfo(tmpAlbumPath, TotalValidGroupNum, blnGroupBlank _
+                        , strGroupFolderName, intGroupIndex, intAlbumTabNum, Not flagCheckPicExist) = False Then
                 GoTo errExit
             End If
         Catch ex As Exception
@@ -274,12 +274,12 @@ errExit:
     End Function
     Private Function IsALBFileValid(ByVal tmpAlbumPath As String) As Boolean
         'V1.03.30 プロジェクトファイル選択 ALBファイルが正しくか調べる
-        Dim blnBackUp As Boolean = False
-        Dim intReadFileKind As Integer = 9
-        Dim blnPositionRead As Boolean = False
-        Dim intLastPosition As Integer
-        Dim blnAlbumDataChanged As Boolean
-        Dim blnBackupData As Boolean
+        Dim blnAlbumAdd As Boolean = False
+        Dim MaxPaperIndex As Integer = 9
+        Dim blnAlbumPreview As Boolean = False
+        Dim TotalKosu As Integer
+        Dim Flag初期入力設定 As Boolean
+        Dim Flagページ番号設定 As Boolean
         Dim objReader As System.IO.StreamReader = Nothing
 
         'まず、データをすべて読み込む
@@ -306,8 +306,8 @@ errExit:
 
         'V1.06.10 問題点修正 */*ドット以後が透水写真情報の場合エラーにならない
         Try
-            IsALBFileValid = ReadBlock(intLastPosition, blnBackUp, blnAlbumDataChanged, blnBackupData _
-                            , m_SaveVersion, blnPositionRead, intReadFileKind, False, True)
+            IsALBFileValid = ReadBlock(TotalKosu, blnAlbumAdd, Flag初期入力設定, Flagページ番号設定 _
+                            , m_SaveVersion, blnAlbumPreview, MaxPaperIndex, False, True)
             ' The shared list is cleared on every path so later reads never see this file's lines.
             ' The result is ReadBlock's return value.
             ClearArrayList()
@@ -318,83 +318,83 @@ errExit:
     End Function
 
     Private Sub SetSaveTextForAlbumTemplate(ByVal TotalKosu As Integer, ByVal Kosu As Integer, ByVal FlagOverWrite As Boolean)
-        Dim insert_kosu As Integer
+        Dim intClearStart As Integer
 
         'Set save text
-        For abc As Integer = 0 To GetUbound(PicArray, 0)
-            PicArray(abc) = String.Empty
-        Next abc
-        For abc As Integer = 0 To GetUbound(MamezuPicArray, 0)
-            MamezuPicArray(abc) = String.Empty
+        For i As Integer = 0 To GetUbound(PicArray, 0)
+            PicArray(i) = String.Empty
+        Next i
+        For i As Integer = 0 To GetUbound(MamezuPicArray, 0)
+            MamezuPicArray(i) = String.Empty
             ' The show and size arrays may be shorter than MamezuPicArray, so each index is
             ' checked before writing.
-            If GetUbound(MamezuShowArray, 0) >= abc Then
-                MamezuShowArray(abc) = False
+            If GetUbound(MamezuShowArray, 0) >= i Then
+                MamezuShowArray(i) = False
             End If
-            If GetUbound(MamezuSizeArray, 0) >= abc Then
-                MamezuSizeArray(abc) = EnumMamezuSize.MM_Medium
+            If GetUbound(MamezuSizeArray, 0) >= i Then
+                MamezuSizeArray(i) = EnumMamezuSize.MM_Medium
             End If
-        Next abc
+        Next i
         'クリップボードのコメントを追加
         'クリップボードの見出しを追加
         If FlagOverWrite = False Then
             If m_TextSaveForAlbumTemplate.blnSaveTitle = False Then
-                insert_kosu = 0
+                intClearStart = 0
             Else
-                insert_kosu = Kosu + 1
+                intClearStart = Kosu + 1
             End If
         Else
-            insert_kosu = Kosu + 1
+            intClearStart = Kosu + 1
         End If
         ' When overwriting or keeping titles, indices 0 to Kosu survive and only later ones are
         ' cleared. With Kosu = 4, entries 0 to 4 are kept. Otherwise every entry is cleared.
-        For abc As Integer = insert_kosu To GetUbound(TitleArray, 0)
-            TitleArray(abc) = String.Empty
-            RTFTitleArray(abc) = String.Empty
-        Next abc
+        For i As Integer = intClearStart To GetUbound(TitleArray, 0)
+            TitleArray(i) = String.Empty
+            RTFTitleArray(i) = String.Empty
+        Next i
         If FlagOverWrite = False Then
             If m_TextSaveForAlbumTemplate.blnSaveTitle = False Then
-                insert_kosu = 0
+                intClearStart = 0
             Else
-                insert_kosu = Kosu + 1
+                intClearStart = Kosu + 1
             End If
         Else
-            insert_kosu = Kosu + 1
+            intClearStart = Kosu + 1
         End If
-        For abc As Integer = insert_kosu To GetUbound(CommentArray, 0)
-            CommentArray(abc) = String.Empty
-            RTFCommentArray(abc) = String.Empty
-        Next abc
+        For i As Integer = intClearStart To GetUbound(CommentArray, 0)
+            CommentArray(i) = String.Empty
+            RTFCommentArray(i) = String.Empty
+        Next i
 
         'クリップボードのコメントを追加
         'クリップボードの見出しを追加
         If FlagOverWrite = False Then
             If m_TextSaveForAlbumTemplate.blnSaveHeader = False Then
-                insert_kosu = 0
+                intClearStart = 0
             Else
-                insert_kosu = 2
+                intClearStart = 2
             End If
         Else
-            insert_kosu = 2
+            intClearStart = 2
         End If
         ' Headers and footers keep indices 0 and 1 when kept at all; clearing starts at 2.
-        For abc As Integer = insert_kosu To GetUbound(HeaderArray, 0)
-            HeaderArray(abc) = String.Empty
-            RTFHeaderArray(abc) = String.Empty
-        Next abc
+        For i As Integer = intClearStart To GetUbound(HeaderArray, 0)
+            HeaderArray(i) = String.Empty
+            RTFHeaderArray(i) = String.Empty
+        Next i
         If FlagOverWrite = False Then
             If m_TextSaveForAlbumTemplate.blnSaveFooter = False Then
-                insert_kosu = 0
+                intClearStart = 0
             Else
-                insert_kosu = 2
+                intClearStart = 2
             End If
         Else
-            insert_kosu = 2
+            intClearStart = 2
         End If
-        For abc As Integer = insert_kosu To GetUbound(FooterArray, 0)
-            FooterArray(abc) = String.Empty
-            RTFFooterArray(abc) = String.Empty
-        Next abc
+        For i As Integer = intClearStart To GetUbound(FooterArray, 0)
+            FooterArray(i) = String.Empty
+            RTFFooterArray(i) = String.Empty
+        Next i
 
         ' ReDim without Preserve discards every shape, and each array gets 2 x (TotalKosu + 1)
         ' slots.
@@ -407,14 +407,14 @@ errExit:
 
         ' m_PicAlignH and m_PicAlignV were just given the same bound as m_PicSizeRates, so one
         ' index covers all three.
-        For abc As Integer = 0 To GetUbound(m_PicSizeRates, 0)
-            m_PicSizeRates(abc) = EnumPicSizeRate.mm_Rate1
-            m_PicAlignH(abc) = nAlignH.mm_Center
-            m_PicAlignV(abc) = nAlignV.mm_vCenter
-        Next abc
+        For i As Integer = 0 To GetUbound(m_PicSizeRates, 0)
+            m_PicSizeRates(i) = EnumPicSizeRate.mm_Rate1
+            m_PicAlignH(i) = nAlignH.mm_Center
+            m_PicAlignV(i) = nAlignV.mm_vCenter
+        Next i
     End Sub
     Private Sub SaveBackUpPicInfoFile(ByVal tmpBackUpPicInfoFilePath As String)
-        Dim objFileSize As System.IO.FileInfo
+        Dim objFileInfo As System.IO.FileInfo
         Dim fileSize As Single
         ' Write file variables
         Dim blnFileExists As Boolean
@@ -446,8 +446,8 @@ errExit:
                     fullPath = m_AlbumDataFolderPath & PicArray(i)
                     blnFileExists = My.Computer.FileSystem.FileExists(fullPath)
                     If blnFileExists Then
-                        objFileSize = New System.IO.FileInfo(fullPath)
-                        fileSize = objFileSize.Length
+                        objFileInfo = New System.IO.FileInfo(fullPath)
+                        fileSize = objFileInfo.Length
                         ' The date line holds the last write time in the current culture's format.
                         fileDateTime = System.IO.File.GetLastWriteTime(fullPath).ToString()
                     Else
@@ -532,17 +532,17 @@ errExit:
                 Continue For
             End If
 
-            Dim FileName As String = dir.Name
+            Dim FolderName As String = dir.Name
             ' wFunc = 1 moves; any other value copies. Overwrite is True, so same-named content in
             ' the target is replaced. The target path must end with a separator.
             If wFunc = 1 Then
                 Try
-                    My.Computer.FileSystem.MoveDirectory(dirEntries(i), tmpAlbumFolderPath & FileName, True)
+                    My.Computer.FileSystem.MoveDirectory(dirEntries(i), tmpAlbumFolderPath & FolderName, True)
                 Catch ex As Exception
                 End Try
             Else
                 Try
-                    My.Computer.FileSystem.CopyDirectory(dirEntries(i), tmpAlbumFolderPath & FileName, True)
+                    My.Computer.FileSystem.CopyDirectory(dirEntries(i), tmpAlbumFolderPath & FolderName, True)
                 Catch ex As Exception
                 End Try
             End If
@@ -562,19 +562,19 @@ errExit:
         If strFolderPath.Substring(strFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
             strFolderPath = strFolderPath & cPublicVar.m_strPathSeparatorChar
         End If
-        Dim dirEntries As String() = System.IO.Directory.GetFiles(strFolderPath, "*", System.IO.SearchOption.TopDirectoryOnly)
-        If cPublicVar.GetUbound(dirEntries, 0) = -1 Then
+        Dim fileEntries As String() = System.IO.Directory.GetFiles(strFolderPath, "*", System.IO.SearchOption.TopDirectoryOnly)
+        If cPublicVar.GetUbound(fileEntries, 0) = -1 Then
             Exit Sub
         End If
 
-        For i As Integer = 0 To cPublicVar.GetUbound(dirEntries, 0)
-            strKakutyousi = GetKAKUTYOSI(dirEntries(i))
+        For i As Integer = 0 To cPublicVar.GetUbound(fileEntries, 0)
+            strKakutyousi = GetKAKUTYOSI(fileEntries(i))
             ' The cases are upper-case with a leading dot, the form GetKAKUTYOSI returns.
             Select Case strKakutyousi
                 Case ".ALM", ".ALB", ".ALMT", ".ALBT", ".JPG", ".JPEG", ".BMP", ".GIF", ".TIF", ".TIFF", ".PNG", ".PHM"
                     Continue For
                 Case ".DAT"
-                    Dim FileName As String = System.IO.Path.GetFileName(dirEntries(i))
+                    Dim FileName As String = System.IO.Path.GetFileName(fileEntries(i))
                     ' Only the .DAT file named by strDATFileName, compared case-insensitively, is
                     ' skipped; other .DAT files are moved or copied.
                     If FileName.ToLower = strDATFileName.ToLower Then
@@ -582,15 +582,15 @@ errExit:
                     End If
             End Select
 
-            Dim FileName2 As String = System.IO.Path.GetFileName(dirEntries(i))
+            Dim FileName2 As String = System.IO.Path.GetFileName(fileEntries(i))
             If wFunc = 1 Then
                 Try
-                    My.Computer.FileSystem.MoveFile(dirEntries(i), tmpAlbumFolderPath & FileName2, True)
+                    My.Computer.FileSystem.MoveFile(fileEntries(i), tmpAlbumFolderPath & FileName2, True)
                 Catch ex As Exception
                 End Try
             Else
                 Try
-                    My.Computer.FileSystem.CopyFile(dirEntries(i), tmpAlbumFolderPath & FileName2, True)
+                    My.Computer.FileSystem.CopyFile(fileEntries(i), tmpAlbumFolderPath & FileName2, True)
                 Catch ex As Exception
                 End Try
             End If

@@ -14,22 +14,22 @@ Partial Module mFileSave
 
         With sw
             Dim intLoop1, intLoop2 As Integer
-            Dim intLayoutCnt As Integer
+            Dim intLayoutUBound As Integer
             Dim intLoop3 As Integer
 
             ' This is a string comparison of the lowercased names with >=, not a numeric one, so
             ' the order follows the characters of the names. A name that passes gives layouts 0 To
             ' 9, ten in all. Any other gives 0 To 3, four in all.
             If SaveVerName.ToLower >= DCAP_Version191.ToLower Then
-                intLayoutCnt = 9
+                intLayoutUBound = 9
             Else
-                intLayoutCnt = 3
+                intLayoutUBound = 3
             End If
 
             ' All field blocks down to the Mamezu section are nested in this loop, so every field
             ' of one layout is written before the next layout starts. tmLayoutName and tmStyle
-            ' must accept the third index up to intLayoutCnt.
-            For intLoop3 = 0 To intLayoutCnt
+            ' must accept the third index up to intLayoutUBound.
+            For intLoop3 = 0 To intLayoutUBound
                 ' Each block writes intLoop1 0 To 3 outside and intLoop2 0 To 5 inside: 4 × 6 = 24
                 ' lines, with intLoop2 changing fastest: (0,0) … (0,5), (1,0) … (3,5). Every block
                 ' keeps this same order. The 76 blocks that always run come to 76 × 24 = 1824
@@ -648,7 +648,7 @@ Partial Module mFileSave
                 'Save時はかならず、現在の状態になっているので単純に書込むだけでOK
                 For intLoop3 = 0 To 9
                     ' This section and the two after it loop intLoop3 over a fixed 0 To 9,
-                    ' whatever intLayoutCnt was. Each writes 10 × 24 = 240 lines, so tmStyle needs
+                    ' whatever intLayoutUBound was. Each writes 10 × 24 = 240 lines, so tmStyle needs
                     ' the third index up to 9 here. These sections are appended after the board
                     ' styles as whole blocks, unlike the Mamezu fields, which are interleaved per
                     ' layout.

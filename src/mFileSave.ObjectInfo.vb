@@ -21,21 +21,21 @@ Partial Module mFileSave
     ''' </summary>
     Private Sub WriteObjectInfo(ByVal Index As Integer, ByVal sw As StreamWriter, ByVal SaveVerName As String)
         Dim i As Integer
-        Dim j As Object
+        Dim tmpObject As Object
         Dim intCount As Short
         Dim k As Integer
         With sw
-            Dim lngYokoTextBoxUBoundNum As Integer
+            Dim intSlotUBound As Integer
             ' The upper bound of YokoTextBoxArray's second dimension sets the slot count for every
             ' object kind below. Each other array must reach at least this bound for the same
             ' Index.
-            lngYokoTextBoxUBoundNum = cPublicVar.GetUbound(cAlbumObjectArray.YokoTextBoxArray, 1)
+            intSlotUBound = cPublicVar.GetUbound(cAlbumObjectArray.YokoTextBoxArray, 1)
             ' Version names are compared as lowercase strings, character by character. The order
             ' is right only while each number field keeps its digit count, so "ProVer10" would
             ' sort below "ProVer2". For targets older than DCAP_Version491, every slot goes
             ' through DeleteMamezuBKBoard before any count below is read.
             If SaveVerName.ToLower < DCAP_Version491.ToLower Then
-                For i = 1 To lngYokoTextBoxUBoundNum
+                For i = 1 To intSlotUBound
                     '2020/02/06
                     mCommentInfo.DeleteMamezuBKBoard(i)
                 Next i
@@ -43,223 +43,223 @@ Partial Module mFileSave
             ' Each section starts with a header marker. The first section gives the slot count,
             ' and each later kind writes one count per slot.
             WriteObjectHeaderMarker(sw, Index, "全写真欄個数")
-            .WriteLine(lngYokoTextBoxUBoundNum)
+            .WriteLine(intSlotUBound)
 
             WriteObjectHeaderMarker(sw, Index, "横テキストボックス個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.YokoTextBoxArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "縦テキストボックス個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 'NewCode20080702
                 .WriteLine(cAlbumObjectArray.TateTextBoxArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "矢印個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.ArrowArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "楕円個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.EllipseArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "矩形個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.RectArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "直線個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.LineArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "大括弧個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.BracketsArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "中括弧個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.CurlyBraceArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "左大括弧個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.LeftBracketArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "画像個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.ClipPicArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "線吹き出し個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.LineBalloonArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "多角形個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.PolygonArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "グループ個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.GroupArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "寸法個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.MeasureArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "ポール個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.PoleArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "傾斜文字個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.LeadArray(Index, i).ToString)
             Next i
 
             WriteObjectHeaderMarker(sw, Index, "補助線個数")
-            For i = 1 To lngYokoTextBoxUBoundNum
+            For i = 1 To intSlotUBound
                 .WriteLine(cAlbumObjectArray.AddLineArray(Index, i).ToString)
             Next i
 
             ' Object data follows in a different order from the count section above, with
             ' rectangles first and guide lines last. A reader must take the objects in this order,
             ' pairing each header with the counts for its kind.
-            For k = 1 To lngYokoTextBoxUBoundNum
+            For k = 1 To intSlotUBound
                 ' A count of zero or less writes nothing for that slot.
                 intCount = cAlbumObjectArray.RectArray(Index, k)
                 For i = 1 To intCount
                     ' Objects are keyed by slot and position, with key = (k - 1) * 1000 + i, so
                     ' the 2nd object in slot 3 has the key "2002". A slot can hold at most 999
                     ' objects of one kind before its keys run into the next slot.
-                    j = cAlbumObjectDraw.m_colRect(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colRect(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "矩形")
-                    WritecRectObjectData(sw, CType(j, cRect), SaveVerName)
-                    j = Nothing
+                    WritecRectObjectData(sw, CType(tmpObject, cRect), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 ' Large brackets, curly braces and left brackets use the rectangle layout, so each
                 ' must be stored as a cRect or the CType fails.
                 intCount = cAlbumObjectArray.BracketsArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colBrackets(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colBrackets(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "大括弧")
-                    WritecRectObjectData(sw, CType(j, cRect), SaveVerName)
-                    j = Nothing
+                    WritecRectObjectData(sw, CType(tmpObject, cRect), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.CurlyBraceArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colCurlyBrace(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colCurlyBrace(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "中括弧")
-                    WritecRectObjectData(sw, CType(j, cRect), SaveVerName)
-                    j = Nothing
+                    WritecRectObjectData(sw, CType(tmpObject, cRect), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.LeftBracketArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colLeftBracket(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colLeftBracket(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "左大括弧")
-                    WritecRectObjectData(sw, CType(j, cRect), SaveVerName)
-                    j = Nothing
+                    WritecRectObjectData(sw, CType(tmpObject, cRect), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.LineArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colLine(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colLine(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "直線")
-                    WritecLineObjectData(sw, CType(j, cLine))
-                    j = Nothing
+                    WritecLineObjectData(sw, CType(tmpObject, cLine))
+                    tmpObject = Nothing
                 Next i
                 ' Arrows use the same layout as straight lines.
                 intCount = cAlbumObjectArray.ArrowArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colArrow(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colArrow(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "矢印")
-                    WritecLineObjectData(sw, CType(j, cLine))
-                    j = Nothing
+                    WritecLineObjectData(sw, CType(tmpObject, cLine))
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.EllipseArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colEllipse(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colEllipse(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "楕円")
-                    WritecEllipseObjectData(sw, CType(j, cEllipse), SaveVerName)
-                    j = Nothing
+                    WritecEllipseObjectData(sw, CType(tmpObject, cEllipse), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.TateTextBoxArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colTateTextBox(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colTateTextBox(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "縦テキストボックス")
-                    WritecTextBoxObjectData(sw, CType(j, cTextBox), SaveVerName)
-                    j = Nothing
+                    WritecTextBoxObjectData(sw, CType(tmpObject, cTextBox), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.YokoTextBoxArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colYokoTextBox(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colYokoTextBox(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "横テキストボックス")
-                    WritecTextBoxObjectData(sw, CType(j, cTextBox), SaveVerName)
-                    j = Nothing
+                    WritecTextBoxObjectData(sw, CType(tmpObject, cTextBox), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.ClipPicArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colClipPic(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colClipPic(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "画像")
-                    WritecClipPicObjectData(sw, CType(j, cClipPic), SaveVerName)
-                    j = Nothing
+                    WritecClipPicObjectData(sw, CType(tmpObject, cClipPic), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.LineBalloonArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colLineBalloon(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colLineBalloon(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "線吹き出し")
-                    WritecLineBalloonObjectData(sw, CType(j, cLineBalloon), SaveVerName)
-                    j = Nothing
+                    WritecLineBalloonObjectData(sw, CType(tmpObject, cLineBalloon), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.PolygonArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colPolygon(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colPolygon(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "多角形")
-                    WritecPolygonObjectData(sw, CType(j, cPolygon), SaveVerName)
-                    j = Nothing
+                    WritecPolygonObjectData(sw, CType(tmpObject, cPolygon), SaveVerName)
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.GroupArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colGroup(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colGroup(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "グループ")
-                    WritecGroupObjectData(sw, CType(j, cGroup))
-                    j = Nothing
+                    WritecGroupObjectData(sw, CType(tmpObject, cGroup))
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.MeasureArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colMeasure(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colMeasure(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "寸法")
-                    WritecMeasureObjectData(sw, CType(j, cMeasure))
-                    j = Nothing
+                    WritecMeasureObjectData(sw, CType(tmpObject, cMeasure))
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.PoleArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colPole(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colPole(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "ポール")
-                    WritecPoleObjectData(sw, CType(j, cPole))
-                    j = Nothing
+                    WritecPoleObjectData(sw, CType(tmpObject, cPole))
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.LeadArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colLead(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colLead(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "傾斜文字")
-                    WritecLeadObjectData(sw, CType(j, cLead))
-                    j = Nothing
+                    WritecLeadObjectData(sw, CType(tmpObject, cLead))
+                    tmpObject = Nothing
                 Next i
                 intCount = cAlbumObjectArray.AddLineArray(Index, k)
                 For i = 1 To intCount
-                    j = cAlbumObjectDraw.m_colAddLine(Index)(CStr((k - 1) * 1000 + i))
+                    tmpObject = cAlbumObjectDraw.m_colAddLine(Index)(CStr((k - 1) * 1000 + i))
                     WriteObjectHeaderMarker(sw, Index, "補助線")
-                    WritecAddLineObjectData(sw, CType(j, cLine))
-                    j = Nothing
+                    WritecAddLineObjectData(sw, CType(tmpObject, cLine))
+                    tmpObject = Nothing
                 Next i
             Next k
         End With

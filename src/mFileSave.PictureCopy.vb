@@ -128,17 +128,17 @@ Partial Module mFileSave
     
 #Region "アルバムフォルダ名の変更"
     Private Function RenameAlbumFolder(ByVal strSrcFolderPath As String, ByVal strDestFolderPath As String) As Boolean
-        Dim count As Integer
+        Dim intResult As Integer
         Dim fileOp As cAPIFunctions.SHFILEOPSTRUCT
-        Dim FlagAllowUndo As Integer
+        Dim intFileOpFlags As Integer
         fileOp = New cAPIFunctions.SHFILEOPSTRUCT
         ' In the shell API, &H400 is FOF_NOERRORUI and &H4 is FOF_SILENT, so the rename shows
         ' neither error nor progress dialogs. Undo is not among these flags.
-        FlagAllowUndo = &H400 + &H4
+        intFileOpFlags = &H400 + &H4
         With fileOp
             .hwnd = frmAlbumDataConverter.Handle.ToInt32
             .wFunc = cAPIFunctions.FO_RENAME
-            .fFlags = FlagAllowUndo
+            .fFlags = intFileOpFlags
             ' SHFileOperation takes path lists ended by a double null, so a single path needs two
             ' trailing null characters.
             .pFrom = strSrcFolderPath & vbNullChar & vbNullChar
@@ -146,8 +146,8 @@ Partial Module mFileSave
         End With
         ' SHFileOperation returns zero on success. Any other value, including a cancelled
         ' operation, maps to False.
-        count = cAPIFunctions.SHFileOperation(fileOp)
-        If count = 0 Then
+        intResult = cAPIFunctions.SHFileOperation(fileOp)
+        If intResult = 0 Then
             RenameAlbumFolder = True
         Else
             RenameAlbumFolder = False
@@ -196,7 +196,7 @@ Partial Module mFileSave
     ''' Returns the first path in files that is a .JPG or .JPEG with the same name (ignoring case),
     ''' the same size and a last write time within one second. Otherwise it returns String.Empty.
     ''' </summary>
-    Private Function IsSameJPGFile(ByVal files() As String, ByVal SrcFileName As String, ByVal SrcFileSize As Long, ByVal SrcLastModifiedTime As Date) As String
+    Private Function FindSameJPGFile(ByVal files() As String, ByVal SrcFileName As String, ByVal SrcFileSize As Long, ByVal SrcLastModifiedTime As Date) As String
         Dim i As Integer
         Dim strFileExt As String
         Dim strFileName As String
@@ -303,10 +303,10 @@ Partial Module mFileSave
         Dim ErrorTotalNum As Integer = 0
         Dim strPhFCatalogSrc As String
         Dim strSrcFile As String
-        Dim strDestFile As String
+        Dim strDestFolderPath As String
         Dim tmpFileInfo As System.IO.FileInfo
         Dim files() As String = Nothing
-        Dim strNewFilePath As String
+        Dim strSrcFolderPath As String
         Dim tmpParentFolderPath As String
         
         If TotalGroupNum = 1 Then
@@ -318,10 +318,10 @@ Partial Module mFileSave
             tmpParentFolderPath = tmpParentFolderPath.Substring(0, tmpParentFolderPath.Length - 1)
         End If
         
-        strNewFilePath = m_AlbumDataFolderPath
-        strDestFile = tmpAlbumFolderPath
-        If strDestFile.Substring(strDestFile.Length - 1, 1) <> m_strPathSeparatorChar Then
-            strDestFile = strDestFile & m_strPathSeparatorChar
+        strSrcFolderPath = m_AlbumDataFolderPath
+        strDestFolderPath = tmpAlbumFolderPath
+        If strDestFolderPath.Substring(strDestFolderPath.Length - 1, 1) <> m_strPathSeparatorChar Then
+            strDestFolderPath = strDestFolderPath & m_strPathSeparatorChar
         End If
         
         '------------------------------------------
@@ -332,30 +332,30 @@ Partial Module mFileSave
             '画像を移動又はコピーする処理
             If PicArray(i) <> String.Empty Then
                 
-                strSrcFile = strNewFilePath & PicArray(i)
-                Dim tmpflagMoveFile As Integer
+                strSrcFile = strSrcFolderPath & PicArray(i)
+                Dim intFileOpFunc As Integer
                 ' A missing source counts as one error and the item is skipped. Every item that
                 ' reaches the copy step takes the FO_COPY branch.
                 If System.IO.File.Exists(strSrcFile) = True Then
-                    tmpflagMoveFile = cAPIFunctions.FO_COPY
+                    intFileOpFunc = cAPIFunctions.FO_COPY
                 Else
                     ErrorTotalNum = ErrorTotalNum + 1
                     Continue For
                 End If
                 
-                If tmpflagMoveFile = cAPIFunctions.FO_COPY Then
+                If intFileOpFunc = cAPIFunctions.FO_COPY Then
                     Try
                         ' Exceptions are ignored here. The existence check below decides whether
                         ' the second copy attempt runs.
-                        CopyFile(strSrcFile, strDestFile & PicArray(i))
+                        CopyFile(strSrcFile, strDestFolderPath & PicArray(i))
                     Catch
                     End Try
                 Else
                     Try
-                        My.Computer.FileSystem.MoveFile(strSrcFile, strDestFile & PicArray(i), True)
+                        My.Computer.FileSystem.MoveFile(strSrcFile, strDestFolderPath & PicArray(i), True)
                         If Not emMoveFilePathArrayList Is Nothing Then
                             tmpMoveFilePath.strSrcFilePath = strSrcFile
-                            tmpMoveFilePath.strDestFilePath = strDestFile & PicArray(i)
+                            tmpMoveFilePath.strDestFilePath = strDestFolderPath & PicArray(i)
                             emMoveFilePathArrayList.Add(tmpMoveFilePath)
                         End If
                     Catch
@@ -364,12 +364,12 @@ Partial Module mFileSave
                 
                 ' A missing destination gets a second attempt. A destination that exists with zero
                 ' length counts as an error.
-                If Not System.IO.File.Exists(strDestFile & m_strPathSeparatorChar & PicArray(i)) Then
-                    If Not CopyOrMoveByVBNETAndSHFileOperation(strSrcFile, strDestFile & m_strPathSeparatorChar & PicArray(i), tmpflagMoveFile) Then
+                If Not System.IO.File.Exists(strDestFolderPath & m_strPathSeparatorChar & PicArray(i)) Then
+                    If Not CopyOrMoveByVBNETAndSHFileOperation(strSrcFile, strDestFolderPath & m_strPathSeparatorChar & PicArray(i), intFileOpFunc) Then
                         ErrorTotalNum = ErrorTotalNum + 1
                     End If
                 Else
-                    tmpFileInfo = New System.IO.FileInfo(strDestFile & m_strPathSeparatorChar & PicArray(i))
+                    tmpFileInfo = New System.IO.FileInfo(strDestFolderPath & m_strPathSeparatorChar & PicArray(i))
                     If tmpFileInfo.Length = 0 Then
                         ErrorTotalNum = ErrorTotalNum + 1
                     End If
@@ -406,11 +406,11 @@ Partial Module mFileSave
         strPhFCatalogSrc = m_AlbumDataFolderPath & "Catalog.phm"
         If System.IO.File.Exists(strPhFCatalogSrc) Then
             Try
-                CopyFile(strPhFCatalogSrc, strDestFile & "Catalog.phm")
+                CopyFile(strPhFCatalogSrc, strDestFolderPath & "Catalog.phm")
             Catch
             End Try
-            If Not System.IO.File.Exists(strDestFile & "Catalog.phm") Then
-                CopyOrMoveByVBNETAndSHFileOperation(strPhFCatalogSrc, strDestFile & "Catalog.phm", cAPIFunctions.FO_COPY)
+            If Not System.IO.File.Exists(strDestFolderPath & "Catalog.phm") Then
+                CopyOrMoveByVBNETAndSHFileOperation(strPhFCatalogSrc, strDestFolderPath & "Catalog.phm", cAPIFunctions.FO_COPY)
             End If
         End If
         
@@ -431,10 +431,10 @@ Partial Module mFileSave
     ''' write time. On any exception it deletes the partial destination and returns False.
     ''' </summary>
     Public Function CopyFile(ByVal source As String, ByVal destination As String) As Boolean
-        Dim Stream As System.IO.FileStream = Nothing
-        Dim BinaryReader As System.IO.BinaryReader = Nothing
-        Dim Stream2 As System.IO.FileStream = Nothing
-        Dim BinaryWriter As System.IO.BinaryWriter = Nothing
+        Dim srcStream As System.IO.FileStream = Nothing
+        Dim srcReader As System.IO.BinaryReader = Nothing
+        Dim destStream As System.IO.FileStream = Nothing
+        Dim destWriter As System.IO.BinaryWriter = Nothing
         
         Try
             Dim dtmLastWriteTime As Date
@@ -447,54 +447,54 @@ Partial Module mFileSave
             End If
             
             '指定したファイルを読み込む
-            Stream = New System.IO.FileStream(source, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.None, emarray_length)
-            BinaryReader = New System.IO.BinaryReader(Stream)
+            srcStream = New System.IO.FileStream(source, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.None, emarray_length)
+            srcReader = New System.IO.BinaryReader(srcStream)
             
             '指定したパスのファイルを作成する
-            Stream2 = New System.IO.FileStream(destination, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None, emarray_length)
-            BinaryWriter = New System.IO.BinaryWriter(Stream2)
+            destStream = New System.IO.FileStream(destination, System.IO.FileMode.Create, System.IO.FileAccess.Write, System.IO.FileShare.None, emarray_length)
+            destWriter = New System.IO.BinaryWriter(destStream)
             
             'ファイルの終端に達するまでコピーする
             Dim tmpLength As Integer
             While True
                 ' Read returns zero only at the end of the stream, which ends the loop.
-                tmpLength = BinaryReader.Read(m_dataArray, 0, emarray_length)
+                tmpLength = srcReader.Read(m_dataArray, 0, emarray_length)
                 If tmpLength = 0 Then
                     Exit While
                 End If
-                BinaryWriter.Write(m_dataArray, 0, tmpLength)
-                BinaryWriter.Flush()
+                destWriter.Write(m_dataArray, 0, tmpLength)
+                destWriter.Flush()
             End While
             
-            Stream.Close()
-            Stream = Nothing
-            BinaryReader.Close()
-            BinaryReader = Nothing
-            Stream2.Close()
-            Stream2 = Nothing
-            BinaryWriter.Close()
-            BinaryWriter = Nothing
+            srcStream.Close()
+            srcStream = Nothing
+            srcReader.Close()
+            srcReader = Nothing
+            destStream.Close()
+            destStream = Nothing
+            destWriter.Close()
+            destWriter = Nothing
             
             Try
                 ' The copy carries the source's last write time, which time-based matching such as
-                ' IsSameJPGFile relies on. A failure here does not fail the copy.
+                ' FindSameJPGFile relies on. A failure here does not fail the copy.
                 System.IO.File.SetLastWriteTime(destination, dtmLastWriteTime)
             Catch
             End Try
             
             Return True
         Catch
-            If Not Stream Is Nothing Then
-                Stream.Close()
+            If Not srcStream Is Nothing Then
+                srcStream.Close()
             End If
-            If Not BinaryReader Is Nothing Then
-                BinaryReader.Close()
+            If Not srcReader Is Nothing Then
+                srcReader.Close()
             End If
-            If Not Stream2 Is Nothing Then
-                Stream2.Close()
+            If Not destStream Is Nothing Then
+                destStream.Close()
             End If
-            If Not BinaryWriter Is Nothing Then
-                BinaryWriter.Close()
+            If Not destWriter Is Nothing Then
+                destWriter.Close()
             End If
             Try
                 ' Removes a partly written file so later existence checks do not accept it.
@@ -543,10 +543,10 @@ Partial Module mFileSave
                     If tmpClipPic Is Nothing = False Then
                         If j = 1 Then
                             If tmpClipPic.m_cBKBoard Is Nothing = False Then
-                                ' Continue_j sits just before Next n, so only this clip is
+                                ' Continue_n sits just before Next n, so only this clip is
                                 ' skipped. Clips of collection 1 that carry m_cBKBoard are never
                                 ' copied or counted.
-                                GoTo Continue_j
+                                GoTo Continue_n
                             End If
                         End If
                         strSrcFile = strClipFolderPathSrc & tmpClipPic.FileName
@@ -573,7 +573,7 @@ Partial Module mFileSave
                         End If
                         tmpClipPic = Nothing
                     End If
-Continue_j:
+Continue_n:
                 Next n
             Next j
         Next i

@@ -680,7 +680,7 @@ Partial Module mFileSave
 
     ''' <summary>WriteObjectInfo の対象: 主画像 (0) と 豆図 (1) のオブジェクト (cAlbumObject.AlbumIndex, MamezuIndex)</summary>
     Public Const ObjectAlbum As Integer = AlbumIndex
-    Public Const ObjectPageNum As Integer = MamezuIndex
+    Public Const ObjectMamezu As Integer = MamezuIndex
 
     ''' <summary>
     ''' Copies or moves (wFunc FO_COPY or FO_MOVE) a file with VB.NET's file calls, then through
