@@ -23,7 +23,6 @@ Partial Module mFileSave
 		Dim sw As StreamWriter
 		Dim strBackupPathInfo As String
 		Dim strSrcPathDatFilePath As String
-		Dim tmpALbumName As String
 		Dim strGroupFolderName As String
 		Dim pointnum As Integer
 		strBackupPathInfo = String.Empty
@@ -132,7 +131,7 @@ Partial Module mFileSave
 					' The group name gets a two-digit prefix of index + 1. For example, index 0
 					' named "Trip" becomes "01Trip". The same prefix names the group's folder and
 					' files below.
-					.WriteLine(CheckstrText(CInt(cAlbumMultiShow.GetAlbumIndex(i) + 1).ToString("00") & cAlbumMultiShow.m_AlbumGroupName(cAlbumMultiShow.GetAlbumIndex(i))))
+					.WriteLine(CheckstrText((cAlbumMultiShow.GetAlbumIndex(i) + 1).ToString("00") & cAlbumMultiShow.m_AlbumGroupName(cAlbumMultiShow.GetAlbumIndex(i))))
 					.WriteLine(strSeparatorNew)
 				Next
 
@@ -199,7 +198,7 @@ Partial Module mFileSave
 
 					frmPicStatus.lblGroupNum.Text = m_intAlbumIndex.ToString & "/" & intAlbumCount.ToString & "グループ"
 				End If
-				m_strALbumGroupName = CInt(cAlbumMultiShow.GetAlbumIndex(intTabIndex) + 1).ToString("00") & cAlbumMultiShow.GetAlbumGroupName(intTabIndex)
+				m_strALbumGroupName = (cAlbumMultiShow.GetAlbumIndex(intTabIndex) + 1).ToString("00") & cAlbumMultiShow.GetAlbumGroupName(intTabIndex)
 				' Several groups: each group gets its own subfolder named like "01Trip". One
 				' group: its files go straight into AlbumFolder.
 				If intAlbumCount > 1 Then
@@ -587,15 +586,13 @@ Partial Module mFileSave
 						'***** save each page infomation
 						.WriteLine(CInt(65535).ToString)
 						.WriteLine("レイアウト情報設定")
-						Dim m_intSavePage As Integer
 						' This loop runs from page 0 to m_TotalpageNum inclusive, so it writes
 						' m_TotalpageNum + 1 records of three lines each. For example, 2 pages
 						' give 3 records and 9 lines.
 						For i = 0 To cPublicVar.m_TotalpageNum
-							m_intSavePage = i
-							sw.WriteLine(CStr(cPublicVar.tmPageInfo(m_intSavePage).tmLayoutStyle))
-							sw.WriteLine(CStr(cPublicVar.tmPageInfo(m_intSavePage).tmSelectedPicSheetNum))
-							sw.WriteLine(CStr(cPublicVar.tmPageInfo(m_intSavePage).tmFlagSelectedPaper))
+							sw.WriteLine(CStr(cPublicVar.tmPageInfo(i).tmLayoutStyle))
+							sw.WriteLine(CStr(cPublicVar.tmPageInfo(i).tmSelectedPicSheetNum))
+							sw.WriteLine(CStr(cPublicVar.tmPageInfo(i).tmFlagSelectedPaper))
 
 						Next i
 						.WriteLine(CStr(cPublicVar.m_FlagStepByStepInput))
@@ -856,8 +853,7 @@ CANCELPROCESS:
 				If Not AlbumTemplate Then
 					' The path file from the source data folder replaces the saved one. This runs
 					' after the user files are copied.
-					tmpALbumName = Path.GetFileName(strPathDatFilePath)
-					strSrcPathDatFilePath = cPublicVar.m_AlbumDataFolderPath & tmpALbumName
+					strSrcPathDatFilePath = cPublicVar.m_AlbumDataFolderPath & Path.GetFileName(strPathDatFilePath)
 					If My.Computer.FileSystem.FileExists(strSrcPathDatFilePath) Then
 						My.Computer.FileSystem.CopyFile(strSrcPathDatFilePath, strPathDatFilePath, True)
 					End If

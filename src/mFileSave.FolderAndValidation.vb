@@ -160,9 +160,7 @@ Partial Module mFileSave
             ' Sizes under 1024 KB are shown in KB. Otherwise 3,145,728 bytes gives 3072 KB, shown
             ' as "(3.00MB)".
             If size >= 1024 Then
-                Dim sizeMB As Single = 0.0
-                sizeMB = size / 1024
-                strAlbumFolderSize = "(" & sizeMB.ToString("#####0.00") & "MB)"
+                strAlbumFolderSize = "(" & (size / 1024).ToString("#####0.00") & "MB)"
             End If
         End If
         Return strAlbumFolderSize
@@ -185,7 +183,6 @@ Partial Module mFileSave
         Return size
     End Function
     Public Sub ShowSavedMessage()
-        Dim strAlbumFolderSize As String
         Dim strFolderPath As String = String.Empty
         If m_AlbumDataKind = EnumAlbumDataKind.MM_AlbumData Then
             strFolderPath = m_AlbumFolderPath
@@ -193,8 +190,7 @@ Partial Module mFileSave
             strFolderPath = m_AlbumFrameFolderPath
         End If
 
-        strAlbumFolderSize = GetAlbumFolderSize(strFolderPath)
-        MessageBox.Show("保存しました。" & vbCrLf & strAlbumFolderSize, "アルバムデータコンバータ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show("保存しました。" & vbCrLf & GetAlbumFolderSize(strFolderPath), "アルバムデータコンバータ", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
     Public Sub DeleteAlbumFolderFile(ByVal strFolderPath As String)
@@ -258,11 +254,10 @@ Partial Module mFileSave
         Dim intGroupIndex() As Integer = Nothing
         Dim intAlbumTabNum As Integer = Nothing
         Dim TotalValidGroupNum As Integer = 0
-        Dim flagCheckPicExist As Boolean = False
         Try
             ' A False result or any exception from GetGroupAlbumDataInfo both mean invalid.
             If GetGroupAlbumDataInfo(tmpAlbumPath, TotalValidGroupNum, blnGroupBlank _
-                        , strGroupFolderName, intGroupIndex, intAlbumTabNum, Not flagCheckPicExist) = False Then
+                        , strGroupFolderName, intGroupIndex, intAlbumTabNum, True) = False Then
                 GoTo errExit
             End If
         Catch ex As Exception

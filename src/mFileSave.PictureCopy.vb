@@ -165,7 +165,6 @@ Partial Module mFileSave
     End Function
     
     Public Function GetProgressBarValue(ByVal TotalGroupNum As Integer, ByVal PreTotalGroupNum As Integer, ByVal PreTotalKosu As Integer, ByVal TotalKosu As Integer) As Single
-        Dim tmpProgressBarValue As Single
         ' Values under 1 are raised to 1, so the first group starts at 0 and the divisor is never
         ' zero.
         If TotalGroupNum < 1 Then
@@ -176,8 +175,7 @@ Partial Module mFileSave
         End If
         ' The result is a fraction from 0 to 1 over all groups. For example, 4 groups, group 2,
         ' item 5 of 10 gives ((2 - 1) + 5/10) * 100 / 4 / 100 = 0.375.
-        tmpProgressBarValue = (((PreTotalGroupNum - 1) + (CSng(PreTotalKosu) / CSng(TotalKosu))) * 100.0R / CSng(TotalGroupNum)) / 100.0R
-        Return tmpProgressBarValue
+        Return (((PreTotalGroupNum - 1) + (CSng(PreTotalKosu) / CSng(TotalKosu))) * 100.0R / CSng(TotalGroupNum)) / 100.0R
     End Function
     
 #Region " 日付関連の関数 "
