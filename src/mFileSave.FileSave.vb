@@ -29,7 +29,7 @@ Partial Module mFileSave
 		sw = Nothing
 		strGroupFolderName = String.Empty
 		emMovedOverWritePicFileNum = 0
-		Dim intCopyMode As Integer = 2
+		Dim intCopyMode As Integer = cAPIFunctions.FO_COPY
 		cPublicVar.m_FlagBreak = False
 		cPublicVar.m_FlagDraw = True
 
@@ -257,7 +257,7 @@ Partial Module mFileSave
 						.WriteLine("デジカメアルバム台帳")
 						.WriteLine(m_SaveVersion)
 						'*** set album singal type
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("画面設定")
 
 						.WriteLine(cPublicVar.m_FlagTYArray)
@@ -276,7 +276,7 @@ Partial Module mFileSave
 						.WriteLine(CStr(pointnum))
 
 						'**** set picarray
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("写真名")
 
 
@@ -289,7 +289,7 @@ Partial Module mFileSave
 						Next i
 
 						'**** save title
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("タイトル")
 
 						'***** this patch is for analysis the file
@@ -300,7 +300,7 @@ Partial Module mFileSave
 							.WriteLine(strSeparatorNew)
 						Next i
 						'*** save the specify title infomation
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("タイトル部分書式")
 
 						For i = 1 To pointnum
@@ -309,7 +309,7 @@ Partial Module mFileSave
 						Next i
 						'**** save comment
 						'*** save specify comment infomation
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("コメント")
 
 
@@ -321,7 +321,7 @@ Partial Module mFileSave
 							.WriteLine(strSeparatorNew)
 						Next i
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("コメント部分書式")
 						'**** save the text which special many writting styles
 						For i = 1 To pointnum
@@ -329,7 +329,7 @@ Partial Module mFileSave
 							.WriteLine(strSeparatorNew)
 						Next i
 						'********Header
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("ヘッダ")
 						' Headers, footers and their formats have one entry per page, from 1 to
 						' m_TotalpageNum.
@@ -337,21 +337,21 @@ Partial Module mFileSave
 							.WriteLine(cPublicVar.HeaderArray(i))
 							.WriteLine(strSeparatorNew)
 						Next i
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("ヘッダ部分書式")
 						For i = 1 To cPublicVar.m_TotalpageNum
 							.WriteLine(cPublicVar.RTFHeaderArray(i))
 							.WriteLine(strSeparatorNew)
 						Next i
 						'*********Footer
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("フッタ")
 						For i = 1 To cPublicVar.m_TotalpageNum
 							.WriteLine(cPublicVar.FooterArray(i))
 							.WriteLine(strSeparatorNew)
 						Next i
 						'***** set fotter style
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("フッタ部分書式")
 						'***** save selected style
 
@@ -360,7 +360,7 @@ Partial Module mFileSave
 							.WriteLine(strSeparatorNew)
 						Next i
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("ページ設定")
 
 
@@ -370,7 +370,7 @@ Partial Module mFileSave
 						.WriteLine(CStr(cPublicVar.m_FlagSelectedPaper))
 
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("余白")
 						'***** save the margin infomation
 						For i = 0 To cPublicVar.GetUbound(cPublicVar.Lmargin, 0)
@@ -387,7 +387,7 @@ Partial Module mFileSave
 							.WriteLine(CStr(cPublicVar.Dmargin(i)))
 						Next i
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("ページ番号構造体設定")
 
 						' These fields are written column by column: one field for every page,
@@ -416,18 +416,18 @@ Partial Module mFileSave
 							.WriteLine(CStr(cPublicVar.tmNumberInfomation(i).tmNumFontSize))
 						Next i
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("ページ基準設定")
 						'**** save base setting
 						.WriteLine(CStr(cPublicVar.OptWH))
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("罫線余白設定")
 						'***** save Keisen OR yowaku setting
 						.WriteLine(CStr(cPublicVar.m_FlagKeisenShow))
 						.WriteLine(CStr(cPublicVar.m_FlagYohakuShow))
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("初期入力設定")
 						'***** save initial input
 						.WriteLine(CStr(CInt(mObjectCommon.m_TitleShowOneSelect)))
@@ -445,7 +445,7 @@ Partial Module mFileSave
 						.WriteLine(strSeparatorNew)
 						.WriteLine(CInt(mObjectCommon.m_StartNumKind))
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("ページ番号設定")
 						'*****  save the page
 						.WriteLine(CStr(cPublicVar.m_FlagShowNumber))
@@ -455,7 +455,7 @@ Partial Module mFileSave
 						.WriteLine(CStr(cPublicVar.m_LRSpace))
 						.WriteLine(CStr(cPublicVar.m_NumFontName))
 						.WriteLine(CStr(cPublicVar.m_NumFontSize))
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("単語登録設定")
 
 						.WriteLine(CStr(cPublicVar.m_RegWordTabTC))
@@ -484,7 +484,7 @@ Partial Module mFileSave
 							Next i
 						Else
 							For j = 0 To 2
-								For i = 1 To 15
+								For i = 1 To cPublicVar.m_OldRegWordNum
 									sw.WriteLine(CheckstrText(cPublicVar.RegWordArray(i, j)))
 									sw.WriteLine(strSeparatorNew)
 								Next i
@@ -492,7 +492,7 @@ Partial Module mFileSave
 						End If
 
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("グループ名印刷設定")
 						.WriteLine(CStr(cPublicVar.m_FlagPageFolder))
 						.WriteLine(CStr(cPublicVar.m_FlagPageRoll))
@@ -507,12 +507,12 @@ Partial Module mFileSave
 						sw.WriteLine(CStr(CInt(cPublicVar.m_GroupTitleFormatSetting.GroupTitleAlignHIndex)))
 						sw.WriteLine(CStr(cPublicVar.m_GroupTitleFormatSetting.GroupTitleAlignVIndex))
 						sw.WriteLine(CStr(cPublicVar.m_GroupTitleFormatSetting.FlagGroupTitlePrintOrientation))
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("表紙設定")
 						.WriteLine(CStr(cPublicVar.CoverTitleIndex))
 
 						' Cover flags, item indexes and contents always have exactly 10 entries.
-						For i = 0 To 9
+						For i = 0 To cPublicVar.m_CoverItemUB
 							.WriteLine(CStr(cPublicVar.FlagCoverShowCheck(i)))
 						Next i
 						' The count comes before the list and is upper bound + 1. For example, an
@@ -532,11 +532,11 @@ Partial Module mFileSave
 							.WriteLine(strSeparatorNew)
 						Next i
 						'********** save item index
-						For i = 0 To 9
+						For i = 0 To cPublicVar.m_CoverItemUB
 							.WriteLine(CStr(cPublicVar.CoverItemIndex(i)))
 						Next i
 						'**** save the cover content
-						For i = 0 To 9
+						For i = 0 To cPublicVar.m_CoverItemUB
 							.WriteLine(CheckstrText(cPublicVar.CoverContents(i)))
 							.WriteLine(strSeparatorNew)
 						Next
@@ -579,12 +579,12 @@ Partial Module mFileSave
 						.WriteLine(CStr(cPublicVar.CoverContentsUnderLineIndex))
 						.WriteLine(CStr(cPublicVar.FlagCoverPrintOrientation))
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("レイアウト設定")
 						'***** save layout type
 						.WriteLine(CStr(CInt(cPublicVar.LayoutType)))
 						'***** save each page infomation
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("レイアウト情報設定")
 						' This loop runs from page 0 to m_TotalpageNum inclusive, so it writes
 						' m_TotalpageNum + 1 records of three lines each. For example, 2 pages
@@ -597,14 +597,14 @@ Partial Module mFileSave
 						Next i
 						.WriteLine(CStr(cPublicVar.m_FlagStepByStepInput))
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("レイアウト構造体設定")
 						' These helpers write in the format of m_SaveVersion and must stay in step
 						' with the reader.
 						WriteLayoutSettingData(sw, m_SaveVersion)
 						WriteObjectInfo(ObjectAlbum, sw, m_SaveVersion)
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("豆図設定")
 						.WriteLine(CStr(cPublicVar.m_MaxMamezuNum))
 						For i = 1 To pointnum
@@ -617,7 +617,7 @@ Partial Module mFileSave
 						For i = 1 To pointnum
 							.WriteLine(CStr(CInt(cPublicVar.MamezuSizeArray(i))))
 						Next i
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("撮影日設定")
 						.WriteLine(CStr(cAlbumObjectDraw.m_OptPicInfoIndex))
 						.WriteLine(CStr(cAlbumObjectDraw.m_OptInsertTargetIndex))
@@ -634,8 +634,8 @@ Partial Module mFileSave
 
 						' This section is present only for paper size 4, so a reader must look for
 						' its header.
-						If cPublicVar.m_FlagPaperSize = 4 Then
-							.WriteLine(CInt(65535).ToString)
+						If cPublicVar.m_FlagPaperSize = cPublicVar.ePaperKind.User_Defined Then
+							.WriteLine(HeaderMarker.ToString)
 							.WriteLine("ユーザー定義用紙設定")
 							'***** write the user define information of paper
 							.WriteLine(cPublicVar.m_UserPaperName)
@@ -648,14 +648,14 @@ Partial Module mFileSave
 							.WriteLine(cPublicVar.UserPaperPrinterDeviceName)
 
 						End If
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("ページおよびページ番号設定")
 						'***** write the CommentAlign
 						.WriteLine(CStr(cPublicVar.m_FlagCommentAlign))
 						.WriteLine(cPublicVar.m_PageNumFormat)
 						.WriteLine(CStr(cPublicVar.m_PageStartNum))
 						WriteObjectInfo(ObjectMamezu, sw, m_SaveVersion)
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("写真縮小拡大設定")
 						' The count written here is the upper bound, not the upper bound + 1 used
 						' for the cover lists. For example, an upper bound of 6 writes "6" and
@@ -668,16 +668,16 @@ Partial Module mFileSave
 							.WriteLine(CStr(CInt(cPublicVar.m_PicAlignV(i))))
 						Next i
 
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("初期入力情報順序設定")
 						'*****check the select oder
 						For i = 0 To cPublicVar.GetUbound(mObjectCommon.m_ShowSelectOrder, 0)
 							.WriteLine(CStr(CInt(mObjectCommon.m_ShowSelectOrder(i))))
 						Next i
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("タイトルコメント位置設定")
 						.WriteLine(CStr(cPublicVar.m_FlagTCAlternated))
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("写真番号除外設定")
 						For i = 1 To pointnum
 							' The bound test uses pointnum, not i. If m_AlbumPicInfo has fewer
@@ -691,7 +691,7 @@ Partial Module mFileSave
 								.WriteLine(False)
 							End If
 						Next i
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("写真枠伸縮設定")
 						For i = 1 To pointnum
 							If pointnum <= cPublicVar.GetUbound(cPublicVar.m_AlbumPicInfo, 0) Then
@@ -700,13 +700,13 @@ Partial Module mFileSave
 								.WriteLine(False)
 							End If
 						Next i
-						.WriteLine(CInt(65535).ToString)
+						.WriteLine(HeaderMarker.ToString)
 						.WriteLine("付箋設定")
 						SaveTagIndexInfo(sw, pointnum)
-						sw.WriteLine(CInt(65535).ToString)
+						sw.WriteLine(HeaderMarker.ToString)
 						sw.WriteLine("写真自動回転設定")
 						sw.WriteLine(cPublicVar.m_FlagPicAutoRotation.ToString)
-						sw.WriteLine(CInt(65535).ToString)
+						sw.WriteLine(HeaderMarker.ToString)
 						sw.WriteLine("ロゴ設定")
 						sw.WriteLine(cPublicVar.m_HeaderFooterLogoInfo.HeaderLogoInfo.strFileName)
 						sw.WriteLine(cPublicVar.m_HeaderFooterLogoInfo.FooterLogoInfo.strFileName)
@@ -884,7 +884,7 @@ CANCELPROCESS:
 			End If
 
 			' The ERRORPROCESS code below is reached only by GoTo.
-			Return 1
+			Return cPublicVar.FILESAVESUCCESS
 ' This path shows no message of its own; any message was shown before the jump.
 ERRORPROCESS:
 			frmAlbumDataConverter.Cursor = Cursors.Default
@@ -899,7 +899,7 @@ ERRORPROCESS:
 			If emMoveFilePathArrayList IsNot Nothing Then
 				emMoveFilePathArrayList.Clear()
 			End If
-			Return 2
+			Return cPublicVar.FILESAVECANCEL
 		Catch ex As Exception
 			' Like ERRORPROCESS, this path reloads the current tab's data; it also shows a message.
 			' tmpAlbumPath may by now hold the failing group file's path rather than the index
@@ -923,7 +923,7 @@ ERRORPROCESS:
 			cPublicVar.m_FlagDraw = False
 			'**** free the Flag
 			cPublicVar.m_FlagAlbumSaveOrOpenBusy = False
-			Return 0
+			Return cPublicVar.FILESAVEERROR
 		End Try
 
 	End Function

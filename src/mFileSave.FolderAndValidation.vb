@@ -530,7 +530,7 @@ errExit:
             Dim FolderName As String = dir.Name
             ' wFunc = 1 moves; any other value copies. Overwrite is True, so same-named content in
             ' the target is replaced. The target path must end with a separator.
-            If wFunc = 1 Then
+            If wFunc = cAPIFunctions.FO_MOVE Then
                 Try
                     My.Computer.FileSystem.MoveDirectory(dirEntries(i), tmpAlbumFolderPath & FolderName, True)
                 Catch ex As Exception
@@ -578,7 +578,7 @@ errExit:
             End Select
 
             Dim FileName2 As String = System.IO.Path.GetFileName(fileEntries(i))
-            If wFunc = 1 Then
+            If wFunc = cAPIFunctions.FO_MOVE Then
                 Try
                     My.Computer.FileSystem.MoveFile(fileEntries(i), tmpAlbumFolderPath & FileName2, True)
                 Catch ex As Exception

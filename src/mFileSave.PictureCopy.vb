@@ -532,14 +532,14 @@ Partial Module mFileSave
         strClipFolderPathDest = tmpAlbumFolderPath & cAlbumObjectDraw.ClipFolder.Substring(0, cAlbumObjectDraw.ClipFolder.Length - 1)
         
         For i = 1 To TotalKosu
-            For j = 0 To 1
+            For j = AlbumIndex To MamezuIndex
                 iKosu = cAlbumObjectArray.ClipPicArray(j, i)
                 For n = 1 To iKosu
                     ' Clips are keyed by (item - 1) * 1000 + n, so clip 5 of item 3 is "2005".
                     ' This relies on fewer than 1000 clips per item and collection.
                     tmpClipPic = cAlbumObjectDraw.m_colClipPic(j)(CStr(((i - 1) * 1000) + n))
                     If tmpClipPic Is Nothing = False Then
-                        If j = 1 Then
+                        If j = MamezuIndex Then
                             If tmpClipPic.m_cBKBoard Is Nothing = False Then
                                 ' Continue_n sits just before Next n, so only this clip is
                                 ' skipped. Clips of collection 1 that carry m_cBKBoard are never
@@ -639,11 +639,11 @@ Continue_n:
     ''' </summary>
     Private Sub WriteObjectHeaderMarker(ByVal sw As System.IO.StreamWriter, ByVal Index As Integer, ByVal strData As String)
         With sw
-            If Index = 0 Then
-                .WriteLine(65535.ToString)
+            If Index = ObjectAlbum Then
+                .WriteLine(HeaderMarker.ToString)
                 .WriteLine("主画像" & "オートシェイプ(" & strData & ")")
             Else
-                .WriteLine(65535.ToString)
+                .WriteLine(HeaderMarker.ToString)
                 .WriteLine("豆図" & "オートシェイプ(" & strData & ")")
             End If
         End With
