@@ -11,7 +11,7 @@ Partial Module mFileOpen
     Public Sub SetLayoutSettingData(ByVal VerName As String, ByRef k As Integer, ByVal FlagArrayList As Boolean)
         Dim i As Integer, j As Integer, l As Integer, iNum As Integer
         Dim bFlag As Boolean
-        Dim iCount As Integer
+        Dim MaxPaperIndex As Integer
         Dim TmpXData() As String
 
         If FlagArrayList = False Then
@@ -23,17 +23,17 @@ Partial Module mFileOpen
         End If
 
         ' IsVersionNameOver compares the numbers of both the "Ver" and the "ProVer" names, so an
-        ' older "Ver" name stays below ProVer2.03.18. The result picks 10 layouts (0 to 9) or 4
-        ' layouts (0 to 3).
+        ' older "Ver" name stays below ProVer2.03.18. The result picks 10 papers (0 to 9) or 4
+        ' papers (0 to 3).
         If IsVersionNameOver(VerName, "ProVer2.03.18", String.Empty) Then
-            iCount = 9
+            MaxPaperIndex = 9
         Else
-            iCount = 3
+            MaxPaperIndex = 3
         End If
         ' Names are cleared for every layout before any of them is read. If reading stops partway
         ' with an exception, the layouts not yet reached hold empty names rather than names from
         ' an earlier load.
-        For l = 0 To iCount
+        For l = 0 To MaxPaperIndex
             For i = 0 To 3
                 For j = 0 To 5
                     cPublicVar.tmLayoutName(i, j, l) = String.Empty
@@ -42,10 +42,10 @@ Partial Module mFileOpen
         Next l
 
         ' Each block holds 24 values for a 4 by 6 grid, stored row by row. The value for (i, j)
-        ' sits at k + j + 6 * i, so (2, 3) is read from k + 15. One layout takes 66 blocks (1584
+        ' sits at k + j + 6 * i, so (2, 3) is read from k + 15. One paper takes 66 blocks (1584
         ' values) when none of the version groups below apply, and 85 blocks (2040 values) when
-        ' all of them do. Ten layouts with every group present take 20400 values.
-        For l = 0 To iCount
+        ' all of them do. Ten papers with every group present take 20400 values.
+        For l = 0 To MaxPaperIndex
             '========首ページから××ページ表示項目========
             For i = 0 To 3
                 For j = 0 To 5
@@ -403,7 +403,7 @@ Partial Module mFileOpen
 
             ' The version-gated groups sit between the title font and the comment font in the
             ' file, in this order. Adding, removing or moving a group changes where every later
-            ' field is read from, for this layout and all layouts after it.
+            ' field is read from, for this paper and all papers after it.
             If mFileSave.IsVersionNameOver(VerName, "Ver1.10", String.Empty) = True Then
                 '========タイトルフォント自動選択========
                 For i = 0 To 3
@@ -755,7 +755,7 @@ Partial Module mFileOpen
 
         Next l
 
-        ' Board styles are stored once, after all layouts, not per layout. How many values each
+        ' Board styles are stored once, after all papers, not per paper. How many values each
         ' style takes comes from the sizes of the in-memory arrays, not from the file, so those
         ' sizes must match the ones in use when the file was written. Example: with five row
         ' designs and no list strings, one style takes 1 name + 5 + 21 fixed values = 27 values.
@@ -825,7 +825,7 @@ Partial Module mFileOpen
             ' the next blocks read on from there.
             Try
                 '写真の外枠有り無し
-                For l = 0 To iCount
+                For l = 0 To MaxPaperIndex
                     For i = 0 To 3
                         For j = 0 To 5
                             cPublicVar.tmStyle(i, j, l).tmKeisenStyle2 = Val(TmpXData(k)) : k = k + 1
@@ -841,7 +841,7 @@ Partial Module mFileOpen
         If mFileSave.IsVersionNameOver(VerName, "ProVer2.10.19", String.Empty) = True Then
             Try
                 ' Unlike the block above, this block and the logo block always cover all 10
-                ' layouts, 240 cells, whatever iCount is.
+                ' papers, 240 cells, whatever MaxPaperIndex is.
                 For l = 0 To 9
                     For i = 0 To 3
                         For j = 0 To 5
@@ -897,8 +897,8 @@ Partial Module mFileOpen
         Else
             ' Files without stored logo settings start each logo height from the header or footer
             ' height read earlier in this call, so this loop must stay after the tmHeadH and
-            ' tmFootH blocks. For layouts above iCount, the heights come from whatever tmHeadH and
-            ' tmFootH already held. The show flag and alignment are left unchanged.
+            ' tmFootH blocks. For papers above MaxPaperIndex, the heights come from whatever tmHeadH
+            ' and tmFootH already held. The show flag and alignment are left unchanged.
             For l = 0 To 9
                 For i = 0 To 3
                     For j = 0 To 5

@@ -486,45 +486,44 @@ Partial Module mFileOpen
     End Function
 
     ''' <summary>
-    ''' Here tmpIndex is the highest array index, not a file position. Each side holds tmpIndex + 1
-    ''' values.
+    ''' Each side holds MaxPaperIndex + 1 values.
     ''' </summary>
-    Private Function 余白読み込み(ByRef StartIndex As Integer, ByVal tmpIndex As Integer) As Boolean
+    Private Function 余白読み込み(ByRef StartIndex As Integer, ByVal MaxPaperIndex As Integer) As Boolean
         Dim i As Integer
         Dim LindetailIndex As Integer
 
         LindetailIndex = GetStartIndex(StartIndex, "余白")
 
         Try '左余白
-            ' Four blocks follow in the order left, right, top, bottom. For example, with tmpIndex
-            ' = 2 left is at +0..2, right at +3..5, top at +6..8 and bottom at +9..11.
-            For i = 0 To tmpIndex
+            ' Four blocks follow in the order left, right, top, bottom. For example, with
+            ' MaxPaperIndex = 2 left is at +0..2, right at +3..5, top at +6..8 and bottom at +9..11.
+            For i = 0 To MaxPaperIndex
                 cPublicVar.Lmargin(i) = Val(GetAlbumData(LindetailIndex + i))
             Next
-            LindetailIndex = LindetailIndex + (tmpIndex + 1)
-            For i = 0 To tmpIndex
+            LindetailIndex = LindetailIndex + (MaxPaperIndex + 1)
+            For i = 0 To MaxPaperIndex
                 cPublicVar.Rmargin(i) = Val(GetAlbumData(LindetailIndex + i))
             Next
-            LindetailIndex = LindetailIndex + (tmpIndex + 1)
-            For i = 0 To tmpIndex
+            LindetailIndex = LindetailIndex + (MaxPaperIndex + 1)
+            For i = 0 To MaxPaperIndex
                 cPublicVar.Umargin(i) = Val(GetAlbumData(LindetailIndex + i))
             Next
-            LindetailIndex = LindetailIndex + (tmpIndex + 1)
-            For i = 0 To tmpIndex
+            LindetailIndex = LindetailIndex + (MaxPaperIndex + 1)
+            For i = 0 To MaxPaperIndex
                 cPublicVar.Dmargin(i) = Val(GetAlbumData(LindetailIndex + i))
             Next
             Return True
         Catch
-            For i = 0 To tmpIndex
+            For i = 0 To MaxPaperIndex
                 cPublicVar.Lmargin(i) = 25
             Next
-            For i = 0 To tmpIndex
+            For i = 0 To MaxPaperIndex
                 cPublicVar.Rmargin(i) = 12
             Next
-            For i = 0 To tmpIndex
+            For i = 0 To MaxPaperIndex
                 cPublicVar.Umargin(i) = 15
             Next
-            For i = 0 To tmpIndex
+            For i = 0 To MaxPaperIndex
                 cPublicVar.Dmargin(i) = 12
             Next
 

@@ -3,46 +3,46 @@ Imports System.Drawing.Printing
 Partial Module mFileOpen
 
     ''' <summary>
-    ''' Values are stored column by column, as seven blocks of tmpIndex + 1 entries each. With
-    ''' tmpIndex = 2 that is 21 values, and the blocks begin at Start, Start + 3, Start + 6 and so
-    ''' on.
+    ''' Values are stored column by column, as seven blocks of MaxPaperIndex + 1 entries each.
+    ''' With MaxPaperIndex = 2 that is 21 values, and the blocks begin at Start, Start + 3,
+    ''' Start + 6 and so on.
     ''' </summary>
-    Private Function ページ番号構造体設定読み込み(ByRef StartIndex As Integer, ByVal tmpIndex As Integer) As Boolean
+    Private Function ページ番号構造体設定読み込み(ByRef StartIndex As Integer, ByVal MaxPaperIndex As Integer) As Boolean
         Dim i As Integer
         Dim Start As Integer = GetStartIndex(StartIndex, "ページ番号構造体設定")
         Try
-            For i = 0 To tmpIndex
+            For i = 0 To MaxPaperIndex
                 tmNumberInfomation(i).tmFlagShowNumber = CBool(GetAlbumData(Start + i))
             Next i
-            Start = Start + tmpIndex + 1
-            For i = 0 To tmpIndex
+            Start = Start + MaxPaperIndex + 1
+            For i = 0 To MaxPaperIndex
                 tmNumberInfomation(i).tmFlagTBSelect = CBool(GetAlbumData(Start + i))
             Next i
-            Start = Start + tmpIndex + 1
-            For i = 0 To tmpIndex
+            Start = Start + MaxPaperIndex + 1
+            For i = 0 To MaxPaperIndex
                 tmNumberInfomation(i).tmFlagPosition = CInt(Val(GetAlbumData(Start + i)))
             Next i
-            Start = Start + tmpIndex + 1
-            For i = 0 To tmpIndex
+            Start = Start + MaxPaperIndex + 1
+            For i = 0 To MaxPaperIndex
                 tmNumberInfomation(i).tmTBSpace = CSng(Val(GetAlbumData(Start + i)))
             Next i
-            Start = Start + tmpIndex + 1
-            For i = 0 To tmpIndex
+            Start = Start + MaxPaperIndex + 1
+            For i = 0 To MaxPaperIndex
                 tmNumberInfomation(i).tmLRSpace = CInt(Val(GetAlbumData(Start + i)))
             Next i
-            Start = Start + tmpIndex + 1
-            For i = 0 To tmpIndex
+            Start = Start + MaxPaperIndex + 1
+            For i = 0 To MaxPaperIndex
                 tmNumberInfomation(i).tmNumFontName = CInt(Val(GetAlbumData(Start + i)))
             Next i
-            Start = Start + tmpIndex + 1
-            For i = 0 To tmpIndex
+            Start = Start + MaxPaperIndex + 1
+            For i = 0 To MaxPaperIndex
                 tmNumberInfomation(i).tmNumFontSize = CInt(Val(GetAlbumData(Start + i)))
             Next i
 
             Return True
         Catch
             ' A failed read can leave earlier entries partly filled, so every entry from 0 to
-            ' tmpIndex gets the same defaults as entry 0.
+            ' MaxPaperIndex gets the same defaults as entry 0.
             With tmNumberInfomation(0)
                 .tmFlagShowNumber = False
                 .tmFlagTBSelect = True
@@ -52,7 +52,7 @@ Partial Module mFileOpen
                 .tmNumFontName = 0
                 .tmNumFontSize = 10
             End With
-            For i = 1 To tmpIndex
+            For i = 1 To MaxPaperIndex
                 tmNumberInfomation(i) = tmNumberInfomation(0)
             Next i
             Return False

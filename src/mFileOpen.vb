@@ -370,13 +370,13 @@ Partial Module mFileOpen
 			tmpAlbumFolderPath2 = tmpAlbumFolderPath2 + cPublicVar.m_strPathSeparatorChar
 		End If
 		
-		Dim FileCurrentItemKosu As Integer
+		Dim MaxPaperIndex As Integer
 		' IsVersionNameOver orders the older "Ver" names below the "ProVer" names.
 		If IsVersionNameOver(VerName, "ProVer2.03.18", String.Empty) Then
 			' ver3.3からは必ずset_Default()が実行される
-			FileCurrentItemKosu = 9
+			MaxPaperIndex = 9
 		Else
-			FileCurrentItemKosu = 3
+			MaxPaperIndex = 3
 		End If
 		
 		Dim i As Integer
@@ -502,7 +502,7 @@ Partial Module mFileOpen
 			
 			Try
 				' ブロックの読み込み
-				If ReadBlock(ReadKosu, False, Flag初期入力設定, Flagページ番号設定, VerName, False, FileCurrentItemKosu, True, False) = False Then
+				If ReadBlock(ReadKosu, False, Flag初期入力設定, Flagページ番号設定, VerName, False, MaxPaperIndex, True, False) = False Then
 					m_FlagAlbumDataGroupReading = False
 					Return 0
 				End If
@@ -580,7 +580,7 @@ Partial Module mFileOpen
 	''' failed block asks the user through ShowDialogMessage whether to go on. With False, any
 	''' failure aborts. The screen-settings and layout-information blocks always abort.
 	''' </summary>
-	Public Function ReadBlock(ByRef TotalKosu As Integer, ByVal FlagAlbumAdd As Boolean, ByRef Flag初期入力設定 As Boolean, ByRef Flagページ番号設定 As Boolean, ByVal VerName As String, ByVal FlagAlbumPreview As Boolean, ByVal tmpIndex As Integer, ByVal FlagMessage As Boolean, ByVal FlagAlbumCheck As Boolean) As Boolean
+	Public Function ReadBlock(ByRef TotalKosu As Integer, ByVal FlagAlbumAdd As Boolean, ByRef Flag初期入力設定 As Boolean, ByRef Flagページ番号設定 As Boolean, ByVal VerName As String, ByVal FlagAlbumPreview As Boolean, ByVal MaxPaperIndex As Integer, ByVal FlagMessage As Boolean, ByVal FlagAlbumCheck As Boolean) As Boolean
 		'------------------------------------------
 		' ブロック(大ブロック)読み込み処理
 		'
@@ -718,7 +718,7 @@ Partial Module mFileOpen
 		End If
 		
 		' 余白情報の読み込み
-		If 余白読み込み(StartIndex, tmpIndex) = False Then
+		If 余白読み込み(StartIndex, MaxPaperIndex) = False Then
 			If FlagMessage = True Then
 				If ShowDialogMessage("余白") = False Then Return False
 			Else
@@ -727,7 +727,7 @@ Partial Module mFileOpen
 		End If
 		
 		' ページ番号関連の構造体設定情報の読み込み
-		If ページ番号構造体設定読み込み(StartIndex, tmpIndex) = False Then
+		If ページ番号構造体設定読み込み(StartIndex, MaxPaperIndex) = False Then
 			If FlagMessage = True Then
 				If ShowDialogMessage("ページ番号構造体設定") = False Then Return False
 			Else
