@@ -135,8 +135,8 @@ Partial Module mFileOpen
         Dim strKAKUTYOSI As String
         Dim j As Integer
         Dim max_j As Integer
-        Dim FlagBKBoard As Boolean
-        Dim balloon_cBKBoard As cBKBoard
+        Dim FlagBKBoardData As Boolean
+        Dim tmpBKBoard As cBKBoard
 
         With CType(cObject, cClipPic)
             .PX1 = Val(strArrayXData(k))
@@ -186,12 +186,12 @@ Partial Module mFileOpen
                 ' The second flag says whether a nested board record follows.
                 ' ReadcBKBoardObjectData is handed k and reads on from there, so the fields after
                 ' it start wherever that call leaves k.
-                FlagBKBoard = strArrayXData(k + 1)
+                FlagBKBoardData = strArrayXData(k + 1)
                 k = k + 2
-                If FlagBKBoard = True Then
-                    balloon_cBKBoard = New cBKBoard
-                    ReadcBKBoardObjectData(k, balloon_cBKBoard, FlagArrayList)
-                    CType(cObject, cClipPic).m_cBKBoard = balloon_cBKBoard
+                If FlagBKBoardData = True Then
+                    tmpBKBoard = New cBKBoard
+                    ReadcBKBoardObjectData(k, tmpBKBoard, FlagArrayList)
+                    CType(cObject, cClipPic).m_cBKBoard = tmpBKBoard
                 Else
                     CType(cObject, cClipPic).m_cBKBoard = Nothing
                 End If

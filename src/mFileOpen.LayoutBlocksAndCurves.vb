@@ -476,37 +476,37 @@ Partial Module mFileOpen
     Public Sub ReadTagIndexInfo(ByVal VerName As String, ByRef k As Integer, ByVal TotalKosu As Integer, ByVal FlagArrayList As Boolean)
         Dim tmpFlagTagIndex As Boolean
         Dim i, PicNum As Integer
-        Dim strXData() As String
+        Dim strArrayXData() As String
 
         If FlagArrayList = False Then
-            strXData = mFileOpen.strXData
+            strArrayXData = mFileOpen.strXData
         Else
             ' FlagArrayList picks the source, and the ArrayList is copied to an array so both
-            ' paths index the same way. The local strXData shadows the module field.
-            strXData = DirectCast(m_strXDataArrayList.ToArray(GetType(String)), String())
+            ' paths index the same way.
+            strArrayXData = DirectCast(m_strXDataArrayList.ToArray(GetType(String)), String())
         End If
 
         'ここでは初期画面入力枚数分のみ読み込む
         For i = 1 To TotalKosu
             ' Each entry names its own picture number, so entries fill m_AlbumPicInfo(PicNum)
             ' rather than slot i. A number beyond the array bounds throws.
-            PicNum = Val(strXData(k))
+            PicNum = Val(strArrayXData(k))
             ' Each picture stores a number and a flag. Only flagged entries go on to carry 6 font
             ' fields, the message, colour and size, and the index string.
-            tmpFlagTagIndex = strXData(k + 1)
+            tmpFlagTagIndex = strArrayXData(k + 1)
             k = k + 2
 
             If tmpFlagTagIndex = True Then
                 With cPublicVar.m_AlbumPicInfo(PicNum).tmpTagIndexInfo
                     ' Option Strict Off converts these strings to Boolean. Text that is neither a
                     ' boolean nor a number throws InvalidCastException.
-                    .tmpFlagIndexShow = strXData(k)
-                    .tmpFlagTagShow = strXData(k + 1)
+                    .tmpFlagIndexShow = strArrayXData(k)
+                    .tmpFlagTagShow = strArrayXData(k + 1)
 
-                    .tmpTagFontName = Val(strXData(k + 2))
-                    .tmpTagFontBold = strXData(k + 3)
-                    .tmpTagFontSize = Val(strXData(k + 4))
-                    .tmpTagFontColorIndex = Val(strXData(k + 5))
+                    .tmpTagFontName = Val(strArrayXData(k + 2))
+                    .tmpTagFontBold = strArrayXData(k + 3)
+                    .tmpTagFontSize = Val(strArrayXData(k + 4))
+                    .tmpTagFontColorIndex = Val(strArrayXData(k + 5))
 
                     k = k + 6
 
@@ -514,8 +514,8 @@ Partial Module mFileOpen
                     ' text when this returns.
                     .tmpTagMessage = mFileSave.ChangeRichTextFormat(GetstrTextFromTwoWay(k, FlagArrayList))
 
-                    .tmpTagColor = Val(strXData(k))
-                    .tmpTagSize = Val(strXData(k + 1))
+                    .tmpTagColor = Val(strArrayXData(k))
+                    .tmpTagSize = Val(strArrayXData(k + 1))
 
                     k = k + 2
 
@@ -525,15 +525,15 @@ Partial Module mFileOpen
         Next i
 
         '索引設定の読み込み：追加===========================================
-        m_IndexSize = Val(strXData(k))
+        m_IndexSize = Val(strArrayXData(k))
 
-        m_IndexContents = Val(strXData(k + 1))
+        m_IndexContents = Val(strArrayXData(k + 1))
 
-        m_IndexFontName = Val(strXData(k + 2))
-        m_IndexFontBold = strXData(k + 3)
+        m_IndexFontName = Val(strArrayXData(k + 2))
+        m_IndexFontBold = strArrayXData(k + 3)
 
-        m_IndexFontSize = Val(strXData(k + 4))
-        m_IndexFontColorIndex = Val(strXData(k + 5))
+        m_IndexFontSize = Val(strArrayXData(k + 4))
+        m_IndexFontColorIndex = Val(strArrayXData(k + 5))
 
         k = k + 6
     End Sub
@@ -542,9 +542,9 @@ Partial Module mFileOpen
         Dim tmpPicResizeInfo As UnitedResizeSetting
         Dim tmpResizeLayoutAuto As EnumAlbumResizeMethod
         Dim tmpResizeInfoAuto As ResizeSetting
-        Dim tmpResizeInfoStandard_User As ResizeSetting
         Dim tmpResizeInfoUser As ResizeSetting
-        Dim tmpValue As Integer
+        Dim tmpResizeInfoStandard As ResizeSetting
+        Dim tmpPicQualityIndex As Integer
 
         ' m_FlagPicResize is set even when FlagEscape is True. The rest only reaches the module
         ' settings when FlagEscape is False and this flag is True.
@@ -620,7 +620,7 @@ Partial Module mFileOpen
             k = k + 9
         End With
 
-        With tmpResizeInfoStandard_User
+        With tmpResizeInfoUser
             .OptionIndex = Val(strXData(k))
 
             .bW = Val(strXData(k + 1))
@@ -639,10 +639,10 @@ Partial Module mFileOpen
             k = k + 9
         End With
 
-        ' Older data lack this block, so tmpResizeInfoUser keeps its default values, and those are
-        ' still copied below.
+        ' Older data lack this block, so tmpResizeInfoStandard keeps its default values, and those
+        ' are still copied below.
         If mFileSave.IsVersionNameOver(VerName, "ProVer3.01.28", String.Empty) = True Then
-            With tmpResizeInfoUser
+            With tmpResizeInfoStandard
                 .OptionIndex = Val(strXData(k))
 
                 .bW = Val(strXData(k + 1))
@@ -664,7 +664,7 @@ Partial Module mFileOpen
 
         ' k advances past every block whether or not the values are applied, so later reads stay
         ' aligned.
-        tmpValue = Val(strXData(k))
+        tmpPicQualityIndex = Val(strXData(k))
         k = k + 1
 
         '標準画質が書き込まれる。
@@ -673,9 +673,9 @@ Partial Module mFileOpen
                 m_AlbumResizeSetting = tmpPicResizeInfo
                 m_AlbumResizeAuto_UserSetting = tmpResizeLayoutAuto
                 m_AlbumResizeAutoSetting = tmpResizeInfoAuto
-                m_AlbumResizeUserSetting = tmpResizeInfoStandard_User
-                m_AlbumResizeStandardSetting = tmpResizeInfoUser
-                m_PicQualityIndex = tmpValue
+                m_AlbumResizeUserSetting = tmpResizeInfoUser
+                m_AlbumResizeStandardSetting = tmpResizeInfoStandard
+                m_PicQualityIndex = tmpPicQualityIndex
             End If
         End If
     End Sub

@@ -7,7 +7,7 @@ Partial Module mFileOpen
         ' exact order they were written; adding or skipping one shifts every later value.
         Dim strRData() As String
         Dim GroupNum As Integer
-        Dim LoopParts1 As Integer
+        Dim j As Integer
         If FlagArrayList = False Then
             strRData = strXData
         Else
@@ -48,7 +48,7 @@ Partial Module mFileOpen
                     ' overwrites GroupObjNum, so only the last one is kept. Every read still
                     ' advances k, which keeps later fields aligned. A GroupNum of -1 reads
                     ' nothing.
-                    For LoopParts1 = 0 To GroupNum
+                    For j = 0 To GroupNum
                         .GroupObjNum = CType(Val(strRData(k)), Integer)
                         k += 1
                     Next
@@ -94,7 +94,7 @@ Partial Module mFileOpen
         ' first field. The ellipse record also carries a text block and font settings.
         Dim strRData() As String
         Dim GroupNum As Integer
-        Dim LoopParts1 As Integer
+        Dim j As Integer
         If FlagArrayList = False Then
             strRData = strXData
         Else
@@ -152,7 +152,7 @@ Partial Module mFileOpen
                 If VerName.ToLower >= "ProVer2.05.29".ToLower Then
                     GroupNum = CType(Val(strRData(k)), Integer)
                     k += 1
-                    For LoopParts1 = 0 To GroupNum
+                    For j = 0 To GroupNum
                         .GroupObjNum = CType(Val(strRData(k)), Integer)
                         k += 1
                     Next
@@ -205,7 +205,7 @@ Partial Module mFileOpen
         ' record starts with PL, pt, pW and pH rather than two end points.
         Dim strRData() As String
         Dim GroupNum As Integer
-        Dim LoopParts1 As Integer
+        Dim j As Integer
         If FlagArrayList = False Then
             strRData = strXData
         Else
@@ -264,7 +264,7 @@ Partial Module mFileOpen
                 If VerName.ToLower >= "ProVer2.05.29".ToLower Then
                     GroupNum = CType(Val(strRData(k)), Integer)
                     k += 1
-                    For LoopParts1 = 0 To GroupNum
+                    For j = 0 To GroupNum
                         .GroupObjNum = CType(Val(strRData(k)), Integer)
                         k += 1
                     Next

@@ -490,27 +490,27 @@ Partial Module mFileOpen
     ''' </summary>
     Private Function 余白読み込み(ByRef StartIndex As Integer, ByVal MaxPaperIndex As Integer) As Boolean
         Dim i As Integer
-        Dim LindetailIndex As Integer
+        Dim Lindex As Integer
 
-        LindetailIndex = GetStartIndex(StartIndex, "余白")
+        Lindex = GetStartIndex(StartIndex, "余白")
 
         Try '左余白
             ' Four blocks follow in the order left, right, top, bottom. For example, with
             ' MaxPaperIndex = 2 left is at +0..2, right at +3..5, top at +6..8 and bottom at +9..11.
             For i = 0 To MaxPaperIndex
-                cPublicVar.Lmargin(i) = Val(GetAlbumData(LindetailIndex + i))
+                cPublicVar.Lmargin(i) = Val(GetAlbumData(Lindex + i))
             Next
-            LindetailIndex = LindetailIndex + (MaxPaperIndex + 1)
+            Lindex = Lindex + (MaxPaperIndex + 1)
             For i = 0 To MaxPaperIndex
-                cPublicVar.Rmargin(i) = Val(GetAlbumData(LindetailIndex + i))
+                cPublicVar.Rmargin(i) = Val(GetAlbumData(Lindex + i))
             Next
-            LindetailIndex = LindetailIndex + (MaxPaperIndex + 1)
+            Lindex = Lindex + (MaxPaperIndex + 1)
             For i = 0 To MaxPaperIndex
-                cPublicVar.Umargin(i) = Val(GetAlbumData(LindetailIndex + i))
+                cPublicVar.Umargin(i) = Val(GetAlbumData(Lindex + i))
             Next
-            LindetailIndex = LindetailIndex + (MaxPaperIndex + 1)
+            Lindex = Lindex + (MaxPaperIndex + 1)
             For i = 0 To MaxPaperIndex
-                cPublicVar.Dmargin(i) = Val(GetAlbumData(LindetailIndex + i))
+                cPublicVar.Dmargin(i) = Val(GetAlbumData(Lindex + i))
             Next
             Return True
         Catch

@@ -134,18 +134,18 @@ Partial Module mFileOpen
         Dim Start As Integer
         Dim i As Integer
         Dim j As Integer
-        Dim TmpRegworddd(,) As String
+        Dim TmpRegWordArray(,) As String
         Dim TempTabHF As Integer
         Dim TempTabTC As Integer = m_RegWordTabTC
         TempTabHF = m_RegWordTabHF
 
         ' The word table is copied before reading so that a failed read can put back the words
         ' already in memory. The first dimension starts at 1, and index 0 is never copied or read.
-        ReDim TmpRegworddd(cPublicVar.GetUbound(RegWordArray, 0), cPublicVar.GetUbound(RegWordArray, 1))
+        ReDim TmpRegWordArray(cPublicVar.GetUbound(RegWordArray, 0), cPublicVar.GetUbound(RegWordArray, 1))
 
         For j = 0 To cPublicVar.GetUbound(RegWordArray, 1)
             For i = 1 To cPublicVar.GetUbound(RegWordArray, 0)
-                TmpRegworddd(i, j) = RegWordArray(i, j)
+                TmpRegWordArray(i, j) = RegWordArray(i, j)
             Next i
         Next j
 
@@ -188,7 +188,7 @@ Partial Module mFileOpen
             m_RegWordTabHF = TempTabHF
             For j = 0 To cPublicVar.GetUbound(RegWordArray, 1)
                 For i = 1 To cPublicVar.GetUbound(RegWordArray, 0)
-                    RegWordArray(i, j) = TmpRegworddd(i, j)
+                    RegWordArray(i, j) = TmpRegWordArray(i, j)
                 Next i
             Next j
 
@@ -229,21 +229,21 @@ Partial Module mFileOpen
                 FlagCoverShowCheck(i) = CBool(GetAlbumData(Start + i))
             Next i
             Start = Start + 10
-            Dim tmpIndex As Integer = CInt(Val(GetAlbumData(Start)))
+            Dim tmpCount As Integer = CInt(Val(GetAlbumData(Start)))
             Start = Start + 1
             ' A count of zero or less keeps the array at its current size, and that many texts are
             ' still read.
-            If tmpIndex > 0 Then
-                ReDim CoverTitleCandidates(tmpIndex - 1)
+            If tmpCount > 0 Then
+                ReDim CoverTitleCandidates(tmpCount - 1)
             End If
             For i = 0 To UBound(CoverTitleCandidates)
                 CoverTitleCandidates(i) = ChangeRichTextFormat(GetstrTextFromTwoWay(Start, True))
             Next i
 
-            tmpIndex = CInt(Val(GetAlbumData(Start)))
+            tmpCount = CInt(Val(GetAlbumData(Start)))
             Start = Start + 1
-            If tmpIndex > 0 Then
-                ReDim CoverItemCandidates(tmpIndex - 1)
+            If tmpCount > 0 Then
+                ReDim CoverItemCandidates(tmpCount - 1)
             End If
             For i = 0 To UBound(CoverItemCandidates)
                 CoverItemCandidates(i) = ChangeRichTextFormat(GetstrTextFromTwoWay(Start, True))
@@ -415,8 +415,8 @@ Partial Module mFileOpen
     End Function
     Private Function ユーザー定義用紙設定読み込み(ByRef StartIndex As Integer) As Boolean
         Dim Start As Integer
-        Dim strHard As String
-        Dim strMargin As String
+        Dim strPrinterDeviceName As String
+        Dim strUserPaperPrinterDeviceName As String
         Try
             ' The section is looked up only for user-defined paper. For other paper kinds the
             ' stored paper names are cleared instead.
@@ -428,12 +428,12 @@ Partial Module mFileOpen
                 Start = Start + 1
                 mUserYoko = CSng(Val(GetAlbumData(Start)))
                 Start = Start + 1
-                strHard = GetAlbumData(Start)
+                strPrinterDeviceName = GetAlbumData(Start)
                 Start = Start + 1
-                strMargin = GetAlbumData(Start)
+                strUserPaperPrinterDeviceName = GetAlbumData(Start)
                 Start = Start + 1
-                PrinterDeviceName = strHard
-                UserPaperPrinterDeviceName = strMargin
+                PrinterDeviceName = strPrinterDeviceName
+                UserPaperPrinterDeviceName = strUserPaperPrinterDeviceName
             Else
                 UserPaperPrinterDeviceName = String.Empty
                 m_UserPaperName = String.Empty

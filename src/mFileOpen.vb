@@ -292,7 +292,7 @@ Partial Module mFileOpen
 	End Function
 	
 	Public Function OpenVersionTwelfthFile(ByVal VerName As String, ByVal tmpAlbumPath As String, ByVal tmpAlbumFolderPath As String) As Integer
-		Dim tmpAlbumFolderPath2 As String = tmpAlbumFolderPath
+		Dim tmpLedgerFolderPath As String = tmpAlbumFolderPath
 		Dim Kaku As String
 		
 		Dim strSettingPath As String = String.Empty
@@ -366,8 +366,8 @@ Partial Module mFileOpen
 		
 		' A trailing separator is added only when missing. An empty folder path makes Substring
 		' throw.
-		If tmpAlbumFolderPath2.Substring(tmpAlbumFolderPath2.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
-			tmpAlbumFolderPath2 = tmpAlbumFolderPath2 + cPublicVar.m_strPathSeparatorChar
+		If tmpLedgerFolderPath.Substring(tmpLedgerFolderPath.Length - 1, 1) <> cPublicVar.m_strPathSeparatorChar Then
+			tmpLedgerFolderPath = tmpLedgerFolderPath + cPublicVar.m_strPathSeparatorChar
 		End If
 		
 		Dim MaxPaperIndex As Integer
@@ -379,7 +379,7 @@ Partial Module mFileOpen
 			MaxPaperIndex = 3
 		End If
 		
-		Dim i As Integer
+		Dim ReadGroupCount As Integer
 		Dim ReadFlag() As Boolean = Nothing
 		Dim ReadFolderName() As String = Nothing
 		Dim FlagTopPage() As Integer = Nothing
@@ -441,15 +441,15 @@ Partial Module mFileOpen
 				' ledger folder, as <folder>\01Site.alb.
 				If RecordKosu > 1 Then
 					' The tmpAlbumFolderPath parameter is overwritten for each group, while
-					' tmpAlbumFolderPath2 keeps the ledger folder with its trailing separator.
-					tmpAlbumFolderPath = tmpAlbumFolderPath2 + Title(LoopNum)
+					' tmpLedgerFolderPath keeps the ledger folder with its trailing separator.
+					tmpAlbumFolderPath = tmpLedgerFolderPath + Title(LoopNum)
 					tmpAlbumFolderPath = tmpAlbumFolderPath + cPublicVar.m_strPathSeparatorChar
 					' アルバムファイルパス
 					tmpAlbumPath = tmpAlbumFolderPath + Title(LoopNum) + ext
 					strSettingPath = GetDATFilePath(tmpAlbumFolderPath)
 				Else
-					tmpAlbumPath = tmpAlbumFolderPath2 + Title(LoopNum) + ext
-					strSettingPath = GetDATFilePath(tmpAlbumFolderPath2)
+					tmpAlbumPath = tmpLedgerFolderPath + Title(LoopNum) + ext
+					strSettingPath = GetDATFilePath(tmpLedgerFolderPath)
 				End If
 				
 				If cPublicVar.GetUbound(cAlbumMultiShow.tempAlbumTempDataFolderPath, 0) >= LoopNum Then
@@ -509,12 +509,12 @@ Partial Module mFileOpen
 				If Flagページ番号設定 = False Then Call Defaultページ番号設定()
 				If Flag初期入力設定 = False Then Call Default初期入力設定()
 				
-				' i counts only groups whose file was found and read, so FlagTitleCommentSet is
-				' set on the group at which that count reaches RecordKosu.
-				i = i + 1
-				' iがRecordKosuと一致したらフラグをオンに
+				' ReadGroupCount counts only groups whose file was found and read, so
+				' FlagTitleCommentSet is set on the group at which that count reaches RecordKosu.
+				ReadGroupCount = ReadGroupCount + 1
+				' ReadGroupCountがRecordKosuと一致したらフラグをオンに
 				If RecordKosu > 1 Then
-					If i = RecordKosu Then
+					If ReadGroupCount = RecordKosu Then
 						FlagTitleCommentSet = True
 					Else
 						FlagTitleCommentSet = False
@@ -971,14 +971,14 @@ Partial Module mFileOpen
 		Return True
 	End Function
 	
-	Private Function GetAutoShapeStartIndex(ByRef StartIndex As Integer, ByVal Index As Integer, ByVal strData As String) As Integer
+	Private Function GetAutoShapeStartIndex(ByRef StartIndex As Integer, ByVal Index As Integer, ByVal strKind As String) As Integer
 		'***********************************
 		'オートシェイプ情報開始ブロックの位置を返す
 		'ブロックがない場合は-1を返す(ex.ver5.3以前のデータ)
 		'
 		'In : StartIndex                --> 検索開始位置
 		' Index                    --> オートシェイプ情報格納枚数(0:主画像)
-		' strData                  --> アルバムデータの該当個数情報
+		' strKind                  --> アルバムデータの該当個数情報
 		'
 		'戻り値      -1                 --> オートシェイプ情報ブロックがない
 		'           IndexNo            --> オートシェイプ情報開始ブロック位置
@@ -989,9 +989,9 @@ Partial Module mFileOpen
 		Dim AutoShapeInfoStr As String 'オートシェイプ情報格納ｴﾘｱの文字列を格納
 		
 		If Index = 0 Then
-			AutoShapeInfoStr = "主画像オートシェイプ" & "(" & strData & ")"
+			AutoShapeInfoStr = "主画像オートシェイプ" & "(" & strKind & ")"
 		Else
-			AutoShapeInfoStr = "豆図オートシェイプ" & "(" & strData & ")"
+			AutoShapeInfoStr = "豆図オートシェイプ" & "(" & strKind & ")"
 		End If
 		
 		Return GetStartIndex(StartIndex, AutoShapeInfoStr)
