@@ -16,7 +16,7 @@ Partial Module mFileOpen
         Dim j As Integer
         Dim max_j As Integer
 
-        With CType(cObject, cLineBalloon)
+        With cObject
             ' Val gives 0 for empty or non-numeric text, so a damaged number field becomes 0
             ' without an error.
             .PL = Val(strArrayXData(k))
@@ -83,36 +83,36 @@ Partial Module mFileOpen
                     ' GroupObjNum, so only the last value is kept. A negative count reads no
                     ' values and moves k on by one.
                     For j = 0 To max_j
-                        CType(cObject, cLineBalloon).GroupObjNum = CInt(Val(strArrayXData(k)))
+                        .GroupObjNum = CInt(Val(strArrayXData(k)))
                         k = k + 1
                     Next
                 Else
-                    CType(cObject, cLineBalloon).GroupObjNum = CInt(Val(strArrayXData(k)))
+                    .GroupObjNum = CInt(Val(strArrayXData(k)))
                     k = k + 1
                 End If
             End If
             '//////////////////////////////////////////////////////////////// ‘Χ”ΠژQƒrƒbƒg f
             If VerName.ToLower >= "ProVer2.07.14".ToLower Then ' 1999-11-10 Οؔ—p
-                CType(cObject, cLineBalloon).FlagBKBoard = strArrayXData(k)
+                .FlagBKBoard = strArrayXData(k)
                 k = k + 1
             Else
                 ' Older files have no background board flag, so it is forced off.
-                CType(cObject, cLineBalloon).FlagBKBoard = False
+                .FlagBKBoard = False
             End If
             ' 2001/11/29
             '//////////////////////////////////////////////////////////////// ‘Χ”ΠژQƒrƒbƒg f
             If VerName.ToLower >= "ProVer2.11.29".ToLower Then ' 2001-11-29 ƒAƒ‹ƒtƒ@®گ
-                CType(cObject, cLineBalloon).FlagAlphaBlend = strArrayXData(k)
+                .FlagAlphaBlend = strArrayXData(k)
                 k = k + 1
             Else
-                CType(cObject, cLineBalloon).FlagAlphaBlend = False
+                .FlagAlphaBlend = False
             End If
             If VerName >= "ProVer3.00.21" Then ' 2003/10/02 ‚±‚±‚©‚η
-                CType(cObject, cLineBalloon).AlphaBlendPercent = Val(strArrayXData(k))
+                .AlphaBlendPercent = Val(strArrayXData(k))
                 k = k + 1
             Else ' ؿ²Δ•ͺ¯ΈΦڂWDCګ؟ھ
                 ' Older files store no percent value, so 60 is used.
-                CType(cObject, cLineBalloon).AlphaBlendPercent = 60
+                .AlphaBlendPercent = 60
             End If
 
         End With
@@ -138,7 +138,7 @@ Partial Module mFileOpen
         Dim FlagBKBoardData As Boolean
         Dim tmpBKBoard As cBKBoard
 
-        With CType(cObject, cClipPic)
+        With cObject
             .PX1 = Val(strArrayXData(k))
             .PY1 = Val(strArrayXData(k + 1))
             .pX2 = Val(strArrayXData(k + 2))
@@ -172,17 +172,17 @@ Partial Module mFileOpen
                     max_j = CInt(Val(strArrayXData(k)))
                     k = k + 1
                     For j = 0 To max_j
-                        CType(cObject, cClipPic).GroupObjNum = CInt(Val(strArrayXData(k)))
+                        .GroupObjNum = CInt(Val(strArrayXData(k)))
                         k = k + 1
                     Next
                 Else
-                    CType(cObject, cClipPic).GroupObjNum = CInt(Val(strArrayXData(k)))
+                    .GroupObjNum = CInt(Val(strArrayXData(k)))
                     k = k + 1
                 End If
             End If
             '//////////////////////////////////////////////////////////////// ‘Χ”ΠژQƒrƒbƒg f
             If VerName.ToLower >= "ProVer2.07.14".ToLower Then ' 1999-11-10  زکb,ٿ بحس۹
-                CType(cObject, cClipPic).FlagBKBoard = strArrayXData(k)
+                .FlagBKBoard = strArrayXData(k)
                 ' The second flag says whether a nested board record follows.
                 ' ReadcBKBoardObjectData is handed k and reads on from there, so the fields after
                 ' it start wherever that call leaves k.
@@ -191,13 +191,13 @@ Partial Module mFileOpen
                 If FlagBKBoardData = True Then
                     tmpBKBoard = New cBKBoard
                     ReadcBKBoardObjectData(k, tmpBKBoard, FlagArrayList)
-                    CType(cObject, cClipPic).m_cBKBoard = tmpBKBoard
+                    .m_cBKBoard = tmpBKBoard
                 Else
-                    CType(cObject, cClipPic).m_cBKBoard = Nothing
+                    .m_cBKBoard = Nothing
                 End If
             Else
-                CType(cObject, cClipPic).FlagBKBoard = False
-                CType(cObject, cClipPic).m_cBKBoard = Nothing
+                .FlagBKBoard = False
+                .m_cBKBoard = Nothing
             End If
             ' Files older than 3.01.21 have no Index field, so Index keeps its prior value.
             If VerName.ToLower >= "ProVer3.01.21".ToLower Then
@@ -222,7 +222,7 @@ Partial Module mFileOpen
             strArrayXData = m_strXDataArrayList.ToArray(GetType(System.String))
         End If
         Dim j As Integer, max_j As Integer
-        With CType(cObject, cPole)
+        With cObject
             .LineColorIndex = Val(strArrayXData(k))
             .LineWeightIndex = Val(strArrayXData(k + 1))
             .PX1 = Val(strArrayXData(k + 2))
@@ -247,11 +247,11 @@ Partial Module mFileOpen
                 max_j = CInt(Val(strArrayXData(k)))
                 k = k + 1
                 For j = 0 To max_j
-                    CType(cObject, cPole).GroupObjNum = CInt(Val(strArrayXData(k)))
+                    .GroupObjNum = CInt(Val(strArrayXData(k)))
                     k = k + 1
                 Next
             Else
-                CType(cObject, cPole).GroupObjNum = CInt(Val(strArrayXData(k)))
+                .GroupObjNum = CInt(Val(strArrayXData(k)))
                 k = k + 1
             End If
             .Zorder = Val(strArrayXData(k))
@@ -297,7 +297,7 @@ Partial Module mFileOpen
             strArrayXData = m_strXDataArrayList.ToArray(GetType(System.String))
         End If
         Dim j As Integer, max_j As Integer
-        With CType(cObject, cLead)
+        With cObject
             .PX1 = Val(strArrayXData(k))
             .PX2 = Val(strArrayXData(k + 1))
             .PY1 = Val(strArrayXData(k + 2))
@@ -327,7 +327,7 @@ Partial Module mFileOpen
                 max_j = CInt(Val(strArrayXData(k)))
                 k = k + 1
                 For j = 0 To max_j
-                    CType(cObject, cLead).GroupObjNum = CInt(Val(strArrayXData(k)))
+                    .GroupObjNum = CInt(Val(strArrayXData(k)))
                     k = k + 1
                 Next
 
@@ -341,7 +341,7 @@ Partial Module mFileOpen
                 End If
                 k = k + 1
             Else
-                CType(cObject, cLead).GroupObjNum = CInt(Val(strArrayXData(k)))
+                .GroupObjNum = CInt(Val(strArrayXData(k)))
                 k = k + 1
             End If
 
@@ -381,7 +381,7 @@ Partial Module mFileOpen
         Else
             strArrayXData = m_strXDataArrayList.ToArray(GetType(System.String))
         End If
-        With CType(cObject, cLine)
+        With cObject
             .PX1 = Val(strArrayXData(k))
             .PY1 = Val(strArrayXData(k + 1))
             .PX2 = Val(strArrayXData(k + 2))
@@ -407,7 +407,7 @@ Partial Module mFileOpen
             strArrayXData = m_strXDataArrayList.ToArray(GetType(System.String))
         End If
         Dim j As Integer, max_j As Integer
-        With CType(cObject, cRect)
+        With cObject
             .PX1 = Val(strArrayXData(k))
             .PY1 = Val(strArrayXData(k + 1))
             .PX2 = Val(strArrayXData(k + 2))
@@ -452,11 +452,11 @@ Partial Module mFileOpen
                     max_j = CInt(Val(strArrayXData(k)))
                     k = k + 1
                     For j = 0 To max_j
-                        CType(cObject, cRect).GroupObjNum = CInt(Val(strArrayXData(k)))
+                        .GroupObjNum = CInt(Val(strArrayXData(k)))
                         k = k + 1
                     Next
                 Else
-                    CType(cObject, cRect).GroupObjNum = CInt(Val(strArrayXData(k)))
+                    .GroupObjNum = CInt(Val(strArrayXData(k)))
                     k = k + 1
                 End If
             End If

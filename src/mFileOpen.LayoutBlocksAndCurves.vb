@@ -279,7 +279,6 @@ Partial Module mFileOpen
         Dim v3 As Vector2f
         Dim v4 As Vector2f
         Dim v5 As Vector2f
-        Dim v6 As Vector2f
         Dim p0 As Vector2f
 
         If FlagClosedCurve = False Then
@@ -309,9 +308,8 @@ Partial Module mFileOpen
         p2.x = v2.x + A * v1.x
         p2.y = v2.y + A * v1.y
 
-        v6 = v2
-        v5.x = v4.x - v6.x
-        v5.y = v4.y - v6.y
+        v5.x = v4.x - v2.x
+        v5.y = v4.y - v2.y
         p3.x = v3.x - A * v5.x
         p3.y = v3.y - A * v5.y
     End Sub

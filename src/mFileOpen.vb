@@ -1106,7 +1106,6 @@ Partial Module mFileOpen
 		Dim Counts()(,) As Integer
 		Dim Cols() As Hashtable
 		Dim k, i, n, Lindex As Integer
-		Dim tmpObject As Object
 		
 		emAutoShapeErrorMessage = String.Empty
 		Try
@@ -1118,8 +1117,7 @@ Partial Module mFileOpen
 				For i = 0 To Kinds.Length - 1
 					For n = 1 To Counts(i)(Index, k)
 						Lindex = GetAutoShapeStartIndex(StartIndex, Index, Kinds(i))
-						tmpObject = ReadAutoShape(Kinds(i), Lindex, VerName)
-						Cols(i).Add(CStr((k - 1) * 1000 + n), tmpObject)
+						Cols(i).Add(CStr((k - 1) * 1000 + n), ReadAutoShape(Kinds(i), Lindex, VerName))
 					Next n
 				Next i
 			Next k
