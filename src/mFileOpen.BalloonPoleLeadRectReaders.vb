@@ -112,7 +112,7 @@ Partial Module mFileOpen
                 k = k + 1
             Else ' ؿ²Δ•ͺ¯ΈΦڂWDCګ؟ھ
                 ' Older files store no percent value, so 60 is used.
-                .AlphaBlendPercent = 60
+                .AlphaBlendPercent = m_AlphaBlendPercentConst
             End If
 
         End With
@@ -484,7 +484,7 @@ Partial Module mFileOpen
                 k = k + 1
             Else ' ؿ²Δ•ͺ¯ΈΦڂWDCګ؟ھ
                 ' Older files store no percent value, so 60 is used, as for speech balloons.
-                .AlphaBlendPercent = 60
+                .AlphaBlendPercent = m_AlphaBlendPercentConst
             End If
 
             If VerName >= "ProVer3.01.16" Then ' 2011/03/24 ‚±‚±‚©‚η

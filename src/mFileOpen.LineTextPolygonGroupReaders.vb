@@ -194,7 +194,7 @@ Partial Module mFileOpen
                 k += 1
             Else
                 ' Data before 3.00.21 stores no percentage, so 60 is used in its place.
-                .AlphaBlendPercent = 60.0!
+                .AlphaBlendPercent = m_AlphaBlendPercentConst
             End If
         End With
     End Sub
@@ -296,7 +296,7 @@ Partial Module mFileOpen
                 .AlphaBlendPercent = CSng(Val(strRData(k)))
                 k += 1
             Else
-                .AlphaBlendPercent = 60.0!
+                .AlphaBlendPercent = m_AlphaBlendPercentConst
             End If
         End With
     End Sub

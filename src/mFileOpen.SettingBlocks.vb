@@ -174,7 +174,7 @@ Partial Module mFileOpen
                 ' Older files always hold a fixed block of 15 words by 3 groups, whatever the
                 ' current bounds of RegWordArray.
                 For j = 0 To 2
-                    For i = 1 To 15
+                    For i = 1 To m_OldRegWordNum
                         RegWordArray(i, j) = ChangeRichTextFormat(GetstrTextFromTwoWay(Start, True))
                     Next i
                 Next j
@@ -225,7 +225,7 @@ Partial Module mFileOpen
         Try
             CoverTitleIndex = CInt(Val(GetAlbumData(Start)))   'CoverTitleIndex
             Start = Start + 1
-            For i = 0 To 9
+            For i = 0 To m_CoverItemUB
                 FlagCoverShowCheck(i) = CBool(GetAlbumData(Start + i))
             Next i
             Start = Start + 10
@@ -249,19 +249,19 @@ Partial Module mFileOpen
                 CoverItemCandidates(i) = ChangeRichTextFormat(GetstrTextFromTwoWay(Start, True))
             Next i
 
-            For i = 0 To 9
+            For i = 0 To m_CoverItemUB
                 CoverItemIndex(i) = CInt(Val(GetAlbumData(Start + i)))
             Next i
             Start = Start + 10
 
             If VerName.ToLower >= "ProVer2.05.14".ToLower Then
-                For i = 0 To 9
+                For i = 0 To m_CoverItemUB
                     CoverContents(i) = ChangeRichTextFormat(GetstrTextFromTwoWay(Start, True))
                 Next i
             Else
                 ' Older files keep plain text in ten fixed slots, so Start is moved by hand here.
                 ' The two-way branch relies on its reads to advance Start.
-                For i = 0 To 9
+                For i = 0 To m_CoverItemUB
                     CoverContents(i) = GetAlbumData(Start + i)
                 Next i
                 Start = Start + 10

@@ -239,7 +239,7 @@ Partial Module mFileOpen
 			Catch ex As Exception
 				' 読み込み中フラグを戻す
 				m_FlagReadAlbumDataBusy = False
-				Return 0
+				Return FILEOPENERROR
 			End Try
 			
 			Try
@@ -249,17 +249,17 @@ Partial Module mFileOpen
 					'フォルダ名部分でない場合
 					' 読み込み中フラグをオフ
 					m_FlagReadAlbumDataBusy = False
-					Return 2
+					Return FILEOPENNOOPERATION
 				End If
 				
 				If IsVersionNameOver(VerName, m_OldestReadableVersion, m_LatestReadableVersion) Then
-					If OpenVersionTwelfthFile(VerName, tmpAlbumPath, tmpAlbumFolderPath) = 0 Then
+					If OpenVersionTwelfthFile(VerName, tmpAlbumPath, tmpAlbumFolderPath) = FILEOPENERROR Then
 						cPublicVar.m_FlagAlbumSaveOrOpenBusy = False
 						strXData = Nothing
 						ClearArrayList()
 						' 読み込み中フラグをクリア
 						m_FlagReadAlbumDataBusy = False
-						Return 0
+						Return FILEOPENERROR
 					Else
 						cPublicVar.m_FlagAlbumSaveOrOpenBusy = False
 					End If
@@ -269,25 +269,25 @@ Partial Module mFileOpen
 					ClearArrayList()
 					' 読み込み中フラグをオフ
 					m_FlagReadAlbumDataBusy = False
-					Return 2
+					Return FILEOPENNOOPERATION
 				End If
 				strXData = Nothing
 				ClearArrayList()
 				cPublicVar.m_FlagDraw = False
-				Return 1
+				Return FILEOPENSUCCESS
 				
 			Catch ex As Exception
 				cPublicVar.m_FlagDraw = False
 				cPublicVar.m_FlagAlbumSaveOrOpenBusy = False
 				' 読み込み中フラグをオフ
 				m_FlagReadAlbumDataBusy = False
-				Return 0
+				Return FILEOPENERROR
 			End Try
 		Else
 			MessageBox.Show("ファイルタイプが違います。" & vbCrLf & "正しいファイル名を指定して下さい。", "ファイル読込", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 			' 読み込み中フラグをオフ
 			m_FlagReadAlbumDataBusy = False
-			Return 2
+			Return FILEOPENNOOPERATION
 		End If
 	End Function
 	
@@ -403,7 +403,7 @@ Partial Module mFileOpen
 				cPublicVar.m_FlagDraw = False
 				frmAlbumDataConverter.Cursor = Cursors.Default
 				intErrorNo = ErrorFaultNO.DataReadFault
-				Return 0
+				Return FILEOPENERROR
 			End If
 			' Groups are initialised using the tab count still in force from before, so this loop
 			' must run before m_AlbumTabNum is replaced with the file's count and the arrays are
@@ -497,14 +497,14 @@ Partial Module mFileOpen
 				m_FlagAlbumDataGroupReading = False
 				' データの読込に失敗しました
 				intErrorNo = ErrorFaultNO.DataReadFault
-				Return 0
+				Return FILEOPENERROR
 			End Try
 			
 			Try
 				' ブロックの読み込み
 				If ReadBlock(ReadKosu, False, Flag初期入力設定, Flagページ番号設定, VerName, False, MaxPaperIndex, True, False) = False Then
 					m_FlagAlbumDataGroupReading = False
-					Return 0
+					Return FILEOPENERROR
 				End If
 				If Flagページ番号設定 = False Then Call Defaultページ番号設定()
 				If Flag初期入力設定 = False Then Call Default初期入力設定()
@@ -539,7 +539,7 @@ Partial Module mFileOpen
 				cPublicVar.m_FlagDraw = False
 				frmAlbumDataConverter.Cursor = Cursors.Default
 				m_FlagAlbumDataGroupReading = False
-				Return 0
+				Return FILEOPENERROR
 			End Try
 			
 			If (FlagAlbum = True) Then
@@ -561,7 +561,7 @@ Partial Module mFileOpen
 		
 		If (FlagAlbum = True) Then
 			If FlagDataExist = False Then
-				Return 0
+				Return FILEOPENERROR
 			End If
 			' The first tab is selected only when at least one group file was loaded. Until then
 			' m_AlbumTabIndex stays at -1.
@@ -572,7 +572,7 @@ Partial Module mFileOpen
 		'不要なフォームを閉じる
 		If cPublicVar.IsFormShown("frmPicStatus") = True Then frmPicStatus.Close()
 		
-		Return 1
+		Return FILEOPENSUCCESS
 	End Function
 	
 	''' <summary>
@@ -832,7 +832,7 @@ Partial Module mFileOpen
 		End If
 		
 		'Visioオートシェイプの読み込み By 20010518
-		ReadObjectInfoByBlock(StartIndex, 0, VerName, FlagAlbumAdd, FlagAlbumPreview, FlagAlbumCheck)
+		ReadObjectInfoByBlock(StartIndex, AlbumIndex, VerName, FlagAlbumAdd, FlagAlbumPreview, FlagAlbumCheck)
 		
 		If emAutoShapeErrorMessage <> String.Empty Then
 			If FlagMessage = True Then
@@ -861,7 +861,7 @@ Partial Module mFileOpen
 		End If
 		
 		' ユーザー定義用紙設定の読み込み
-		If cPublicVar.m_FlagPaperSize = 4 Then
+		If cPublicVar.m_FlagPaperSize = ePaperKind.User_Defined Then
 			If ユーザー定義用紙設定読み込み(StartIndex) = False Then
 				If FlagMessage = True Then
 					If ShowDialogMessage("ユーザー定義用紙設定") = False Then Return False
@@ -881,7 +881,7 @@ Partial Module mFileOpen
 		End If
 		
 		'Visioオートシェイプの読み込み By 20010518
-		ReadObjectInfoByBlock(StartIndex, 1, VerName, FlagAlbumAdd, FlagAlbumPreview, FlagAlbumCheck)
+		ReadObjectInfoByBlock(StartIndex, MamezuIndex, VerName, FlagAlbumAdd, FlagAlbumPreview, FlagAlbumCheck)
 		
 		If emAutoShapeErrorMessage <> String.Empty Then
 			If FlagMessage = True Then
@@ -988,7 +988,7 @@ Partial Module mFileOpen
 		
 		Dim AutoShapeInfoStr As String 'オートシェイプ情報格納ｴﾘｱの文字列を格納
 		
-		If Index = 0 Then
+		If Index = AlbumIndex Then
 			AutoShapeInfoStr = "主画像オートシェイプ" & "(" & strKind & ")"
 		Else
 			AutoShapeInfoStr = "豆図オートシェイプ" & "(" & strKind & ")"
