@@ -3,12 +3,10 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Partial Module cAlbumMultiShow
 	
-	'UPGRADE_NOTE: OLDグループ名は非サポートです。 D2726038-6E23-410C-B866-94C5BABA7ED9 をクリックしてください。
 	'-------------------------------------------------------------------
 	'Albumのスタイルを記録
 	
 	'画面表示ON/OFF時の添え字制御変数
-	'UPGRADE_WARNING: 配列 mP には既定の開始インデックスがあります。 1 をベース インデックスにするようにクリックしてください。 14C1B97E-80DB-4225-A0CC-6555A315C9EB
 	
 	''' <summary>
 	''' Every getter here maps Index with GetAlbumIndex first and then passes the mapped value to
@@ -175,10 +173,7 @@ Partial Module cAlbumMultiShow
 		
 		Dim i, tmpAddKosu, tmpPageNum, tmpKosu, tmpSum As Integer
 		
-		'UPGRADE_WARNING: オブジェクト GetAlbumPicPageNum の既定プロパティを解決できませんでした。 6BA9B8D2-2A6C-48AD-BE11-94C97AB23300 をクリックしてください。
 		GetAlbumPicPageNum = Nothing
-		
-		'UPGRADE_WARNING: オブジェクト GetAlbumPicPageNum()、tmpKosu の既定プロパティを解決できませんでした。 6BA9B8D2-2A6C-48AD-BE11-94C97AB23300 をクリックしてください。
 		
 		Try
 		
@@ -345,7 +340,6 @@ Partial Module cAlbumMultiShow
                 m_PicStartNum = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmPicStartNum
                 m_PicNumFormat = tmStyle(tmpStyleNum, tmpArrangementNum, tmpComboNumberTabIndex).tmPicNumFormat
 
-                'UPGRADE_WARNING: オブジェクト m_FlagCommentKeisenDraw の既定プロパティを解決できませんでした。 6BA9B8D2-2A6C-48AD-BE11-94C97AB23300 をクリックしてください。
                 m_FlagCommentKeisenDraw = m_FlagKeisenShow
             End If
 
