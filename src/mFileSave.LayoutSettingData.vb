@@ -14,26 +14,26 @@ Partial Module mFileSave
 
         With sw
             Dim intLoop1, intLoop2 As Integer
-            Dim intLayoutUBound As Integer
+            Dim MaxPaperIndex As Integer
             Dim intLoop3 As Integer
 
             ' This is a string comparison of the lowercased names with >=, not a numeric one, so
-            ' the order follows the characters of the names. A name that passes gives layouts 0 To
+            ' the order follows the characters of the names. A name that passes gives papers 0 To
             ' 9, ten in all. Any other gives 0 To 3, four in all.
             If SaveVerName.ToLower >= DCAP_Version191.ToLower Then
-                intLayoutUBound = 9
+                MaxPaperIndex = 9
             Else
-                intLayoutUBound = 3
+                MaxPaperIndex = 3
             End If
 
             ' All field blocks down to the Mamezu section are nested in this loop, so every field
-            ' of one layout is written before the next layout starts. tmLayoutName and tmStyle
-            ' must accept the third index up to intLayoutUBound.
-            For intLoop3 = 0 To intLayoutUBound
+            ' of one paper is written before the next paper starts. tmLayoutName and tmStyle
+            ' must accept the third index up to MaxPaperIndex.
+            For intLoop3 = 0 To MaxPaperIndex
                 ' Each block writes intLoop1 0 To 3 outside and intLoop2 0 To 5 inside: 4 × 6 = 24
                 ' lines, with intLoop2 changing fastest: (0,0) … (0,5), (1,0) … (3,5). Every block
                 ' keeps this same order. The 76 blocks that always run come to 76 × 24 = 1824
-                ' lines per layout. That is 7296 lines for four layouts and 18240 for ten, before
+                ' lines per paper. That is 7296 lines for four papers and 18240 for ten, before
                 ' the Mamezu blocks.
                 For intLoop1 = 0 To 3 '2023/12/5 add
                     For intLoop2 = 0 To 5
@@ -541,10 +541,10 @@ Partial Module mFileSave
                     Next intLoop2
                 Next intLoop1
 
-                ' These five blocks sit inside the layout loop, not after it. When the check
-                ' passes, each layout gets 5 × 24 = 120 extra lines after its footer font lines
-                ' and before the next layout's name lines. So this check decides whether each
-                ' later layout's lines move by 120.
+                ' These five blocks sit inside the paper loop, not after it. When the check
+                ' passes, each paper gets 5 × 24 = 120 extra lines after its footer font lines
+                ' and before the next paper's name lines. So this check decides whether each
+                ' later paper's lines move by 120.
                 If cDrawPicture.IsVerNameOverVersion109(SaveVerName) = True Then
                     For intLoop1 = 0 To 3  '2023/12/5 add
                         For intLoop2 = 0 To 5
@@ -579,7 +579,7 @@ Partial Module mFileSave
 
             Next intLoop3
 
-            ' Board styles come after all layouts and are written only when IsVersionNameOver
+            ' Board styles come after all papers and are written only when IsVersionNameOver
             ' accepts SaveVerName against DCAP_Version268. No count line comes before the styles
             ' or before any of their arrays. The number of lines therefore depends only on the
             ' bounds GetUbound returns for each array.
@@ -648,10 +648,10 @@ Partial Module mFileSave
                 'Save時はかならず、現在の状態になっているので単純に書込むだけでOK
                 For intLoop3 = 0 To 9
                     ' This section and the two after it loop intLoop3 over a fixed 0 To 9,
-                    ' whatever intLayoutUBound was. Each writes 10 × 24 = 240 lines, so tmStyle needs
+                    ' whatever MaxPaperIndex was. Each writes 10 × 24 = 240 lines, so tmStyle needs
                     ' the third index up to 9 here. These sections are appended after the board
                     ' styles as whole blocks, unlike the Mamezu fields, which are interleaved per
-                    ' layout.
+                    ' paper.
                     For intLoop1 = 0 To 3  '2023/12/5 add
                         For intLoop2 = 0 To 5
                             .WriteLine(tmStyle(intLoop1, intLoop2, intLoop3).tmKeisenStyle2)
@@ -681,7 +681,7 @@ Partial Module mFileSave
                     ' Logo values are interleaved per slot rather than grouped per field. Each
                     ' slot writes eight lines: header height, show flag, horizontal and vertical
                     ' alignment, then the same four for the footer. That is 8 × 24 = 192 lines per
-                    ' layout, and 1920 for ten.
+                    ' paper, and 1920 for ten.
                     For intLoop1 = 0 To 3  '2023/12/5 add
                         For intLoop2 = 0 To 5
                             .WriteLine(tmStyle(intLoop1, intLoop2, intLoop3).tmHeaderLogoinfo.LogoHeight.ToString)
